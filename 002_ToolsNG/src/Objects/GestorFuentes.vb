@@ -1,0 +1,44 @@
+Imports System.Drawing
+Imports System.Drawing.Text
+Imports System.Runtime.InteropServices
+
+
+Namespace Objects
+''' <summary>
+''' Keeps one private font collection, built once from the embedded font resource.
+''' </summary>
+Module GestorFuentes
+    Private _pfc As PrivateFontCollection = Nothing
+
+    Public Function GetFont(tamaño As Single, estilo As FontStyle) As Font
+        CargarFuente()
+        ' The collection holds only the embedded font, so Families(0) is that font.
+        Return New Font(_pfc.Families(0), tamaño, estilo)
+    End Function
+
+    Private Sub CargarFuente()
+
+        ' Loaded only on the first call; later calls reuse _pfc.
+        If Not IsNothing(_pfc) Then Exit Sub
+
+        _pfc = New PrivateFontCollection
+
+        'Pasamos la tipografía a bytes para poder almacenará
+        Dim fontData As Byte() = My.Resources.digital_7_mono
+
+        'Obtenemos la dirección de memoria donde está nuestra font 
+        Dim fontPtr As IntPtr = Marshal.AllocCoTaskMem(fontData.Length)
+
+        'Copiamos los datos hacia la dirección de memoria
+        Marshal.Copy(My.Resources.digital_7_mono, 0, fontPtr, My.Resources.digital_7_mono.Length)
+
+        ' Now we can tell the PrivateFontCollection to use the font in this
+        ' memory location.
+        _pfc.AddMemoryFont(fontPtr, My.Resources.digital_7_mono.Length)
+
+        'Ya está creada la fuente, liberamos el espacio.
+        Marshal.FreeCoTaskMem(fontPtr)
+    End Sub
+
+End Module
+End Namespace
