@@ -260,7 +260,6 @@ Public Class DataGridViewFilter
 
             combo = New ComboBox
             setComboBoxProperties(combo)
-            AddHandler combo.SelectedIndexChanged, AddressOf ComboColumnNameSelectionChange
 
             combo.DataSource = _dtHeader
             ' Each combo gets its own BindingContext. Without it, all combos bound to the same
@@ -268,9 +267,12 @@ Public Class DataGridViewFilter
             combo.BindingContext = New BindingContext
             combo.DisplayMember = "Nombre"
             .Controls.Add(combo, 2, .RowCount - 2)
-            ' Clears the displayed text so a new row shows no column chosen until the user picks
-            ' one.
-            combo.Text = String.Empty
+            ' Attached once the combo has its table row, which the handler reads; binding above
+            ' already changes the selection.
+            AddHandler combo.SelectedIndexChanged, AddressOf ComboColumnNameSelectionChange
+            ' Clears the selection so a new row shows no column chosen until the user picks
+            ' one, even the first.
+            combo.SelectedIndex = -1
 
             '' end of combo box
 

@@ -27,6 +27,23 @@ Public Class Expander
 
     Public Property HeaderTitleForeColor As System.Drawing.Color
 
+    ''' <summary>
+    ''' Starts every setting at its DefaultValue, so the header brush and font that OnPaint uses
+    ''' exist before the first paint.
+    ''' </summary>
+    Public Sub New()
+        _buttonMargin = 5
+        _titleLeftMargin = 5
+        _expanderTitle = "Expander Title"
+        _imageSize = New Size(16, 16)
+        _headerSize = 24
+        _headerBackColor = New SolidBrush(Color.WhiteSmoke)
+        _headerFont = New Font("Segoe UI", 9.75, FontStyle.Italic)
+        _showButton = True
+        _strFormat = New StringFormat With {.LineAlignment = StringAlignment.Center}
+        _iconMargin = New Padding(0, 0, 10, 0)
+    End Sub
+
     <DefaultValue(5), Browsable(True)> _
     Public Property ExpanderButtonLeftMargin() As Integer
         Get

@@ -17,7 +17,16 @@ Public Class ExpanderControlCollection
 
 #Region "   Métodos"
 
+    ''' <summary>
+    ''' Each child is kept below the header while it belongs to the expander.
+    ''' </summary>
+    Public Overrides Sub Add(value As Control)
+        MyBase.Add(value)
+        If Not IsNothing(value) Then AddHandler value.LocationChanged, AddressOf Owner.ChildControlLocationChanged
+    End Sub
+
     Public Overrides Sub Remove(value As Control)
+        If Not IsNothing(value) Then RemoveHandler value.LocationChanged, AddressOf Owner.ChildControlLocationChanged
         MyBase.Remove(value)
     End Sub
 

@@ -48,17 +48,23 @@ Public Class GanttChartItem
         End Set
     End Property
 
-    Public ReadOnly Property toDate As DateTime
+    Public Property toDate As DateTime
         Get
             toDate = _toDate
         End Get
-
+        Set(value As DateTime)
+            _toDate = value
+            GanttChart.Invalidate()
+        End Set
     End Property
-    Public ReadOnly Property FromDate As DateTime
+    Public Property FromDate As DateTime
         Get
             FromDate = _fromDate
         End Get
-
+        Set(value As DateTime)
+            _fromDate = value
+            GanttChart.Invalidate()
+        End Set
     End Property
 
 

@@ -8,6 +8,9 @@ Public Class LabelRedondeada
     Public Enum Style
         Fill
         ThinLine
+        ' Names used by the designers of other projects for the same two looks.
+        RoundRect = Fill
+        BordeCompleto = ThinLine
     End Enum
 
     Private _borderStyle As Style
@@ -36,10 +39,16 @@ Public Class LabelRedondeada
         End Set
     End Property
 
-    Public ReadOnly Property Radius() As Integer
+    Public Property Radius() As Integer
         Get
             Return _radius
         End Get
+        Set(ByVal value As Integer)
+            ' The corner arcs are drawn in a Radius x Radius box.
+            _radius = value
+            radiusSize = New Size(value, value)
+            Me.Invalidate()
+        End Set
     End Property
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)

@@ -626,7 +626,8 @@ Partial Public Class Ribbon
     End Sub
 
     ''' <summary>
-    ''' Only left clicks on a header change the selection. A click anywhere else leaves it as it is.
+    ''' Only left clicks on a header change the selection; a left click on the shown menu button
+    ''' raises RibbonButtonClick. A click anywhere else leaves the selection as it is.
     ''' </summary>
     Private Sub Ribbon_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Left Then
@@ -634,6 +635,7 @@ Partial Public Class Ribbon
             If index > -1 Then
                 ChangeSelectedIndex(index)
             End If
+            If _buttonVisible AndAlso GetButtonRect().Contains(e.Location) Then RaiseEvent RibbonButtonClick(Me)
         End If
     End Sub
 
@@ -653,6 +655,22 @@ Partial Public Class Ribbon
 
     Private Sub Ribbon_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
         SetClientRectangle()
+    End Sub
+
+    ''' <summary>
+    ''' The page area lies below the tab row, inside Padding, and is never negative (the
+    ''' constructor runs this at size 0). Example: 1298 x 147 with TabsHeight 30 and Padding
+    ''' 3,8,3,3 gives (3, 38, 1292, 106). The pages take the field directly, so the DisplayRectangle
+    ''' getter is not entered again from here.
+    ''' </summary>
+    Private Sub SetClientRectangle()
+        _displayRectangle = New Rectangle(Padding.Left, _tabsHeight + Padding.Top, _
+                                          Math.Max(0, Width - Padding.Horizontal), _
+                                          Math.Max(0, Height - _tabsHeight - Padding.Vertical))
+        For i As Integer = 0 To TabPagesCount - 1
+            TabPages.Item(i).Bounds = _displayRectangle
+        Next
+        Invalidate()
     End Sub
 
     ''' <summary>
@@ -761,7 +779,7 @@ Public Class RibbonButtonCollection
         End Get
     End Property
 
-    Public Property Item(index As Integer) As Object Implements System.Collections.IList.Item
+    Default Public Property Item(index As Integer) As Object Implements System.Collections.IList.Item
         Get
             Return Me.Owner.Controls.Item(index)
         End Get

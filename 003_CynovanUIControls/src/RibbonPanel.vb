@@ -485,6 +485,15 @@ Partial Public Class RibbonPanel
         BoundsRibbonButtons()
     End Sub
 
+    ''' <summary>
+    ''' The button area is the panel above the title strip. With no title there is no strip, so
+    ''' the buttons get the full height. Example: height 98 and TitleHeight 20 give (0, 0, w, 78).
+    ''' </summary>
+    Private Sub SetClientRectangle()
+        Dim titulo As Integer = If(String.IsNullOrEmpty(_text), 0, _titleHeight)
+        _displayRectangle = New Rectangle(0, 0, Math.Max(0, Width), Math.Max(0, Height - titulo))
+    End Sub
+
     Private Sub CalcMaxRibbonButtonSmall()
         ' Each 28 px row is a 24 px button plus a 4 px gap. A height of 84 gives 3 rows.
         _maxButtonInColumn = Math.Floor(DisplayRectangle.Height / 28)
