@@ -126,8 +126,7 @@ Friend Class AnalizadorTrama
 
   Friend ReadOnly Property Listening() As Boolean
     Get
-      ' Also true when the last poll found no pending bytes, even after the worker has stopped.
-      Return _TramasWorker.IsBusy Or _conexionPerdida
+      Return _TramasWorker.IsBusy
     End Get
   End Property
 

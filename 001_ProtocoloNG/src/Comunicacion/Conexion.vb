@@ -20,6 +20,7 @@ Public Class Conexion
 
     Private WithEvents _sp As SerialPort = Nothing
     Private _socket As TcpClient = Nothing
+    Private _nombreIP As String = String.Empty
 
     Private _tipo As TipoConexionEnum
 
@@ -213,6 +214,8 @@ Public Class Conexion
 
             End If
 
+            ' A closed TCP link keeps the name it had, so Comunicacion.Reanudar can reconnect it.
+            If Tipo = TipoConexionEnum.IPv4 Then Return _nombreIP
             Return String.Empty
         End Get
     End Property
@@ -284,6 +287,7 @@ Public Class Conexion
         Me.New()
         _socket = socket
         _tipo = TipoConexionEnum.IPv4
+        _nombreIP = Nombre
 
         _analizador = New AnalizadorTrama(_gestorDispositivos, Me, socket)
     End Sub

@@ -781,7 +781,7 @@ Namespace Dispositivos
       If Activo = False Then
 
         _activo = True
-        RaiseEvent EstadoChanged(Me, New DispositivoEventArgs(Me, Me))
+        OnCambioEstado()
       End If
 
       ' Incrementar el numero de tramas recibidas

@@ -191,6 +191,12 @@ Friend Class GestorDispositivos
                 ' cINFO_DIR_COM.
                 dispParaComparar.ModuloInfo.cINFO_DIR_COM = disp.ModuloInfo.cINFO_DIR_COM
                 If Not dispParaComparar.Activo Then _parentConexion.OnDispositivoConectado(dispParaComparar) 'This event should only be thrown if the dispositor must be reconnected.
+            Else
+                ' A new serial number: the device leaves the waiting list and is announced.
+                RemoveHandler disp.ModuloInfo.NumSerieChanged, AddressOf ComprobarNumeroSerie
+                _listaDispTmp.Remove(disp)
+                _listaDispositivos.Add(disp)
+                _parentConexion.OnNuevoDispositivo(disp)
             End If
         End SyncLock
     End Sub

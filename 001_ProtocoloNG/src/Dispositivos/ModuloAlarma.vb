@@ -89,7 +89,7 @@ Namespace Dispositivos
         ''' This maps an alarm index to its name by family and model. Any family, model or index
         ''' with no case returns the zero value of Alarma.TipoNombre.
         ''' </summary>
-        Friend Function AsignarNombreAlarmaPorApi(ByVal idAlarma As Integer) As String
+        Friend Function AsignarNombreAlarmaPorApi(ByVal idAlarma As Integer) As Alarma.TipoNombre
             Dim Nombre_A_Asignar As Alarma.TipoNombre
             Select Case Parent.ModuloInfo.cINFO_API_MENU_FAMILIA
                 ' SIMPLE
@@ -227,11 +227,10 @@ Namespace Dispositivos
                     Dim Alarma_Rele As Alarma = Nothing     ' modulo 61,80
                     Dim isOK As Boolean = False
                     datagramModulo = trama.CapaAplicacion.ObtenerDatos(True)
-                    ' Any frame whose Indice is past the end of Parent.Alarmas is dropped,
-                    ' whatever the command. This includes 61 and 66, which never read Alarma_Rele,
-                    ' so with an empty collection no frame is handled.
-                    If Parent.Alarmas.Count - 1 >= trama.CapaAplicacion.Indice Then ' 17/07/2015
-                        Alarma_Rele = Parent.Alarmas(trama.CapaAplicacion.Indice)
+                    ' A frame whose Indice is past the end of Parent.Alarmas is dropped, except
+                    ' 61 and 66, which never read Alarma_Rele (66 is what creates the alarms).
+                    If Parent.Alarmas.Count - 1 >= trama.CapaAplicacion.Indice OrElse trama.CapaAplicacion.Comando = 61 OrElse trama.CapaAplicacion.Comando = 66 Then ' 17/07/2015
+                        If Parent.Alarmas.Count > trama.CapaAplicacion.Indice Then Alarma_Rele = Parent.Alarmas(trama.CapaAplicacion.Indice)
                         Select Case trama.CapaAplicacion.Comando
                             Case 61             '$3d
                                 isOK = True

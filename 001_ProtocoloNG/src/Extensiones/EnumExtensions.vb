@@ -1,5 +1,6 @@
 Imports System.ComponentModel
 Imports System.Reflection
+Imports System.Runtime.CompilerServices
 
 Namespace Extensiones
     ''' <summary>
@@ -16,6 +17,7 @@ Namespace Extensiones
         ''' <returns>Si se ha encontrado el DescriptionAttribute deseado, devolvera la descripcion, en caso
         ''' contrario, devolvera: enumValue.ToString()</returns>
         ''' <remarks></remarks>
+        <Extension()>
         Public Function GetDescription(e As [Enum], enumValue As [Enum]) As String
             Dim internalType = enumValue.[GetType]()
             ' The field is looked up by the value's name. A value with no single member name, such
@@ -41,6 +43,7 @@ Namespace Extensiones
         ''' <param name="enumType">Valor del tipo de enumeracion que se quiere obtener las descripciones</param>
         ''' <returns>Todas las descripciones en una lista, o Nothing si enumType es Nothing</returns>
         ''' <remarks></remarks>
+        <Extension()>
         Public Function GetDescriptions(e As [Enum], enumType As Type) As List(Of String)
             If IsNothing(enumType) Then Return Nothing
             Dim dev = New List(Of String)()
@@ -51,6 +54,14 @@ Namespace Extensiones
                 dev.Add(GetDescription(e, CType(value, [Enum])))
             Next
             Return dev
+        End Function
+
+        ''' <summary>
+        ''' Devuelve la descripción del propio valor: e.GetDescription() es GetDescription(e, e).
+        ''' </summary>
+        <Extension()>
+        Public Function GetDescription(e As [Enum]) As String
+            Return GetDescription(e, e)
         End Function
     End Module
 End Namespace

@@ -107,9 +107,12 @@ Namespace Tramas
                         lista.Add(byttrama(c))
                     End If
                 Next
-                byttrama = lista.ToArray
-
-                Return New Trama(byttrama, puerto)
+                ' The fields are read from the 12 bytes before stuffing; the stuffed bytes are the
+                ' ones sent.
+                Dim tr As New Trama(byttrama, puerto)
+                tr._tramaBytes = lista.ToArray
+                tr._tramaHex = BitConverter.ToString(tr._tramaBytes)
+                Return tr
             Catch ex As Exception
                 ' The error is reported only to debug output, and the debugger stops here when one
                 ' is attached.
