@@ -41,7 +41,8 @@ Public Class GestionarConexion
     ''' </summary>
     Private _intentos As Integer = 0            ' Variable que indica el numero de intentos de conexion que se han realizado
     ' Variable que indica la direcion y el puerto con el cual es recomendable intentar obtener comunicacion si la comunicacion por USB ha fallado
-    Private _dirTcpIp() As String = {"192.168.1.1:2000", "1.2.3.4:2000"}
+    ' (lista "host:puerto;host:puerto" del ajuste DireccionesTcpIp, ToolsNG.exe.config)
+    Private _dirTcpIp() As String = My.Settings.DireccionesTcpIp.Split(";"c)
 
 #End Region
 

@@ -374,6 +374,15 @@ Namespace My
                 Me("Nombre_Aplicacion_ToolsNG") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("192.168.1.1:2000;1.2.3.4:2000")>  _
+        Public ReadOnly Property DireccionesTcpIp() As String
+            Get
+                Return CType(Me("DireccionesTcpIp"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
