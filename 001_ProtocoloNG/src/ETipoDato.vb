@@ -12,5 +12,8 @@ Public Module Tipos
         Cadena
         ComaFlotante
         [Array]
+        ' Tipos con que ToolsNG dibuja sus combos.
+        Comunicacion
+        UNKNOWN
     End Enum
 End Module

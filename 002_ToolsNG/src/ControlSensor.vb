@@ -14,6 +14,10 @@ Public Class ControlSensor
     Private _quitar As String = String.Empty
     Private _nombre As String = String.Empty
     Public Property DibujarLineaSeparadora As Boolean = True
+    ''' <summary>
+    ''' Desviación del sensor en %, tal como la calcula EPanelSensores.
+    ''' </summary>
+    Public Property PorcentajeDesviacion As Single = Single.MinValue
     Public Enum Accion
         Añada
         Quite

@@ -218,7 +218,7 @@ Public Module DatosInstalacion
 
             ' The device's own sensor type takes precedence over the stored one once it has
             ' reported a selection.
-            If _dispositivo.PoseeCables = True AndAlso _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.cPESAJE_TIPO_SENSORES_SELECCIONADO.ToString) Then
+            If _dispositivo.PoseeCables = True AndAlso _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.cPESAJE_TIPO_SENS.ToString) Then
 
                 Return _dispositivo.ModuloPesaje.cPESAJE_TIPO_SENS_ToString
 
@@ -274,7 +274,7 @@ Public Module DatosInstalacion
 
             ' For family 107 the belt width description is returned in place of a cable diameter.
             If _dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = 107 Then
-                Return _dispositivo.ModuloCinta.cBELT_Width.GetDescription
+                Return EnumExtensions.GetDescription(Nothing, _dispositivo.ModuloCinta.cBELT_Width)
             Else
 
                 ' The stored diameter is used only for devices without cables. With cables it

@@ -24,7 +24,7 @@ Public Class DatosSensores
 	Public Shared Sub CalcularPesoNeto(ByRef pesoTotalNeto As Single, ByRef pesoMedioNeto As Single, ByRef disp As Dispositivo, ByVal pesoSinCompensacion As Boolean)
 		Dim pesoNeto As Integer
 		' Por si no está fijada la matriz de capacidad de carga (Comprobamos si se ha cargado el dato de usuario)
-		If (disp.ValorRecibido(disp.ModuloPesaje, Comando.Pesaje.pesaje_peso_actual.ToString) AndAlso disp.ValorRecibido(disp.ModuloPesaje, Comando.Pesaje.pesaje_peso_sin_compensacion.ToString)) Then
+		If (disp.ValorRecibido(disp.ModuloPesaje, Comando.Pesaje.cPESAJE_PESO_ACTUAL.ToString) AndAlso disp.ValorRecibido(disp.ModuloPesaje, Comando.Pesaje.cPESAJE_SIN_COMP.ToString)) Then
 			pesoNeto = Integer.MinValue
 			' Incluimos únicamente los sensores que estén encendidos
 			If (pesoSinCompensacion) Then

@@ -47,7 +47,7 @@ Public Class EAdvertencias
     Public ReadOnly Property ValoresRecibidos As Boolean Implements IToolsNGExpander.ValoresRecibidos
         Get
             If IsNothing(_dispositivo) Or Not Me.Iniciado Then Return False
-            Return _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.INFO_STA_AVISOS.ToString)
+            Return _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_STA_AVISOS.ToString)
         End Get
     End Property
 
@@ -88,7 +88,7 @@ Public Class EAdvertencias
             ' Family 107 never lists FaseReferencia, which matches the hide rule in
             ' OnAdvertenciaDetectada.
             If Not (_dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = 107 And listaEnum(i) = ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.FaseReferencia) Then
-                If estado.HasFlag(listaEnum(i)) And listaEnum(i) <> ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.HayAdvertenciasCorregidas And listaEnum(i) <> ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.HayAdvertencias Then
+                If estado.HasFlag(listaEnum(i)) And listaEnum(i) <> ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.HayAdvertenciasCorregidas And listaEnum(i) <> ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.SinAdvertencias Then
                     ' The number shown is the position i in GetEnumValues order, which is sorted
                     ' by value, not the flag value. The third value listed shows as "2".
                     lStrAvisos += ("- " + Traducciones.Glob.advertencia + " " + i.ToString + ": " + Idioma.ObtenerDescripcionAdvSegunConfigReg(listaEnum(i), Idioma.CulturaActual) + vbCrLf)
@@ -116,7 +116,7 @@ Public Class EAdvertencias
         ' These tests use equality, not HasFlag. The panel hides only when the value is exactly
         ' one status flag, or exactly FaseReferencia on family 107. Any other flag combined with
         ' them shows the list.
-        If avisos = ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.HayAdvertencias Or
+        If avisos = ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.SinAdvertencias Or
             avisos = ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.HayAdvertenciasCorregidas Or
             (_dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = 107 And avisos = ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.FaseReferencia) Then
             ' lStrAvisos stays empty in this branch, so the label is cleared by the call below.
@@ -151,7 +151,7 @@ Public Class EAdvertencias
 
         Dim avisos = _dispositivo.ModuloInfo.cINFO_STA_AVISOS
         ' When HayAdvertencias is set, the label keeps its previous text.
-        If Not avisos.HasFlag(ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.HayAdvertencias) Then lblAdv.Text = CrearCadenaDeAvisos(idioma)
+        If Not avisos.HasFlag(ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.SinAdvertencias) Then lblAdv.Text = CrearCadenaDeAvisos(idioma)
     End Sub
 
     ''' <summary>
@@ -170,7 +170,7 @@ Public Class EAdvertencias
 
         'Mostramos el expander solo si hay advertencias o errores
         Dim lBooMostrarExpander As Boolean = True
-        If _dispositivo.ModuloInfo.cINFO_STA_AVISOS = ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.HayAdvertencias Then
+        If _dispositivo.ModuloInfo.cINFO_STA_AVISOS = ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.SinAdvertencias Then
             lBooMostrarExpander = False
         ElseIf _dispositivo.ModuloInfo.cINFO_STA_AVISOS = ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.HayAdvertenciasCorregidas Then
             lBooMostrarExpander = False
@@ -190,7 +190,7 @@ Public Class EAdvertencias
         lblTituloExpander.Text = Traducciones.Glob.advertencias_encontradas
 
         Dim avisos = _dispositivo.ModuloInfo.cINFO_STA_AVISOS
-        If Not avisos.HasFlag(ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.HayAdvertencias) Then lblAdv.Text = CrearCadenaDeAvisos(Idioma.CulturaActual)
+        If Not avisos.HasFlag(ProtocoloNG.Dispositivos.ModuloInfo.STAAvisosEnum.SinAdvertencias) Then lblAdv.Text = CrearCadenaDeAvisos(Idioma.CulturaActual)
 
         ' This is set last, so ValoresRecibidos returns False while Iniciar is still running.
         _expanderInicializado = True

@@ -70,7 +70,7 @@ Public Class ECadenaHold
                 If String.IsNullOrEmpty(txtCargaCompensada.Text) Or String.IsNullOrEmpty(txtPesoMaximoCadena.Text) Then Return False
             End If
 
-            If _dispositivo.ModuloCadena.cCADE_MODE = TipoCompensacionEnum.UNI_HOLD Then
+            If _dispositivo.ModuloCadena.cCADE_MODE = TipoCompensacionEnum.Software Then
                 If String.IsNullOrEmpty(txtCellCadena.Text) Then Return False
             End If
 
@@ -101,18 +101,18 @@ Public Class ECadenaHold
         If orden = 0 Then Return
 
         Select Case cmdRecibido
-            Case Comando.Cadena.StateCS04
+            Case Comando.Cadena.cCADE_MODE
                 ' Only the stored mode is marked here. The combo keeps its items and is only
                 ' disabled.
                 _cbTipoCompensacionSelectedItem = VALOR_CANCELAR_PETICION_COMANDO
                 CbTipoCompensacion.Enabled = False
-            Case Comando.Cadena.StateCS00
+            Case Comando.Cadena.cCADE_VALUE
                 txtPesoMaximoCadena.Text = VALOR_CANCELAR_PETICION_COMANDO
                 txtPesoMaximoCadena.Enabled = False
-            Case Comando.Cadena.StateCS05
+            Case Comando.Cadena.cCADE_T1
                 txtHoldSalida.Text = VALOR_CANCELAR_PETICION_COMANDO
                 txtHoldSalida.Enabled = False
-            Case Comando.Cadena.StateCS06
+            Case Comando.Cadena.cCADE_T2
                 txtHoldLlegada.Text = VALOR_CANCELAR_PETICION_COMANDO
                 txtHoldLlegada.Enabled = False
         End Select
@@ -145,24 +145,24 @@ Public Class ECadenaHold
         _controlConFoco = c.Name
     End Sub
     Private Sub SolicitarParametrosDispositivo()
-        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.StateCS00, 0, New Byte() {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_VALUE, 0, New Byte() {0, 0, 0, 0, 0}, True)
 
         ' The compensated-load read depends on the mode. With no mode known yet, both the hardware
         ' and the software reads are sent.
         Select Case _cbTipoCompensacionSelectedItem
-            Case TipoCompensacionEnum.UNI_HOLD.ToString
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.CELL_COMP_SW, 0, New Byte() {0, 0, 0, 0, 0}, True)
-            Case TipoCompensacionEnum.HwCELL.ToString
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.CELL_COMP_HW, 0, New Byte() {0, 0, 0, 0, 0}, True)
+            Case TipoCompensacionEnum.Software.ToString
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_COMP_SW, 0, New Byte() {0, 0, 0, 0, 0}, True)
+            Case TipoCompensacionEnum.Hardware.ToString
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_COMP_HW, 0, New Byte() {0, 0, 0, 0, 0}, True)
             Case Else
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.CELL_COMP_HW, 0, New Byte() {0, 0, 0, 0, 0}, True)
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.CELL_COMP_SW, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_COMP_HW, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_COMP_SW, 0, New Byte() {0, 0, 0, 0, 0}, True)
         End Select
 
-        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.StateCS06, 0, New Byte() {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.StateCS05, 0, New Byte() {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.StateCS04, 0, New Byte() {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.CELL_CH, 0, New Byte() {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_T2, 0, New Byte() {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_T1, 0, New Byte() {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_MODE, 0, New Byte() {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_CELL_CH, 0, New Byte() {0, 0, 0, 0, 0}, True)
         ' Cleared after sending, so a refresh request triggers one batch of reads.
         ActualizacionSolicitada = False
     End Sub
@@ -212,7 +212,7 @@ Public Class ECadenaHold
     Private Sub ComprobarValores()
         While Not _bckComprobarValores.CancellationPending
             If (IsControlNullAndNotFocused(txtPesoMaximoCadena, _controlConFoco) Or Not txtPesoMaximoCadena.Enabled Or Not picPesoMaxCadena.FechaPeticion = Nothing) Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.StateCS00, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_VALUE, 0, New Byte() {0, 0, 0, 0, 0}, True)
                 ' The flag makes sure this loop subscribes at most once, even though it runs many
                 ' times.
                 If Not _manejadorCadenaAñadido Then
@@ -223,32 +223,32 @@ Public Class ECadenaHold
 
             If IsControlNullAndNotFocused(txtCargaCompensada, _controlConFoco) Then
                 Select Case _cbTipoCompensacionSelectedItem
-                    Case TipoCompensacionEnum.UNI_HOLD.ToString
-                        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.CELL_COMP_SW, 0, New Byte() {0, 0, 0, 0, 0}, True)
-                    Case TipoCompensacionEnum.HwCELL.ToString
-                        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.CELL_COMP_HW, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                    Case TipoCompensacionEnum.Software.ToString
+                        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_COMP_SW, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                    Case TipoCompensacionEnum.Hardware.ToString
+                        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_COMP_HW, 0, New Byte() {0, 0, 0, 0, 0}, True)
                     Case Else
-                        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.CELL_COMP_HW, 0, New Byte() {0, 0, 0, 0, 0}, True)
-                        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.CELL_COMP_SW, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_COMP_HW, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_COMP_SW, 0, New Byte() {0, 0, 0, 0, 0}, True)
                 End Select
             End If
 
             If IsControlNullAndNotFocused(txtHoldLlegada, _controlConFoco) Or Not txtHoldLlegada.Enabled Or Not picHoldLlegada.FechaPeticion = Nothing Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.StateCS06, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_T2, 0, New Byte() {0, 0, 0, 0, 0}, True)
             End If
 
             If IsControlNullAndNotFocused(txtHoldSalida, _controlConFoco) Or Not txtHoldSalida.Enabled Or Not picHoldSalida.FechaPeticion = Nothing Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.StateCS05, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_T1, 0, New Byte() {0, 0, 0, 0, 0}, True)
             End If
 
             ' A blank stored mode, a pending mode request or an empty item list all trigger a new
             ' StateCS04 read. OnResetRealizado clears the stored mode for this reason.
             If String.IsNullOrWhiteSpace(_cbTipoCompensacionSelectedItem) Or Not picTipoCompensacion.FechaPeticion = Nothing Or CbTipoCompensacion.Items.Count = 0 Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.StateCS04, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_MODE, 0, New Byte() {0, 0, 0, 0, 0}, True)
             End If
 
             If _dispositivo.PoseeCadenaHW AndAlso IsControlNullAndNotFocused(txtCellCadena, _controlConFoco) Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.CELL_CH, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_CELL_CH, 0, New Byte() {0, 0, 0, 0, 0}, True)
             End If
 
             Thread.Sleep(TIEMPO_ESPERA_ACTUALIZAR_VALORES)
@@ -413,13 +413,13 @@ Public Class ECadenaHold
     Private Sub AsignarValoresIniciales()
         ' The cached values shown here were read before this panel subscribed. Hold times are only
         ' filled while empty, so text the user typed is kept.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.CELL_COMP_SW.ToString) Then txtCargaCompensada.Text = Math.Round(_dispositivo.ModuloCadena.cCADE_COMP_HW, 0)
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.CELL_CH.ToString) Then txtCellCadena.Text = Math.Round(_dispositivo.ModuloCadena.cCADE_CELL_CH, 0).ToString
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_COMP_SW.ToString) Then txtCargaCompensada.Text = Math.Round(_dispositivo.ModuloCadena.cCADE_COMP_HW, 0)
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_CELL_CH.ToString) Then txtCellCadena.Text = Math.Round(_dispositivo.ModuloCadena.cCADE_CELL_CH, 0).ToString
         ' The device stores tenths. For example, 15 is shown as "1.5", always with a dot whatever
         ' the culture.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.StateCS05.ToString) And String.IsNullOrWhiteSpace(txtHoldSalida.Text) Then txtHoldSalida.Text = (_dispositivo.ModuloCadena.cCADE_T1 / 10).ToString.Replace(",", ".")
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.StateCS06.ToString) And String.IsNullOrWhiteSpace(txtHoldLlegada.Text) Then txtHoldLlegada.Text = (_dispositivo.ModuloCadena.cCADE_T2 / 10).ToString.Replace(",", ".")
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.StateCS00.ToString) Then txtPesoMaximoCadena.Text = Math.Round(_dispositivo.ModuloCadena.cCADE_VALUE)
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T1.ToString) And String.IsNullOrWhiteSpace(txtHoldSalida.Text) Then txtHoldSalida.Text = (_dispositivo.ModuloCadena.cCADE_T1 / 10).ToString.Replace(",", ".")
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T2.ToString) And String.IsNullOrWhiteSpace(txtHoldLlegada.Text) Then txtHoldLlegada.Text = (_dispositivo.ModuloCadena.cCADE_T2 / 10).ToString.Replace(",", ".")
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_VALUE.ToString) Then txtPesoMaximoCadena.Text = Math.Round(_dispositivo.ModuloCadena.cCADE_VALUE)
         If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cUNIDADES.ToString) Then
             lblCargaCompensadaUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
             lblValorCadenaUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
@@ -435,7 +435,7 @@ Public Class ECadenaHold
         ' Values are cleared when a mode becomes visible, so the fields are filled fresh from the
         ' device. The panel is 135 high with values and 95 with mode NONE.
         Select Case valor
-            Case TipoCompensacionEnum.UNI_HOLD
+            Case TipoCompensacionEnum.Software
                 lblValorCadena.Visible = True
                 txtPesoMaximoCadena.Visible = True
                 txtPesoMaximoCadena.Text = String.Empty
@@ -448,7 +448,7 @@ Public Class ECadenaHold
                 txtCellCadena.Visible = True
                 txtCellCadena.Text = String.Empty
                 Me.Size = New Drawing.Size(959, 135)
-            Case TipoCompensacionEnum.HwCELL
+            Case TipoCompensacionEnum.Hardware
                 lblValorCadena.Visible = True
                 txtPesoMaximoCadena.Visible = True
                 txtPesoMaximoCadena.Text = String.Empty
@@ -576,7 +576,7 @@ Public Class ECadenaHold
     End Sub
 
     Private Sub OnCompensacionSW(ByVal sender As Object, ByVal e As ComandoEventArgs)
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.CELL_COMP_HW.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_COMP_HW.ToString) Then
             Dim valor As String = txtCargaCompensada.Text
             Dim nuevoValor As Integer = Math.Round(_dispositivo.ModuloCadena.cCADE_COMP_SW)
             Dim unidades As String = lblCargaCompensadaUnd.Text
@@ -632,7 +632,7 @@ Public Class ECadenaHold
                 Dim bytes() As Byte = BitConverter.GetBytes(CSng(valor))
                 Dim trama(4) As Byte
                 Array.Copy(bytes, trama, bytes.Length)
-                _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Cadena.StateCS00, 0, trama, True)
+                _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Cadena.cCADE_VALUE, 0, trama, True)
                 txtPesoMaximoCadena.Enabled = False
             End If
         End If
@@ -648,7 +648,7 @@ Public Class ECadenaHold
                     ' The hold time goes in the first byte of the payload, so it must fit 0..255.
                     ' The key filter keeps typed values at or below 99. The control stays disabled
                     ' until the device answers, and that keeps the poll loop reading StateCS05.
-                    _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Cadena.StateCS05, 0, New Byte() {_valorHoldSalida, 0, 0, 0, 0}, True)
+                    _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Cadena.cCADE_T1, 0, New Byte() {_valorHoldSalida, 0, 0, 0, 0}, True)
                     txtHoldSalida.Enabled = False
                 End If
             End If
@@ -664,7 +664,7 @@ Public Class ECadenaHold
                     ' The first payload byte carries the tenths value, as for StateCS05. The poll
                     ' loop re-reads StateCS06 while the box is disabled and the request date is
                     ' set.
-                    _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Cadena.StateCS06, 0, New Byte() {_valorHoldLlegada, 0, 0, 0, 0}, True)
+                    _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Cadena.cCADE_T2, 0, New Byte() {_valorHoldLlegada, 0, 0, 0, 0}, True)
                     picHoldLlegada.Estado = PictureBoxToolsNG.EstadoPeticion.Cargando
                     txtHoldLlegada.Enabled = False
                 End If
@@ -695,7 +695,7 @@ Public Class ECadenaHold
 
         ' Restores the device value when the user leaves without sending. This only happens if no
         ' write is pending and a value has been received.
-        If (String.IsNullOrWhiteSpace(valor) OrElse CInt(valor) <> CInt(Math.Round(_dispositivo.ModuloCadena.cCADE_VALUE))) And picPesoMaxCadena.FechaPeticion = Nothing And _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.StateCS00.ToString) Then
+        If (String.IsNullOrWhiteSpace(valor) OrElse CInt(valor) <> CInt(Math.Round(_dispositivo.ModuloCadena.cCADE_VALUE))) And picPesoMaxCadena.FechaPeticion = Nothing And _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_VALUE.ToString) Then
             txtPesoMaximoCadena.Text = CInt(Math.Round(_dispositivo.ModuloCadena.cCADE_VALUE)).ToString
             picPesoMaxCadena.Visible = False
         End If
@@ -704,7 +704,7 @@ Public Class ECadenaHold
     Private Sub txtHoldSalida_Leave(sender As Object, e As EventArgs) Handles txtHoldSalida.Leave
         Dim valor As String = txtHoldSalida.Text
 
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.StateCS05.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T1.ToString) Then
             Dim valorComando As Single = _dispositivo.ModuloCadena.cCADE_T1 : valorComando = valorComando / 10
             Dim valorHoldSalida As String = valorComando.ToString.Replace(",", ".")
 
@@ -721,7 +721,7 @@ Public Class ECadenaHold
     Private Sub txtHoldLlegada_Leave(sender As Object, e As EventArgs) Handles txtHoldLlegada.Leave
         Dim valor As String = txtHoldLlegada.Text
 
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.StateCS06.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T2.ToString) Then
             Dim valorComando As Single = _dispositivo.ModuloCadena.cCADE_T2 : valorComando = valorComando / 10
             Dim valorHoldLlegada As String = valorComando.ToString.Replace(",", ".")
 
@@ -767,7 +767,7 @@ Public Class ECadenaHold
             _expanderInicializado = True
             ' Each row is a module and a command name for Dispositivo.ValorRecibido, used by
             ' ValoresRecibidos.
-            _comandosParaComprobar = {{_dispositivo.ModuloCadena, Comando.Cadena.StateCS04.ToString}, {_dispositivo.ModuloCadena, Comando.Cadena.StateCS05.ToString}, {_dispositivo.ModuloCadena, Comando.Cadena.StateCS06.ToString}}
+            _comandosParaComprobar = {{_dispositivo.ModuloCadena, Comando.Cadena.cCADE_MODE.ToString}, {_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T1.ToString}, {_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T2.ToString}}
             ' Handlers are attached before the worker starts and the cached values are copied, so
             ' a change arriving in between still reaches the panel.
             AñadirManejadores()

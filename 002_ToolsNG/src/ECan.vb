@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports ToolsNG.PictureBoxToolsNG
 Imports ProtocoloNG
+Imports Comando = ProtocoloNG.Comando
 Imports ProtocoloNG.ModuloCan
 Imports ProtocoloNG.Extensiones
 
@@ -157,7 +158,7 @@ Public Class ECan
             End If
 
             If MetodosAuxiliares.IsControlNullAndNotFocused(txtCarRef, _controlConFoco) Or pboxCarRef.FechaPeticion <> Date.MinValue Then
-                _dispositivo.EnviarTrama(1, 1, 1, Subsistema.Can, Comando.Can.cCAN_READ_CAR_REFERENCE, 0, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, Subsistema.Can, Comando.Can.cCAN_CAR_REFERENCE, 0, {0, 0, 0, 0, 0}, True)
             End If
 
             If MetodosAuxiliares.IsControlNullAndNotFocused(txtCanVersion, _controlConFoco) Then
@@ -400,9 +401,9 @@ Public Class ECan
 
         Dim deteccion As ModuloCan.CANChangeDetectionEnum = _dispositivo.ModuloCan.cCAN_CHANGE_DET
         ' Selection is by description text because the DataSource holds descriptions.
-        If _dispositivo.ModuloCan.cCAN_CHANGE_DET <> cboxLoadDetection.SelectedIndex And MetodosAuxiliares.ExisteElementoEnCombo(deteccion.GetDescription(deteccion), cboxLoadDetection) Then
+        If _dispositivo.ModuloCan.cCAN_CHANGE_DET <> cboxLoadDetection.SelectedIndex And MetodosAuxiliares.ExisteElementoEnCombo(EnumExtensions.GetDescription(deteccion, deteccion), cboxLoadDetection) Then
             RemoveHandler cboxLoadDetection.SelectedIndexChanged, AddressOf cboxLoadDetection_SelectedIndexChanged
-            cboxLoadDetection.SelectedItem = deteccion.GetDescription(deteccion)
+            cboxLoadDetection.SelectedItem = EnumExtensions.GetDescription(deteccion, deteccion)
             AddHandler cboxLoadDetection.SelectedIndexChanged, AddressOf cboxLoadDetection_SelectedIndexChanged
         End If
         ' Storing the index marks the value as received, which allows user writes.
@@ -417,9 +418,9 @@ Public Class ECan
         End If
 
         Dim velocidad As ModuloCan.CANBaudEnum = _dispositivo.ModuloCan.cCAN_BAUD
-        If _dispositivo.ModuloCan.cCAN_BAUD <> cboxBaudRate.SelectedIndex And MetodosAuxiliares.ExisteElementoEnCombo(velocidad.GetDescription(velocidad), cboxBaudRate) Then
+        If _dispositivo.ModuloCan.cCAN_BAUD <> cboxBaudRate.SelectedIndex And MetodosAuxiliares.ExisteElementoEnCombo(EnumExtensions.GetDescription(velocidad, velocidad), cboxBaudRate) Then
             RemoveHandler cboxBaudRate.SelectedIndexChanged, AddressOf cboxBaudRate_SelectedIndexChanged
-            cboxBaudRate.SelectedItem = velocidad.GetDescription(velocidad)
+            cboxBaudRate.SelectedItem = EnumExtensions.GetDescription(velocidad, velocidad)
             AddHandler cboxBaudRate.SelectedIndexChanged, AddressOf cboxBaudRate_SelectedIndexChanged
         End If
         _cbBaundRateSelectedIndex = cboxBaudRate.SelectedIndex

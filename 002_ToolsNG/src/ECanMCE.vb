@@ -72,7 +72,7 @@ Partial Public Class ECanMCE
         With e.Trama.CapaAplicacion
             Select Case .Comando
                 Case Comando.Can.cCAN_BAUD
-                    If .CodigoOperacion.Orden = CodigoOperacion.OrdenCodigoOperacionEnum.Peticion Then
+                    If .CodigoOperacion.Orden = CodigoOperacion.OrdenCodigoOperacionEnum.Lectura Then
                         ' Integer.MinValue is neither -1 nor a valid value, so the polling loop
                         ' stops asking for the baud rate after a failed request while the combo
                         ' stays disabled.
@@ -80,18 +80,18 @@ Partial Public Class ECanMCE
                         Me.cboxBaudRate.Enabled = False
                     End If
                 Case Comando.Can.cCAN_EVENT_TIMER
-                    If .CodigoOperacion.Orden = CodigoOperacion.OrdenCodigoOperacionEnum.Peticion Then
+                    If .CodigoOperacion.Orden = CodigoOperacion.OrdenCodigoOperacionEnum.Lectura Then
                         txtEventTimer.Text = VALOR_CANCELAR_PETICION_COMANDO
                         txtEventTimer.Enabled = False
                     End If
                 Case Comando.Can.cCAN_ID_RX
-                    If .CodigoOperacion.Orden = CodigoOperacion.OrdenCodigoOperacionEnum.Peticion Then
+                    If .CodigoOperacion.Orden = CodigoOperacion.OrdenCodigoOperacionEnum.Lectura Then
                         txtRxCanId.Text = VALOR_CANCELAR_PETICION_COMANDO
                         txtRxCanId.Enabled = False
                     End If
                 Case Comando.Can.cCAN_ID_TX
 
-                    If .CodigoOperacion.Orden = CodigoOperacion.OrdenCodigoOperacionEnum.Peticion Then
+                    If .CodigoOperacion.Orden = CodigoOperacion.OrdenCodigoOperacionEnum.Lectura Then
                         txtTxCanId.Text = VALOR_CANCELAR_PETICION_COMANDO
                         txtTxCanId.Enabled = False
                     End If
@@ -155,7 +155,7 @@ Partial Public Class ECanMCE
     End Sub
 
     Private Sub AplicarEstiloAlDibujarItem_Entero(sender As System.Object, e As System.Windows.Forms.DrawItemEventArgs) Handles cboxBaudRate.DrawItem, cboxLoadDetection.DrawItem
-        MetodosAuxiliares.AplicarEstiloCombo(sender, e, ProtocoloNG.Tipos.ETipoDato.ENTERI)
+        MetodosAuxiliares.AplicarEstiloCombo(sender, e, ProtocoloNG.Tipos.ETipoDato.Entero)
     End Sub
     ''' <summary>
     ''' This runs on the BackgroundWorker thread and repeats about every 150 ms plus send time. It

@@ -229,7 +229,7 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
 
     Private Sub txtBeltTime_Leave(sender As Object, e As EventArgs) Handles txtBeltTime.Leave
         Dim valor As Single = Single.MinValue
-        Dim updateRecibido As Boolean = _dispositivo.ValorRecibido(_dispositivo.ModuloCinta, Cinta.BELT_Time.ToString())
+        Dim updateRecibido As Boolean = _dispositivo.ValorRecibido(_dispositivo.ModuloCinta, Cinta.cBELT_Time.ToString())
 
         ' A blank box is refilled with the device value, but only once an update has been
         ' received.

@@ -72,7 +72,7 @@ Public Class EDisplayCabina
 
             If _dispositivo.ValorRecibido( _
                             _dispositivo.ModuloDisplayCabina, _
-                            Comando.DispCabina.GET_DISP_CABIN.ToString) = False Then Return False
+                            Comando.DispCabina.cDISP_CABIN.ToString) = False Then Return False
 
             Return True
         End Get
@@ -108,7 +108,7 @@ Public Class EDisplayCabina
 
         ' The output label is only translated once the device's type is known.
         If Not _dispositivo.ModuloDisplayCabina.cDISP_CABIN = -1 Then _
-            lblTipoSalida.Text = If(_dispositivo.ModuloDisplayCabina.cDISP_CABIN = TipoDisplayCabina.SalIncrem, _
+            lblTipoSalida.Text = If(_dispositivo.ModuloDisplayCabina.cDISP_CABIN = TipoDisplayCabina.Incremental, _
                                     traducciones.Glob.salida_incremental, _
                                     traducciones.Glob.salida_led)
 
@@ -276,7 +276,7 @@ Public Class EDisplayCabina
         Dim tipoSalida As TipoDisplayCabina = _tipoSalidaSeleccionada
         Dim newSalidaIncremental As Integer
 
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloDisplayCabina, Comando.DispCabina.GET_DISP_CABIN.ToString) = False Then Return
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloDisplayCabina, Comando.DispCabina.cDISP_CABIN.ToString) = False Then Return
 
         _tipoSalidaSeleccionada = _dispositivo.ModuloDisplayCabina.cDISP_CABIN
 
@@ -285,10 +285,10 @@ Public Class EDisplayCabina
         If Not IsNothing(_dispositivo) AndAlso _cbSelectedIndex >= 0 Then
 
             ' si la salida incremental está seleccionada
-            If _tipoSalidaSeleccionada = TipoDisplayCabina.SalIncrem Then
+            If _tipoSalidaSeleccionada = TipoDisplayCabina.Incremental Then
 
                 ' Obtenemos el valor incremental
-                If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.Peso_Actual.ToString) AndAlso _
+                If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_PESO_ACTUAL.ToString) AndAlso _
                         _dispositivo.ModuloPesaje.cPESAJE_PESO_ACTUAL <> 0 AndAlso _
                         _dispositivo.PoseeAlarmas AndAlso _
                         _dispositivo.Alarmas.Count > 0 AndAlso _
@@ -363,7 +363,7 @@ Public Class EDisplayCabina
             ' ModificarSalidaLed does nothing until _tipoSalidaSeleccionada is SalLed. That field
             ' is only set on a weight event, so this retry has no effect before the first weight
             ' arrives.
-            If _dispositivo.ModuloDisplayCabina.cDISP_CABIN = TipoDisplayCabina.SalLed And _
+            If _dispositivo.ModuloDisplayCabina.cDISP_CABIN = TipoDisplayCabina.Led And _
                     (_estadoAlarmaCompleta = -1 Or _estadoAlarmaSobrecarga = -1) And _
                      _dispositivo.Alarmas.Count > 0 Then
                 Me.ModificarSalidaLed(Nothing, Nothing)
@@ -417,7 +417,7 @@ Public Class EDisplayCabina
         ' Asigna valores de las alarmas tipo LED, en caso de que las haya
         If _dispositivo.ModuloDisplayCabina.TipoDisplayCabinaRecibido Then
             ' Status 1 lights the LED, and any other status shows it dark.
-            If _dispositivo.ModuloDisplayCabina.cDISP_CABIN = TipoDisplayCabina.SalLed And _
+            If _dispositivo.ModuloDisplayCabina.cDISP_CABIN = TipoDisplayCabina.Led And _
                 _dispositivo.Alarmas.Count <> 0 Then
 
                 For indice As Integer = 0 To _dispositivo.Alarmas.Count - 1
@@ -499,11 +499,11 @@ Public Class EDisplayCabina
     Private Sub ModificarSalidaLed(ByVal sender As Object, ByVal e As EventArgs)
 
         ' Si el tipo de display de cabina seleccionado es el de Led
-        If _tipoSalidaSeleccionada = TipoDisplayCabina.SalLed Then
+        If _tipoSalidaSeleccionada = TipoDisplayCabina.Led Then
 
             ' FirstOrDefault gives Nothing when no alarm has this name, and then the LED is left
             ' as it is. The image is only reassigned when the status changed.
-            Dim alarmaLed As Alarma = _dispositivo.Alarmas.FirstOrDefault(Function(p) p.cALARM_NOMBRE = Alarma.TipoNombre.Completo)
+            Dim alarmaLed As Alarma = _dispositivo.Alarmas.FirstOrDefault(Function(p) p.cALARM_NOMBRE = Alarma.TipoNombre.Completa)
             If Not IsNothing(alarmaLed) AndAlso alarmaLed.cALARM_STATUS <> _estadoAlarmaCompleta Then
                 _estadoAlarmaCompleta = alarmaLed.cALARM_STATUS
                 ' Modificar imagen Estado de la alarma completo
@@ -531,7 +531,7 @@ Public Class EDisplayCabina
     Private Sub ModificarSalidaIncremental(ByVal valorIncremental As Integer)
         ' Si el dispositivo es válido y tiene una salida incremental
         If Not IsNothing(_dispositivo) AndAlso _
-           _dispositivo.ModuloDisplayCabina.cDISP_CABIN = TipoDisplayCabina.SalIncrem Then
+           _dispositivo.ModuloDisplayCabina.cDISP_CABIN = TipoDisplayCabina.Incremental Then
 
             ' Obtenemos las incidencias del dispositivo y mediante LinQ obtenemos la alarma de la campana y del incremental
             Dim alarmaIncremental As Alarma
@@ -540,7 +540,7 @@ Public Class EDisplayCabina
             ' These defaults are drawn when the device has no alarm of that kind.
             Dim imagenIncremental As Image = My.Resources.salida_incremental_fase_0
             Dim imagenCampana As Image = My.Resources.CAMPANA_DESHABILITADA
-            alarmaIncremental = _dispositivo.Alarmas.FirstOrDefault(Function(p) p.cALARM_NOMBRE = Alarma.TipoNombre.Completo)
+            alarmaIncremental = _dispositivo.Alarmas.FirstOrDefault(Function(p) p.cALARM_NOMBRE = Alarma.TipoNombre.Completa)
 
             If Not IsNothing(alarmaIncremental) Then
                 ' An active full alarm shows the full bar whatever the count is. With an alarm
@@ -632,7 +632,7 @@ Public Class EDisplayCabina
     Private Sub ModificarUISegunTipoDisplayCabina(ByVal tipo As TipoDisplayCabina)
         ' For any other type no control changes, except that lblTipoSalida is made visible.
         Select Case tipo
-            Case TipoDisplayCabina.SalLed
+            Case TipoDisplayCabina.Led
                 lblTipoSalida.Text = traducciones.Glob.salida_led
                 pboxCampana.Visible = False
                 pboxSalidaIncrem.Visible = False
@@ -643,7 +643,7 @@ Public Class EDisplayCabina
                 lblCompleto.Visible = True
                 lblSobrecarga.Visible = True
 
-            Case TipoDisplayCabina.SalIncrem
+            Case TipoDisplayCabina.Incremental
                 lblTipoSalida.Text = traducciones.Glob.salida_incremental
 
                 ' Modificación de la campana
@@ -668,7 +668,7 @@ Public Class EDisplayCabina
     ''' <param name="e">Evento que produce el cambio de estilo</param>
     ''' <remarks></remarks>
     Private Sub cbDisplay_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cbDisplay.DrawItem
-        AplicarEstiloCombo(sender, e, ETipoDato.CadenaTraduccion)
+        AplicarEstiloCombo(sender, e, ETipoDato.Cadena)
     End Sub
 
     ''' <summary>

@@ -39,7 +39,7 @@ Public Class EError
     Public ReadOnly Property ValoresRecibidos As Boolean Implements IToolsNGExpander.ValoresRecibidos
         Get
             If IsNothing(_dispositivo) Or Not Iniciado Then Return False
-            Return _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.STA_Errores.ToString())
+            Return _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_STA_ERRORES.ToString())
         End Get
     End Property
 
@@ -118,7 +118,7 @@ Public Class EError
         ' gets through.
         If valor = _enumErrores Then Exit Sub
 
-        If valor.HasFlag(ModuloInfo.STAErroresEnum.NoError) Then
+        If valor.HasFlag(ModuloInfo.STAErroresEnum.SinErrores) Then
             AsignarControlVisible(False, Me)
             AsignarTexto(String.Empty, lblErr)
         Else
@@ -282,7 +282,7 @@ Public Class EError
 
         lblTitulo.Text = Traducciones.Glob.errores_encontrados
         ' With no errors, the label keeps the empty text set when the panel was hidden.
-        If Not _dispositivo.ModuloInfo.cINFO_STA_ERRORES.HasFlag(ModuloInfo.STAErroresEnum.NoError) Then
+        If Not _dispositivo.ModuloInfo.cINFO_STA_ERRORES.HasFlag(ModuloInfo.STAErroresEnum.SinErrores) Then
             lblErr.Text = CrearCadenaDeErrores(idioma)
         End If
     End Sub

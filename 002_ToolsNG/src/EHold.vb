@@ -93,8 +93,8 @@ Public Class EHold
 
 #Region "SUBRUTINAS PRIVADAS"
     Private Sub SolicitarParametrosDispositivo()
-        _dispositivo.EnviarTrama(CByte(Comando.Grupos._5_PROCESO), CByte(Comando.GruposProceso5.TIEMPOS), CByte(Comando.GruposSubProceso5.HOLD), Comando.General.CON_GANANCIA, CShort(Comando.Cadena.TIEMPO_RETRASO), Comando.Modificador.NINGUNO, {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(CByte(Comando.Grupos._5_PROCESO), CByte(Comando.GruposProceso5.TIEMPOS), CByte(Comando.GruposSubProceso5.HOLD), Comando.General.CON_GANANCIA, CShort(Comando.Cadena.TIEMPO_ADELANTO), Comando.Modificador.NINGUNO, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_T2, 0, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_T1, 0, {0, 0, 0, 0, 0}, True)
 
         ' Clearing the flag stops the loop from resending on every pass.
         ActualizacionSolicitada = False
@@ -122,10 +122,10 @@ Public Class EHold
             ' Or evaluates both sides. TIEMPO_RETRASO feeds lblHoldLlegada and TIEMPO_ADELANTO
             ' feeds lblHoldSalida, the same pairing as the handlers.
             If _tiempoHoldLlegada = Single.MinValue Or lblHoldLlegada.Text.Equals("-") Then
-                _dispositivo.EnviarTrama(CByte(Comando.Grupos._5_PROCESO), CByte(Comando.GruposProceso5.TIEMPOS), CByte(Comando.GruposSubProceso5.HOLD), Comando.General.CON_GANANCIA, CShort(Comando.Cadena.TIEMPO_RETRASO), Comando.Modificador.NINGUNO, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_T2, 0, {0, 0, 0, 0, 0}, True)
             End If
             If _tiempoHoldSalida = Single.MinValue Or lblHoldSalida.Text.Equals("-") Then
-                _dispositivo.EnviarTrama(CByte(Comando.Grupos._5_PROCESO), CByte(Comando.GruposProceso5.TIEMPOS), CByte(Comando.GruposSubProceso5.HOLD), Comando.General.CON_GANANCIA, CShort(Comando.Cadena.TIEMPO_ADELANTO), Comando.Modificador.NINGUNO, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_T1, 0, {0, 0, 0, 0, 0}, True)
             End If
             ' Requests are resent every 200 ms until each time arrives.
             Thread.Sleep(TIEMPO_ESPERA_ACTUALIZAR_VALORES)
@@ -147,15 +147,15 @@ Public Class EHold
         If IsNothing(_dispositivo) Then Return
         ' Times that arrived before the handlers existed are applied here. The handlers ignore
         ' sender and e, so Nothing is passed.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.TIEMPO_ADELANTO.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T1.ToString) Then
             OnTiempoAdelantoChanged(Nothing, Nothing)
         End If
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.TIEMPO_RETRASO.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T2.ToString) Then
             OnTiempoRetrasoChanged(Nothing, Nothing)
         End If
 
         ' The -1 value is excluded before the Hold flag is tested. And evaluates both sides.
-        If CInt(_dispositivo.ModuloInfo.cINFO_STA_AVISOS) <> -1 And _dispositivo.ModuloInfo.cINFO_STA_AVISOS.HasFlag(Dispositivos.ModuloInfo.STAAvisosEnum.Hold) Then
+        If CInt(_dispositivo.ModuloInfo.cINFO_STA_AVISOS) <> -1 And _dispositivo.ModuloInfo.cINFO_STA_AVISOS.HasFlag(Dispositivos.ModuloInfo.STAAvisosEnum.HoldActivo) Then
             picEstadoHold.Image = My.Resources.led_rojo
         End If
 
@@ -224,8 +224,8 @@ Public Class EHold
             ' Two rows of [module, value name], one for TIEMPO_ADELANTO and one for
             ' TIEMPO_RETRASO. ValoresRecibidos is true only when both have been received.
             _comandosParaComprobar = New Object(1, 1) {}
-            _comandosParaComprobar(0, 0) = _dispositivo.ModuloCadena : _comandosParaComprobar(0, 1) = Comando.Cadena.TIEMPO_ADELANTO.ToString
-            _comandosParaComprobar(1, 0) = _dispositivo.ModuloCadena : _comandosParaComprobar(1, 1) = Comando.Cadena.TIEMPO_RETRASO.ToString
+            _comandosParaComprobar(0, 0) = _dispositivo.ModuloCadena : _comandosParaComprobar(0, 1) = Comando.Cadena.cCADE_T1.ToString
+            _comandosParaComprobar(1, 0) = _dispositivo.ModuloCadena : _comandosParaComprobar(1, 1) = Comando.Cadena.cCADE_T2.ToString
 
             ' Handlers are attached before the initial values are read, so a change that arrives
             ' after that read still reaches the labels.
@@ -235,7 +235,7 @@ Public Class EHold
 
             ' The worker starts only when a time is missing. Otherwise _bckComprobarValores stays
             ' Nothing.
-            If Not _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.TIEMPO_ADELANTO.ToString) Or Not _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.TIEMPO_RETRASO.ToString) Then
+            If Not _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T1.ToString) Or Not _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T2.ToString) Then
                 _bckComprobarValores = New BackgroundWorker
                 AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
                 _bckComprobarValores.WorkerSupportsCancellation = True

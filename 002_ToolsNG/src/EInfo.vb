@@ -59,15 +59,15 @@ Public Class EInfo
     ''' </summary>
     Private Sub OnComandoConError(sender As Object, e As ProtocoloNG.Delegates.ComandoEventArgs) Implements IToolsNGExpander.OnComandoConError
         Select Case e.Trama.CapaAplicacion.CodigoOperacion.Orden
-            Case Is <> ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Exigir
+            Case Is <> ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Escritura
                 Select Case e.Trama.CapaAplicacion.Comando
-                    Case ProtocoloNG.Comando.Info.DIR_COM
+                    Case ProtocoloNG.Comando.Info.cINFO_DIR_COM
                         txtDir.Text = VALOR_CANCELAR_PETICION_COMANDO
                         txtDir.Enabled = False
-                    Case ProtocoloNG.Comando.Info.SERIAL_NUMBER
+                    Case ProtocoloNG.Comando.Info.cINFO_SERIAL_NUMBER
                         txtId.Text = VALOR_CANCELAR_PETICION_COMANDO
                         txtId.Enabled = False
-                    Case ProtocoloNG.Comando.Info.POWER_VOLT
+                    Case ProtocoloNG.Comando.Info.cINFO_POWER_VOLT
                         txtVoltaje.Text = VALOR_CANCELAR_PETICION_COMANDO
                         txtVoltaje.Enabled = False
                 End Select
@@ -105,8 +105,8 @@ Public Class EInfo
     ''' Re-reads voltage and address and clears the request flag, so one request causes one refresh.
     ''' </summary>
     Private Sub SolicitarParametrosDispositivo()
-        _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Pregunta, 1, 0, ProtocoloNG.Comando.Info.POWER_VOLT, 0, {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Pregunta, 1, 0, ProtocoloNG.Comando.Info.DIR_COM, 0, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Lectura, 1, 0, ProtocoloNG.Comando.Info.cINFO_POWER_VOLT, 0, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Lectura, 1, 0, ProtocoloNG.Comando.Info.cINFO_DIR_COM, 0, {0, 0, 0, 0, 0}, True)
         ActualizacionSolicitada = False
     End Sub
 
@@ -120,16 +120,16 @@ Public Class EInfo
             ' Voltage is re-requested once at least 3 whole seconds have passed since the last
             ' voltage request, not on every pass.
             If segundosDesdeUltimaPeticion >= TIEMPO_ESPERA_PETICION_VOLTAJE Then
-                _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Pregunta, 1, 0, ProtocoloNG.Comando.Info.POWER_VOLT, 0, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Lectura, 1, 0, ProtocoloNG.Comando.Info.cINFO_POWER_VOLT, 0, {0, 0, 0, 0, 0}, True)
                 _fechaUltimaPeticionVolt = Date.Now
             End If
             ' While picDir holds a request date, the address is re-read on every pass so
             ' OnDireccionCambiada can compare the reply with the typed value.
-            If MetodosAuxiliares.IsControlNullAndNotFocused(txtDir, _controlConFoco) Or picDir.FechaPeticion <> Date.MinValue Then _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Pregunta, 1, 0, ProtocoloNG.Comando.Info.DIR_COM, 0, {0, 0, 0, 0, 0}, True)
-            If MetodosAuxiliares.IsControlNullAndNotFocused(txtId, _controlConFoco) Then _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Pregunta, 1, 0, ProtocoloNG.Comando.Info.SERIAL_NUMBER, 0, {0, 0, 0, 0, 0}, True)
+            If MetodosAuxiliares.IsControlNullAndNotFocused(txtDir, _controlConFoco) Or picDir.FechaPeticion <> Date.MinValue Then _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Lectura, 1, 0, ProtocoloNG.Comando.Info.cINFO_DIR_COM, 0, {0, 0, 0, 0, 0}, True)
+            If MetodosAuxiliares.IsControlNullAndNotFocused(txtId, _controlConFoco) Then _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Lectura, 1, 0, ProtocoloNG.Comando.Info.cINFO_SERIAL_NUMBER, 0, {0, 0, 0, 0, 0}, True)
             ' "--" is the designer placeholder. Units keep being requested until a reply replaces
             ' it.
-            If lblUnd.Text.Equals("--") Then _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Pregunta, 1, 0, ProtocoloNG.Comando.Pesaje.UNIDADES_toString, 0, {0, 0, 0, 0, 0}, True)
+            If lblUnd.Text.Equals("--") Then _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Lectura, 1, 0, ProtocoloNG.Comando.Pesaje.cUNIDADES, 0, {0, 0, 0, 0, 0}, True)
             ' Cancellation is only checked once per pass, so stopping takes up to about 150 ms
             ' plus the time spent sending.
             Threading.Thread.Sleep(TIEMPO_ESPERA_ACTUALIZAR_VALORES)
@@ -144,11 +144,11 @@ Public Class EInfo
             'no se puede hacer nada.
         Else
             ' OnDireccionCambiada ignores its sender and arguments, so Nothing is passed.
-            If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.DIR_COM.ToString) Then OnDireccionCambiada(Nothing, Nothing)
-            If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.SERIAL_NUMBER.ToString) Then txtId.Text = _dispositivo.ModuloInfo.cINFO_SERIAL_NUMBER.ToString
-            If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.UNIDADES_toString.ToString) Then lblUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
+            If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_DIR_COM.ToString) Then OnDireccionCambiada(Nothing, Nothing)
+            If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_SERIAL_NUMBER.ToString) Then txtId.Text = _dispositivo.ModuloInfo.cINFO_SERIAL_NUMBER.ToString
+            If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.cUNIDADES.ToString) Then lblUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
             ' The voltage is rounded to two decimals, e.g. 12.3456 is shown as 12.35.
-            If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.POWER_VOLT.ToString) Then txtVoltaje.Text = Math.Round(_dispositivo.ModuloInfo.cINFO_POWER_VOLT, 2).ToString
+            If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_POWER_VOLT.ToString) Then txtVoltaje.Text = Math.Round(_dispositivo.ModuloInfo.cINFO_POWER_VOLT, 2).ToString
         End If
     End Sub
 
@@ -163,7 +163,7 @@ Public Class EInfo
         pboxDispositivo.Image = ObtenerImagenPorApi()
 
         'Label de unidades.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.UNIDADES_toString.ToString) Then lblUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.cUNIDADES.ToString) Then lblUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
 
         'Ocultar PictureBoxes de informacion
         OcultarPictureBox(Me)
@@ -354,7 +354,7 @@ Public Class EInfo
         Dim input As String = txtDir.Text
         If Not (Not String.IsNullOrWhiteSpace(input) AndAlso CInt(input) = _dispositivo.ModuloInfo.cINFO_DIR_COM) And _
             (picDir.FechaPeticion = Date.MinValue) And _
-            _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.DIR_COM.ToString) Then
+            _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_DIR_COM.ToString) Then
             txtDir.Text = _dispositivo.ModuloInfo.cINFO_DIR_COM.ToString
             picDir.Visible = False
         End If
@@ -383,7 +383,7 @@ Public Class EInfo
                 ' 200 is marked Incorrecta.
                 If CDbl(input) >= 0 And CDbl(input) <= 127 Then
                     ' Exigir carries the new address in the first data byte.
-                    _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Exigir, 1, 0, ProtocoloNG.Comando.Info.DIR_COM, 0, {CInt(input), 0, 0, 0, 0}, True)
+                    _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Escritura, 1, 0, ProtocoloNG.Comando.Info.cINFO_DIR_COM, 0, {CInt(input), 0, 0, 0, 0}, True)
                     picDir.Estado = PictureBoxToolsNG.EstadoPeticion.Cargando
                     ' The box stays disabled until the address reply arrives and
                     ' OnDireccionCambiada enables it.
@@ -404,12 +404,12 @@ Public Class EInfo
     Public Sub Iniciar(ByRef dispositivo As ProtocoloNG.Dispositivos.Dispositivo, Optional ByRef objetos() As Object = Nothing) Implements IToolsNGExpander.Iniciar
         If IsNothing(dispositivo) Or _expanderInicializado Then Exit Sub
         _dispositivo = dispositivo
-        _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Pregunta, 1, 0, ProtocoloNG.Comando.Info.POWER_VOLT, 0, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Lectura, 1, 0, ProtocoloNG.Comando.Info.cINFO_POWER_VOLT, 0, {0, 0, 0, 0, 0}, True)
         _expanderInicializado = True
         AñadirManejadores()
         _comandosParaComprobar = {
-            {_dispositivo.ModuloInfo.cINFO_DIR_COM, ProtocoloNG.Comando.Info.DIR_COM.ToString},
-            {_dispositivo.ModuloInfo.cINFO_DIR_COM, ProtocoloNG.Comando.Info.POWER_VOLT.ToString},
+            {_dispositivo.ModuloInfo.cINFO_DIR_COM, ProtocoloNG.Comando.Info.cINFO_DIR_COM.ToString},
+            {_dispositivo.ModuloInfo.cINFO_DIR_COM, ProtocoloNG.Comando.Info.cINFO_POWER_VOLT.ToString},
             {_dispositivo.ModuloInfo.cINFO_DIR_COM, CType(5, ProtocoloNG.Comando.Info).ToString}
         }
         RellenarElementosIU()

@@ -74,11 +74,11 @@ Public Class EInfoAd
         ' requires every row to be received. The shutdown counter is not listed, so it never holds
         ' ValoresRecibidos at False.
         _comandosParaComprobar = {
-                                  {_dispositivo.ModuloInfo, Comando.Info.INFO_API_MENU.ToString},
-                                  {_dispositivo.ModuloInfo, Comando.Info.INFO_FIRMWARE_VER.ToString},
-                                  {_dispositivo.ModuloInfo, Comando.Info.INFO_HARDWARE_VER.ToString},
-                                  {_dispositivo.ModuloPesaje, Comando.Pesaje.PESAJE_FRE_PESO_ACT.ToString},
-                                  {_dispositivo.ModuloPesaje, Comando.Pesaje.PESAJE_N_SENSORES.ToString}
+                                  {_dispositivo.ModuloInfo, Comando.Info.cINFO_API_MENU.ToString},
+                                  {_dispositivo.ModuloInfo, Comando.Info.cINFO_FIRMWARE_VER.ToString},
+                                  {_dispositivo.ModuloInfo, Comando.Info.cINFO_HARDWARE_VER.ToString},
+                                  {_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_FRE_PESO_ACT.ToString},
+                                  {_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_N_SENSORES.ToString}
                              }
 
         'comando solicitado y módulo
@@ -140,18 +140,18 @@ Public Class EInfoAd
         ' Errors on a RESET operation leave the fields untouched.
         If Not orden = Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.RESET Then
             Select Case comandoRecibido
-                Case Comando.Info.INFO_FIRMWARE_VER
+                Case Comando.Info.cINFO_FIRMWARE_VER
                     txtSw.Text = VALOR_CANCELAR_PETICION_COMANDO
 
                     txtSw.Enabled = False
-                Case Comando.Info.INFO_HARDWARE_VER
+                Case Comando.Info.cINFO_HARDWARE_VER
                     txtHw.Text = VALOR_CANCELAR_PETICION_COMANDO
 
                     txtHw.Enabled = False
-                Case Comando.Pesaje.PESAJE_FRE_PESO_ACT
+                Case Comando.Pesaje.cPESAJE_FRE_PESO_ACT
                     txtFPeso.Text = VALOR_CANCELAR_PETICION_COMANDO
                     txtFPeso.Enabled = False
-                Case Comando.Pesaje.PESAJE_N_SENSORES
+                Case Comando.Pesaje.cPESAJE_N_SENSORES
                     ' The sensor count is marked cancelled only for this API value.
                     If _dispositivo.ModuloInfo.cINFO_API_MENU = 105 Then
                         txtNumSensSV.Text = VALOR_CANCELAR_PETICION_COMANDO
@@ -179,22 +179,22 @@ Public Class EInfoAd
         Do While (Not IsNothing(_bckComprobarValores)) AndAlso (Not _bckComprobarValores.CancellationPending)
 
             If MetodosAuxiliares.IsControlNullAndNotFocused(txtSw, _controlConFoco) Then
-                _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Info.INFO_FIRMWARE_VER, 0I, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Info.cINFO_FIRMWARE_VER, 0I, {0, 0, 0, 0, 0}, True)
             End If
 
             If MetodosAuxiliares.IsControlNullAndNotFocused(txtHw, _controlConFoco) Then
-                _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Info.INFO_HARDWARE_VER, 0I, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Info.cINFO_HARDWARE_VER, 0I, {0, 0, 0, 0, 0}, True)
             End If
 
             ' While a write is pending (FechaPeticion is not Date.MinValue), the rate keeps being
             ' read back, so the reply can be compared with the typed value and the status icon
             ' set.
             If MetodosAuxiliares.IsControlNullAndNotFocused(txtFPeso, _controlConFoco) Or picFPeso.FechaPeticion <> Date.MinValue Then
-                _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.PESAJE_FRE_PESO_ACT, 0I, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.cPESAJE_FRE_PESO_ACT, 0I, {0, 0, 0, 0, 0}, True)
             End If
 
             If _dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = 105 And (MetodosAuxiliares.IsControlNullAndNotFocused(txtNumSensSV, _controlConFoco) Or pboxNumSenSV.FechaPeticion <> Date.MinValue) Then
-                _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.PESAJE_N_SENSORES, 0I, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.cPESAJE_N_SENSORES, 0I, {0, 0, 0, 0, 0}, True)
             End If
 
             If _dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = 107 And (MetodosAuxiliares.IsControlNullAndNotFocused(txtShutdownCounter, _controlConFoco) Or pboxShutdownCounter.FechaPeticion <> Date.MinValue) Then
@@ -208,7 +208,7 @@ Public Class EInfoAd
                 ' give 4 requests and about 100 ms.
                 If _dispositivo.Sensores.Count > 0 AndAlso _dispositivo.Sensores.Any(Function(p) p.cPESAJE_PESO_NETO_SENSORES = Single.MinValue) Then
                     For i = 0 To _dispositivo.Sensores.Count - 1
-                        _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.PESAJE_ESTADOS, i, {0, 0, 0, 0, 0}, True)
+                        _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.cPESAJE_PESO_NETO_SENSORES, i, {0, 0, 0, 0, 0}, True)
                         Thread.Sleep(25)
                     Next
                 End If
@@ -232,13 +232,13 @@ Public Class EInfoAd
     ''' Requests every parameter regardless of focus or what has already been received.
     ''' </summary>
     Private Sub SolicitarParametrosDispositivo()
-        _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Info.INFO_FIRMWARE_VER, 0I, {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Info.INFO_HARDWARE_VER, 0I, {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.PESAJE_FRE_PESO_ACT, 0I, {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.PESAJE_N_SENSORES, 0I, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Info.cINFO_FIRMWARE_VER, 0I, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Info.cINFO_HARDWARE_VER, 0I, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.cPESAJE_FRE_PESO_ACT, 0I, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.cPESAJE_N_SENSORES, 0I, {0, 0, 0, 0, 0}, True)
 
         If _dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = 107 Then
-            _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Info.INFO_TIEMPO_APAGADO, 0I, {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Info.cINFO_TIEMPO_APAGADO, 0I, {0, 0, 0, 0, 0}, True)
         End If
 
         ActualizacionSolicitada = False
@@ -308,15 +308,15 @@ Public Class EInfoAd
             txtEtiqueta.Text = _dispositivo.ModuloInfo.cINFO_ETIQUETA
         End If
 
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, Comando.Info.INFO_HARDWARE_VER.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, Comando.Info.cINFO_HARDWARE_VER.ToString) Then
             txtHw.Text = _dispositivo.ModuloInfo.cINFO_HARDWARE_VER.ToString
         End If
 
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, Comando.Info.INFO_FIRMWARE_VER.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, Comando.Info.cINFO_FIRMWARE_VER.ToString) Then
             txtSw.Text = _dispositivo.ModuloInfo.cINFO_FIRMWARE_VER_toString
         End If
 
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, Comando.Pesaje.PESAJE_FRE_PESO_ACT.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, Comando.Pesaje.cPESAJE_FRE_PESO_ACT.ToString) Then
             txtFPeso.Text = _dispositivo.ModuloPesaje.cPESAJE_FRE_PESO_ACT.ToString
 
             If _dispositivo.ModuloPesaje.cPESAJE_FRE_PESO_ACT = 0 Then
@@ -330,14 +330,14 @@ Public Class EInfoAd
             lblNumSensSV.Visible = False
             pboxNumSenSV.Visible = False
         Else
-            If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.PESAJE_N_SENSORES.ToString) Then
+            If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_N_SENSORES.ToString) Then
                 txtNumSensSV.Text = _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES.ToString
             End If
         End If
 
         'Si el dispositivo es HR107
         If _dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = 107 Then
-            If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, Comando.Info.INFO_TIEMPO_APAGADO.ToString) Then
+            If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, Comando.Info.cINFO_TIEMPO_APAGADO.ToString) Then
                 txtShutdownCounter.Text = _dispositivo.ModuloInfo.cINFO_TIEMPO_APAGADO
             End If
         Else
@@ -449,7 +449,7 @@ Public Class EInfoAd
 
         txtFPeso.Enabled = True
 
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.PESAJE_FRE_PESO_ACT.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_FRE_PESO_ACT.ToString) Then
             ' The warning shows only for a rate of 0. It sits 3 px right of the status icon, or in
             ' its place when that icon is hidden. Example: X 929 + width 16 + 3 = 948.
             pboxFrecCero.Visible = If(_dispositivo.ModuloPesaje.cPESAJE_FRE_PESO_ACT = 0, True, False)
@@ -480,7 +480,7 @@ Public Class EInfoAd
 
             txtNumSensSV.Enabled = True
 
-            _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.PESAJE_ESTADOS, 255I, {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Pesaje.cPESAJE_PESO_NETO_SENSORES, 255I, {0, 0, 0, 0, 0}, True)
         End If
     End Sub
 
@@ -554,7 +554,7 @@ Public Class EInfoAd
         ' On leaving the box with an unsent edit, it goes back to the device value when no write
         ' is pending and a value has been received. Example: device at 10, user types 15 without
         ' Enter and tabs away, so the box shows 10 again.
-        If (Not (Not String.IsNullOrWhiteSpace(valorTxt) AndAlso CInt(valorTxt) = _dispositivo.ModuloPesaje.cPESAJE_FRE_PESO_ACT)) And (picFPeso.FechaPeticion = Date.MinValue) And (_dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.PESAJE_FRE_PESO_ACT.ToString)) Then
+        If (Not (Not String.IsNullOrWhiteSpace(valorTxt) AndAlso CInt(valorTxt) = _dispositivo.ModuloPesaje.cPESAJE_FRE_PESO_ACT)) And (picFPeso.FechaPeticion = Date.MinValue) And (_dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_FRE_PESO_ACT.ToString)) Then
             txtFPeso.Text = _dispositivo.ModuloPesaje.cPESAJE_FRE_PESO_ACT.ToString
             picFPeso.Visible = False
         End If
@@ -564,7 +564,7 @@ Public Class EInfoAd
             Dim valorTxt As String = txtNumSensSV.Text
 
 
-            If (Not (Not String.IsNullOrWhiteSpace(valorTxt) AndAlso CInt(valorTxt) = _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES)) And (pboxNumSenSV.FechaPeticion = Date.MinValue) And (_dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.PESAJE_N_SENSORES.ToString)) Then
+            If (Not (Not String.IsNullOrWhiteSpace(valorTxt) AndAlso CInt(valorTxt) = _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES)) And (pboxNumSenSV.FechaPeticion = Date.MinValue) And (_dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_N_SENSORES.ToString)) Then
                 txtNumSensSV.Text = _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES.ToString
                 pboxNumSenSV.Visible = False
             End If

@@ -88,7 +88,7 @@ Public Class EPesaje
         ' Errors on frames whose order is Peticion are ignored. Only other orders disable the
         ' matching control.
         Select Case orden
-            Case Is <> Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Peticion
+            Case Is <> Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Lectura
                 Select Case codigoComando
                     Case Comando.Pesaje.cUNIDADES
                         _cbUnidadMedidaSelectedIndex = Int32.MinValue
@@ -106,7 +106,7 @@ Public Class EPesaje
                         txtCell.Text = "-"
                         txtCell.Enabled = False
 
-                    Case Comando.Pesaje.cNUM_ALARMAS_Y_RELES
+                    Case Comando.Alarma.cALARM_RELES_NUMERO
                         txtNumAlarmas.Text = "-"
                         txtNumAlarmas.Enabled = False
                         txtNumReles.Text = "-"
@@ -229,7 +229,7 @@ Public Class EPesaje
     End Sub
 
     Private Sub AplicarEstiloAlDibujarItem_Entero(sender As Object, e As DrawItemEventArgs) Handles cbSuspension.DrawItem, cbUnidades.DrawItem
-        MetodosAuxiliares.AplicarEstiloCombo(sender, e)
+        MetodosAuxiliares.AplicarEstiloCombo(sender, e, ProtocoloNG.Tipos.ETipoDato.Entero)
     End Sub
 
     Private Sub AñadirAlarmasYRelesPorApi(sender As Object, e As ComandoEventArgs)

@@ -109,7 +109,7 @@ Public Class EPesoCabina
     Public ReadOnly Property ValoresRecibidos As Boolean Implements IToolsNGExpander.ValoresRecibidos
         Get
             ' Returns False when there is no device or the panel has not been started.
-            Return If(IsNothing(_dispositivo) Or Not Iniciado, False, _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.PESOCABINA.ToString))
+            Return If(IsNothing(_dispositivo) Or Not Iniciado, False, _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_PESO_CABINA.ToString))
         End Get
     End Property
 
@@ -188,12 +188,12 @@ Public Class EPesoCabina
 
         ' Shows values the device already holds. Polling is skipped when the weight is already
         ' known.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.PESOCABINA.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_PESO_CABINA.ToString) Then
             _pedirPesoCabina = False
             lblPesoCabinaData.Text = _dispositivo.ModuloPesaje.cPESAJE_PESO_CABINA.ToString
         End If
 
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.UNIDADES.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cUNIDADES.ToString) Then
             lblPesoCabinaUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
         End If
 
@@ -270,7 +270,7 @@ Public Class EPesoCabina
             ' The weight is requested every TIEMPO_ESPERA_ACTUALIZAR_VALORES ms, but only while
             ' _pedirPesoCabina is True. The request goes out from the worker thread.
             If _pedirPesoCabina Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.PESOCABINA, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_PESO_CABINA, 0, New Byte() {0, 0, 0, 0, 0}, True)
             End If
             Threading.Thread.Sleep(TIEMPO_ESPERA_ACTUALIZAR_VALORES)
 
@@ -288,7 +288,7 @@ Public Class EPesoCabina
     End Sub
 
     Private Sub SolicitarParametrosDispositivo()
-        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.PESOCABINA, 0, New Byte() {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_PESO_CABINA, 0, New Byte() {0, 0, 0, 0, 0}, True)
         ActualizacionSolicitada = False
     End Sub
 
@@ -304,7 +304,7 @@ Public Class EPesoCabina
         Dim strPeso As String = String.Empty
         Dim AlineamientoDisplay As ContentAlignment = Nothing
 
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.PESOCABINA.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_PESO_CABINA.ToString) Then
 
             ' A fresh reading stops the worker's polling until one of the device events sets the
             ' flag again.
@@ -351,7 +351,7 @@ Public Class EPesoCabina
         End If
 
         ' The units are refreshed with every weight reading as well as on UnidadesChanged.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.UNIDADES.ToString) AndAlso Not lblPesoCabinaUnd.Text.Equals(_dispositivo.ModuloPesaje.cUNIDADES_toString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cUNIDADES.ToString) AndAlso Not lblPesoCabinaUnd.Text.Equals(_dispositivo.ModuloPesaje.cUNIDADES_toString) Then
             lblPesoCabinaUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
         End If
 

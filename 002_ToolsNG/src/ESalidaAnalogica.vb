@@ -146,12 +146,12 @@ Public Class ESalidaAnalogica
 
         If Not IsNothing(alarmaPesaje) Then
             'Si se ha activado la alarma, a tope con la salida
-            If alarmaPesaje.cALARM_STATUS = ProtocoloNG.Dispositivos.Alarma.Status_Alarma.Activada Then
+            If alarmaPesaje.cALARM_STATUS = ProtocoloNG.Dispositivos.Alarma.Estado.Activada Then
                 voltios = _dispositivo.ValorMaxSalidaAnalogicaVoltios
                 miliamperios = 20
             Else
                 'Si es por encima del peso se disparará
-                If (_dispositivo.ModuloPesaje.cPESAJE_PESO_ACTUAL <> 0 And _dispositivo.ValorRecibido(alarmaPesaje, [Enum].GetName(GetType(ProtocoloNG.Comando.Alarma), ProtocoloNG.Comando.Alarma.BOTELLA_PESO_MONTADO))) AndAlso alarmaPesaje.cALARM_NIVEL <> 0 Then
+                If (_dispositivo.ModuloPesaje.cPESAJE_PESO_ACTUAL <> 0 And _dispositivo.ValorRecibido(alarmaPesaje, [Enum].GetName(GetType(ProtocoloNG.Comando.Alarma), ProtocoloNG.Comando.Alarma.cALARM_NIVEL))) AndAlso alarmaPesaje.cALARM_NIVEL <> 0 Then
                     ' Weight as a percentage of the alarm level. For example, a weight of 50
                     ' against a level of 200 gives 25%, which becomes 8 mA, 2.5 V on a 10 V output
                     ' or 1.25 V on a 5 V output.

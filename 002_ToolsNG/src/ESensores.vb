@@ -132,7 +132,7 @@ Public Class ESensores
     End Property
 #End Region
 
-    Friend ReadOnly Property DatoMostrado As String
+    Friend ReadOnly Property DatoMostrado As String Implements IESensores.DatoMostrado
         Get
             Return _datoMostrado.ToString()
         End Get
@@ -331,7 +331,7 @@ Public Class ESensores
         AddHandler _dispositivo.ModuloPesaje.NumSensoresChanged, AddressOf OnNumeroDeSensoresChanged
         AddHandler _dispositivo.ModuloPesaje.NumSensoresChanged, AddressOf SolicitarPesosIniciales
 
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Pesaje.NUM_MAX_SENSORES.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Pesaje.cPESAJE_NUM_MAX_SENSORES.ToString) Then
             CrearGrafico(Nothing, Nothing)
         Else
             AddHandler _dispositivo.ModuloPesaje.SensoresNumMaxChanged, AddressOf CrearGrafico
@@ -376,9 +376,9 @@ Public Class ESensores
 
     Private Sub SolicitarPesosIniciales(sender As Object, e As Delegates.ComandoEventArgs)
         For sensIndex As Int32 = 0 To _dispositivo.Sensores.Count - 1
-            _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.PESO_NETO_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.cPESAJE_PESO_NETO_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
             System.Threading.Thread.Sleep(50)
-            _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.PESO_BRUTO_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.cPESAJE_PESO_BRUTO_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
             System.Threading.Thread.Sleep(50)
         Next
         RemoveHandler _dispositivo.ModuloPesaje.NumSensoresChanged, AddressOf SolicitarPesosIniciales
@@ -432,35 +432,35 @@ Public Class ESensores
     Private Sub AsignarValoresIniciales()
 
         ' Número de sensores.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Pesaje.N_SENSORES.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Pesaje.cPESAJE_N_SENSORES.ToString) Then
 
             txtNumSensores.Text = _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES.ToString
             ' Solicitamos el peso para determinar el estado del sensor han iniciado.
             For sensIndex As Int32 = 0 To _dispositivo.Sensores.Count - 1
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.PESO_NETO_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.cPESAJE_PESO_NETO_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
                 ' Retardo para evitar mensaje error que se produce al inicio cuando se cambian de 
                 ' pantalla estando operativos demasiados sensores para poco retardo.
                 System.Threading.Thread.Sleep(50)
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.PESO_BRUTO_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.cPESAJE_PESO_BRUTO_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
                 System.Threading.Thread.Sleep(50)
             Next
 
         End If
 
         ' Unidad de peso.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Pesaje.UNIDADES.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Pesaje.cUNIDADES.ToString) Then
             Me.lblPesoMedioUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
             Me.lblPesoSensoresUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
         End If
 
         'Si no hay valor del num max de sensores 
         If _dispositivo.ModuloPesaje.cPESAJE_NUM_MAX_SENSORES = Int32.MinValue Then
-            _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.NUM_MAX_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.cPESAJE_NUM_MAX_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
             _dispositivo.ModuloPesaje.AsignarNumeroMaximoSensoresPorApi()
         End If
 
         ' Peso a solicitar al inicio y asignar el texto del menú contextual.
-        _valorCmdPesoSolicitado = If(_datoMostrado = DatosSensores.EDatoMostrado.PesoBruto, Pesaje.PESO_BRUTO_SENSORES, Pesaje.PESO_NETO_SENSORES)
+        _valorCmdPesoSolicitado = If(_datoMostrado = DatosSensores.EDatoMostrado.PesoBruto, Pesaje.cPESAJE_PESO_BRUTO_SENSORES, Pesaje.cPESAJE_PESO_NETO_SENSORES)
 
         _desviacionPermitida = My.Settings.DesviacionPermitida
         txtDesvPermitida.Text = DarFormatoADecimalesConPunto(_desviacionPermitida, 2)
@@ -522,13 +522,13 @@ Public Class ESensores
         While Not IsNothing(_bckComprobarValores) AndAlso Not _bckComprobarValores.CancellationPending
 
             If _dispositivo.ModuloPesaje.cPESAJE_NUM_MAX_SENSORES = Int32.MinValue Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.NUM_MAX_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.cPESAJE_NUM_MAX_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
                 ' Solicitamos el número máximo de sensores.
             End If
 
             If MetodosAuxiliares.IsControlNullAndNotFocused(txtNumSensores, _controlConFoco) Or _
                 Me.pboxSensores.FechaPeticion <> Date.MinValue Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.N_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.cPESAJE_N_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
             End If
 
             datosMostradosDateDiff = DateDiff(DateInterval.Second, lLastDatosMostradosTime, Date.Now)
@@ -567,7 +567,7 @@ Public Class ESensores
     End Sub
 
     Private Sub ComprobarPesos()
-        Dim datoMostradoValue As Int32 = If(_datoMostrado = DatosSensores.EDatoMostrado.PesoBruto, Pesaje.PESO_BRUTO_SENSORES, Pesaje.PESO_NETO_SENSORES)
+        Dim datoMostradoValue As Int32 = If(_datoMostrado = DatosSensores.EDatoMostrado.PesoBruto, Pesaje.cPESAJE_PESO_BRUTO_SENSORES, Pesaje.cPESAJE_PESO_NETO_SENSORES)
 
         For sensIndex As Int32 = 0 To _dispositivo.Sensores.Count - 1
 
@@ -1023,7 +1023,7 @@ Public Class ESensores
 
         ' Si ya se ha solicitado la imagen y no tenemos los valores de los datos visualizados se muestra el
         ' último número de sensores válido.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Pesaje.N_SENSORES.ToString) AndAlso
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Pesaje.cPESAJE_N_SENSORES.ToString) AndAlso
             Me.pboxSensores.FechaPeticion <> Date.MinValue Then
             txtNumSensores.Text = _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES.ToString
         End If
@@ -1054,7 +1054,7 @@ Public Class ESensores
 
             _datoMostrado = cboxVisualizar.SelectedIndex
             My.Settings.DatoMostrado = _datoMostrado.ToString
-            _valorCmdPesoSolicitado = If(_datoMostrado = DatosSensores.EDatoMostrado.PesoBruto, Pesaje.PESO_BRUTO_SENSORES, Pesaje.PESO_NETO_SENSORES)
+            _valorCmdPesoSolicitado = If(_datoMostrado = DatosSensores.EDatoMostrado.PesoBruto, Pesaje.cPESAJE_PESO_BRUTO_SENSORES, Pesaje.cPESAJE_PESO_NETO_SENSORES)
 
             _dispositivo.EnviarTrama(1, 0, 1, 0, 141, 0, New Byte(4) {1, _valorCmdPesoSolicitado, 0, 0, 0}, True)
             pboxVisualizacion.Estado = PictureBoxToolsNG.EstadoPeticion.Cargando
@@ -1064,11 +1064,11 @@ Public Class ESensores
                     Me.lblPesoTotal.Text = Traducciones.Glob.peso_bruto_total & ":"
                     Me.lblPesoMedio.Text = Traducciones.Glob.peso_bruto_medio & ":"
                 End If
-                _dispositivo.ModuloPesaje.SolicitarPesosIndividuales(Pesaje.PESO_BRUTO_SENSORES)
+                _dispositivo.ModuloPesaje.SolicitarPesosIndividuales(Pesaje.cPESAJE_PESO_BRUTO_SENSORES)
             Else
                 Me.lblPesoTotal.Text = Traducciones.Glob.peso_neto_total & ":"
                 Me.lblPesoMedio.Text = Traducciones.Glob.peso_neto_medio & ":"
-                _dispositivo.ModuloPesaje.SolicitarPesosIndividuales(Pesaje.PESO_NETO_SENSORES)
+                _dispositivo.ModuloPesaje.SolicitarPesosIndividuales(Pesaje.cPESAJE_PESO_NETO_SENSORES)
             End If
 
             If Not IsNothing(_valoresMostrados) AndAlso _valoresMostrados.Count > 0 Then
@@ -1080,7 +1080,7 @@ Public Class ESensores
     End Sub
 
     Private Sub cboxVisualizar_DrawItem(sender As Object, e As System.Windows.Forms.DrawItemEventArgs) Handles cboxVisualizar.DrawItem
-        MetodosAuxiliares.AplicarEstiloCombo(sender, e, ProtocoloNG.Tipos.ETipoDato.F_decimales)
+        MetodosAuxiliares.AplicarEstiloCombo(sender, e, ProtocoloNG.Tipos.ETipoDato.ComaFlotante)
     End Sub
 
     Private Sub txtDesvPermitida_Leave(sender As Object, e As EventArgs) Handles txtDesvPermitida.Leave
@@ -1108,7 +1108,7 @@ Public Class ESensores
         ' Establecemos el foco en un control que no pueda reaccionar ante el click del ratón
         lblAjSensStatus.Select()
 
-        If Not _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Pesaje.NUM_MAX_SENSORES.ToString) Then
+        If Not _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Pesaje.cPESAJE_NUM_MAX_SENSORES.ToString) Then
             AddHandler _dispositivo.ModuloPesaje.SensoresNumMaxChanged, AddressOf IniciarExpSensores
             _dispositivo.ModuloPesaje.AsignarNumeroMaximoSensoresPorApi()
         Else

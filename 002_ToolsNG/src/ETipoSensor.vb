@@ -64,12 +64,12 @@ Public Class ETipoSensor
         ' not whitespace, so ValoresRecibidos can become True and the loop stops asking because of
         ' an empty value.
         If e.Trama.CapaAplicacion.CodigoOperacion.Orden = CodigoOperacion.OrdenCodigoOperacionEnum.ORDEN_CODIGO_OPERACION_ERROR Then
-            _dispositivo.EnviarTrama(Direccion.PC, 1, Prioridad.Baja, Fichero.FICHERO_PRECARGA, comando, TramaCapaAplicacion.Aplicacion.MODBUS, New Byte() {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 1, 1, 0, comando, 0, New Byte() {0, 0, 0, 0, 0}, True)
         Else
             Select Case comando
-                Case ProtocoloNG.Comando.Pesaje.TipoSensor
+                Case ProtocoloNG.Comando.Pesaje.cPESAJE_TIPO_SENS
                     _cbTipoSensorSelectedItem = "-"
-                Case ProtocoloNG.Comando.Pesaje.DiametroSWK
+                Case ProtocoloNG.Comando.Pesaje.cPESAJE_DIAM
                     _cbDiamCableSelectedItem = "-"
             End Select
         End If
@@ -84,7 +84,7 @@ Public Class ETipoSensor
     ''' <remarks></remarks>
     Private Sub SolicitarParametrosDispositivo()
         'Pedimos el sensor del dispositivo
-        _dispositivo.EnviarTrama(Direccion.PC, 1, Prioridad.Baja, Fichero.FICHERO_PRECARGA, ProtocoloNG.Comando.Pesaje.TipoSensor, TramaCapaAplicacion.Aplicacion.MODBUS, New Byte() {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_TIPO_SENS, 0, New Byte() {0, 0, 0, 0, 0}, True)
         ' Requests the diameters right after the type, and then clears the re-read request.
         _dispositivo.ModuloPesaje.SolicitarLecturaDiametros()
         ActualizacionSolicitada = False
@@ -99,7 +99,7 @@ Public Class ETipoSensor
             ' A FechaPeticion that is not Date.MinValue keeps the read repeating on every pass,
             ' even when a value is already shown.
             If String.IsNullOrWhiteSpace(_cbTipoSensorSelectedItem) Or pboxTipoSensor.FechaPeticion <> Date.MinValue Then
-                _dispositivo.EnviarTrama(Direccion.PC, 1, Prioridad.Baja, Fichero.FICHERO_PRECARGA, ProtocoloNG.Comando.Pesaje.TipoSensor, TramaCapaAplicacion.Aplicacion.MODBUS, New Byte() {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_TIPO_SENS, 0, New Byte() {0, 0, 0, 0, 0}, True)
             End If
             ' The diameter list depends on the sensor type, so diameters are requested only after
             ' a type is known. Nothing for a Date equals Date.MinValue, so this is the same
@@ -177,12 +177,12 @@ Public Class ETipoSensor
     Private Sub AsignarValoresIniciales()
         ' The type list is rebuilt from the API only when the sensor type has already been
         ' received.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.TipoSensor.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.cPESAJE_TIPO_SENS.ToString) Then
             _dispositivo.ModuloPesaje.EstablecerTiposCablePorApi()
         End If
 
         RellenarComboTipoSensor(Nothing, Nothing)
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.TipoSensor.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.cPESAJE_TIPO_SENS.ToString) Then
             AsignarTipoSensorSeleccionado()
         End If
         Dim enumDiam As Object = _dispositivo.ModuloPesaje.ObtenerDiametroSensorSeleccionado()
@@ -339,18 +339,18 @@ Public Class ETipoSensor
             ' the one in the combo. For any other type, comando and valor stay 0.
             Select Case _dispositivo.ModuloPesaje.cPESAJE_TIPO_SENS_ToString
                 Case ModuloPesaje.TipoDeSensorEnum.RTM1.ToString
-                    comando = ProtocoloNG.Comando.Pesaje.DiametroRTM1
+                    comando = ProtocoloNG.Comando.Pesaje.cPESAJE_DIAM_RTM_1
                     valor = System.Enum.Parse(GetType(ModuloPesaje.DiametrosRTM1Enum), strDiam)
                 Case ModuloPesaje.TipoDeSensorEnum.RTM2.ToString
-                    comando = ProtocoloNG.Comando.Pesaje.DiametroRTM2
+                    comando = ProtocoloNG.Comando.Pesaje.cPESAJE_DIAM_RTM_2
                     valor = System.Enum.Parse(GetType(ModuloPesaje.DiametrosRTM2Enum), strDiam)
                 Case ModuloPesaje.TipoDeSensorEnum.SWK.ToString
-                    comando = ProtocoloNG.Comando.Pesaje.DiametroSWK
+                    comando = ProtocoloNG.Comando.Pesaje.cPESAJE_DIAM
                     valor = System.Enum.Parse(GetType(ModuloPesaje.DiametrosSWKEnum), strDiam)
             End Select
             ' The diameter enum value travels in the first payload byte. A value above 255 fails
             ' the Integer-to-Byte conversion with an OverflowException.
-            _dispositivo.EnviarTrama(Direccion.PC, 0, Prioridad.Baja, Fichero.FICHERO_PRECARGA, comando, TramaCapaAplicacion.Aplicacion.MODBUS, New Byte() {valor, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 0, 1, 0, comando, 0, New Byte() {valor, 0, 0, 0, 0}, True)
             pboxDiamCable.Estado = PictureBoxToolsNG.EstadoPeticion.Cargando
             cboxTipoSensor.Enabled = False
             cboxDiamCable.Enabled = False

@@ -442,13 +442,13 @@ Public Class ETipoSensorMCE
         If c = (tipoCable = ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.RELE Or tipoCable = ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.CELULA_NO_ACTIVA) Then
             'Si el sensor es de releé o vacio
             _cbDiamCableSelectedItem = "-"
-        ElseIf c = (tipoCable = ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.LINEAL_SWK) Then
+        ElseIf c = (tipoCable = ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.SWK) Then
             _cbDiamCableSelectedItem = EnumExtensions.GetDescription(Nothing, _dispositivo.ModuloPesaje.cPESAJE_DIAM_SWK)
             t = GetType(ProtocoloNG.Dispositivos.ModuloPesaje.DiametrosSWKEnum)
-        ElseIf c = (tipoCable = ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.LINEAL_LCA) Then
+        ElseIf c = (tipoCable = ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.LCA) Then
             _cbDiamCableSelectedItem = EnumExtensions.GetDescription(Nothing, _dispositivo.ModuloPesaje.cPESAJE_DIAM_LCA)
             t = GetType(ProtocoloNG.Dispositivos.ModuloPesaje.DiametrosLCAEnum)
-        ElseIf c = (tipoCable = ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.LINEAL_SWR) Then
+        ElseIf c = (tipoCable = ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.SWR) Then
             _cbDiamCableSelectedItem = EnumExtensions.GetDescription(Nothing, _dispositivo.ModuloPesaje.cPESAJE_DIAM_SWR)
             t = GetType(ProtocoloNG.Dispositivos.ModuloPesaje.DiametrosSWREnum)
         End If
@@ -573,13 +573,13 @@ Public Class ETipoSensorMCE
                 ' Each sensor type has its own command: 149 for RTM1, 150 for RTM2 and 143 for the
                 ' three linear types. Any other type leaves comando and valor at 0.
                 Select Case _dispositivo.ModuloPesaje.cPESAJE_TIPO_SENS_ToString
-                    Case ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.SENSOR_INT_RTM1.ToString
+                    Case ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.RTM1.ToString
                         comando = 149
                         valor = [Enum].Parse(GetType(ProtocoloNG.Dispositivos.ModuloPesaje.DiametrosRTM1Enum), numDiametro)
-                    Case ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.SENSOR_INT_RTM2.ToString
+                    Case ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.RTM2.ToString
                         comando = 150
                         valor = [Enum].Parse(GetType(ProtocoloNG.Dispositivos.ModuloPesaje.DiametrosRTM2Enum), numDiametro)
-                    Case ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.LINEAL_LCA.ToString
+                    Case ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.LCA.ToString
                         comando = 143
                         ' LCA is mapped by list position, not by name: index 0 to 3 sends 11 to
                         ' 14, so the LCA list order must stay as it is. Any index above 3 leaves
@@ -594,10 +594,10 @@ Public Class ETipoSensorMCE
                             Case 3
                                 valor = 14
                         End Select
-                    Case ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.LINEAL_SWK.ToString
+                    Case ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.SWK.ToString
                         comando = 143
                         valor = [Enum].Parse(GetType(ProtocoloNG.Dispositivos.ModuloPesaje.DiametrosSWKEnum), numDiametro)
-                    Case ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.LINEAL_SWR.ToString
+                    Case ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.SWR.ToString
                         comando = 143
                         valor = [Enum].Parse(GetType(ProtocoloNG.Dispositivos.ModuloPesaje.DiametrosSWREnum), numDiametro)
                 End Select

@@ -29,6 +29,33 @@ Partial Public Class FrmSelecConexion
 
     Private _timerBarraProgreso As System.Windows.Forms.Timer
 
+    ''' <summary>
+    ''' Crea el formulario con la conexión que gestiona frmInicio: timers de conexión, manejadores,
+    ''' datos de la animación del título e idioma.
+    ''' </summary>
+    Public Sub New(ByVal conexion As GestionarConexion, ByVal inicio As frmInicio)
+        InitializeComponent()
+        Me.conexionNG = conexion
+
+        Me._timerInicioConexion = New System.Windows.Forms.Timer With {.Interval = 100}
+        Me._timerControlConexion = New System.Windows.Forms.Timer With {.Interval = TIEMPO_ESPERA_CONEXION_NO_ESTABLECIDA}
+        Me._timerBarraProgreso = New System.Windows.Forms.Timer With {.Interval = 300}
+        Me.AñadirManejadores()
+        AddHandler Me.Load, AddressOf Me.FrmSelecConexion_Load
+        AddHandler Me.FormClosing, AddressOf Me.FrmSelecConexion_FormClosing
+        AddHandler Me.Disposed, AddressOf Me.FrmSelecConexion_Disposed
+
+        ' El título se anima en 2 s a 25 fps hasta la posición del diseñador, reduciendo la fuente.
+        Me._titleAnimationTime = 2000
+        Me._animFramesPerSec = 25
+        Me._lblBienvenidoFPoint = Me.lblBienvenido.Location
+        Me._titleFFontSize = 20
+
+        Thread.CurrentThread.CurrentUICulture = Idioma.CulturaActual
+        Me.AplicarIdioma()
+        MetodosAuxiliares.EstablecerIdiomaCbox(Idioma.ObtenerIdioma, Idioma.CulturasDisponibles, Me.cboxIdioma)
+    End Sub
+
 #Region "Manejadores de Eventos"
 
     Private Sub cboxIdioma_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboxIdioma.SelectedIndexChanged
@@ -43,7 +70,7 @@ Partial Public Class FrmSelecConexion
     Private Sub cboxIdioma_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cboxIdioma.DrawItem
         ' Items are drawn only after the combo has a window handle.
         If Me.cboxIdioma.IsHandleCreated Then
-            MetodosAuxiliares.AplicarEstiloCombo(sender, e, ProtocoloNG.Tipos.ETipoDato.TEXTO)
+            MetodosAuxiliares.AplicarEstiloCombo(sender, e, ProtocoloNG.Tipos.ETipoDato.Cadena)
         End If
     End Sub
 
@@ -165,6 +192,9 @@ Partial Public Class FrmSelecConexion
     Private Sub ConexionEstablecida(ByVal sender As Object, ByVal e As EventArgs) Handles conexionNG.ComunicacionEstablecida
         Dim gconn As GestionarConexion
 
+        ' El evento llega desde el hilo que recibe las tramas: los formularios se crean en el de la IU.
+        If Me.InvokeRequired Then Me.BeginInvoke(New Action(Of Object, EventArgs)(AddressOf ConexionEstablecida), sender, e) : Return
+
         If Me._timerControlConexion.Enabled Then
             Me._timerControlConexion.Stop()
         End If
@@ -197,6 +227,7 @@ Partial Public Class FrmSelecConexion
     End Sub
 
     Private Sub ConexionFallida() Handles conexionNG.ComunicacionFallida
+        If Me.InvokeRequired Then Me.BeginInvoke(New Action(AddressOf ConexionFallida)) : Return
         'Detener TimerInicio y TimerControl
         If Me._timerControlConexion.Enabled Then
             Me._timerControlConexion.Stop()
@@ -250,6 +281,21 @@ Partial Public Class FrmSelecConexion
     End Sub
 
     Private Sub OnConexionNoEstablecida()
+        If Not IsNothing(Me.conexionNG) Then Me.conexionNG.CerrarConexion()
+        Me.ConexionFallida()
+    End Sub
+
+    ''' <summary>
+    ''' Primer tick de _timerUI: toma la posición y fuente de partida del título y pasa el timer a
+    ''' RealizarAnimacionTitulo, un frame por tick.
+    ''' </summary>
+    Private Sub IniciarAnimTitulo(ByVal sender As Object, ByVal e As EventArgs)
+        RemoveHandler Me._timerUI.Tick, AddressOf Me.IniciarAnimTitulo
+        Me._tmpLocation = Me.lblBienvenido.Location
+        Me._tmpFontSize = CDec(Me.lblBienvenido.Font.Size)
+        Me._animCurrentFrame = 0
+        Me._timerUI.Interval = CInt(1000 / Me._animFramesPerSec)
+        AddHandler Me._timerUI.Tick, AddressOf Me.RealizarAnimacionTitulo
     End Sub
 
     Private Sub ReiniciarControlesIU()

@@ -10,5 +10,6 @@ Public Interface IESensores
     ReadOnly Property IsTensionCablesCorrecta As Boolean
     ReadOnly Property PesoMedio As Integer
     ReadOnly Property PesoTotal As Integer
+    ReadOnly Property DatoMostrado As String
 
 End Interface

@@ -1,5 +1,5 @@
 Imports ProtocoloNG.Dispositivos
-Imports ToolsNG.Traducciones
+Imports ToolsNG.Traducciones.Glob
 
 ''' <summary>
 ''' Chooses the interface language from the subfolders of the application folder and keeps it in
@@ -138,7 +138,7 @@ Public Module Idioma
             If (IO.Directory.GetFiles(directorios.ElementAtOrDefault(i)).Length > 0) Then
                 dir = directorios.ElementAtOrDefault(i).ToString
                 ' Keeps only the folder name, for example "...\bin\es-ES" gives "es-ES".
-                index = dir.LastIndexOf("\")
+                index = dir.LastIndexOfAny({"\"c, "/"c})
                 dir = dir.Substring(index + 1)
                 listadoIdiomasDisponibles.Add(dir)  ' Añadimos el nombre del subdirectorio
             End If
@@ -213,29 +213,29 @@ Public Module Idioma
         ' unknown error text. Unlike ObtenerDescripcionAdvSegunConfigReg, this does not set the
         ' thread's UI culture first.
         Select Case tipoErr
-            Case ModuloInfo.STAErroresEnum.BAD_CELL
+            Case ModuloInfo.STAErroresEnum.SensorOCelulaRota
                 Return error_sensor_celula_rota_descripcion & vbNewLine & error_sensor_celula_rota_accion
-            Case ModuloInfo.STAErroresEnum.NEGATIVE_OVF
+            Case ModuloInfo.STAErroresEnum.DesbordamientoNegativo
                 Return error_desbordamiento_negativo_descripcion & vbNewLine & error_desbordamiento_positivo_accion
-            Case ModuloInfo.STAErroresEnum.POSITIVE_OVF
+            Case ModuloInfo.STAErroresEnum.DesbordamientoPositivo
                 Return error_desbordamiento_positivo_descripcion & vbNewLine & error_desbordamiento_positivo_accion
-            Case ModuloInfo.STAErroresEnum.NEGATIVE_SLOPE
+            Case ModuloInfo.STAErroresEnum.PendienteNegativa
                 Return error_pendiente_negativa_descripcion & vbNewLine & error_pendiente_negativa_accion
-            Case ModuloInfo.STAErroresEnum.OUT_OF_CELL
+            Case ModuloInfo.STAErroresEnum.ErrorCabina
                 Return error_cabina_descripcion & vbNewLine & error_cabina_accion
-            Case ModuloInfo.STAErroresEnum.EE_PROB
+            Case ModuloInfo.STAErroresEnum.ErrorEeprom
                 Return error_eeprom_descripcion & vbNewLine & error_eeprom_accion
-            Case ModuloInfo.STAErroresEnum.LBOND_SLOPE
+            Case ModuloInfo.STAErroresEnum.PedienteSaturada
                 Return error_pendiente_saturada_descripcion & vbNewLine & error_pendiente_saturada_accion
-            Case ModuloInfo.STAErroresEnum.OPEN_LOOP_PROT
+            Case ModuloInfo.STAErroresEnum.LazoAbierto
                 Return error_lazo_abierto_descripcion & vbNewLine & error_lazo_abierto_accion
-            Case ModuloInfo.STAErroresEnum.CMD_EXEC_FAIL
+            Case ModuloInfo.STAErroresEnum.ErrorComando
                 Return error_ejecucion_cmd_descripcion & vbNewLine & error_ejecucion_cmd_accion
-            Case ModuloInfo.STAErroresEnum.CMD_NOT_SUPPORTED
+            Case ModuloInfo.STAErroresEnum.ComandoNoExiste
                 Return error_cmd_no_soportado_descripcion & vbNewLine & error_cmd_no_soportado_accion
-            Case ModuloInfo.STAErroresEnum.ADC_ALARM
+            Case ModuloInfo.STAErroresEnum.SensorCadenaRota
                 Return error_celula_hw_descripcion & vbNewLine & error_celula_hw_accion
-            Case ModuloInfo.STAErroresEnum.HB_FAIL
+            Case ModuloInfo.STAErroresEnum.ErrorHB
                 Return error_hb_accion & vbNewLine & error_hb_descripcion
             Case Else
                 Return error_desconocido_descripcion & vbNewLine & error_desconocido_accion
@@ -255,13 +255,13 @@ Public Module Idioma
 
         ' The UI culture set above stays on the calling thread after return.
         Select Case tipoAdv
-            Case ModuloInfo.STAAvisosEnum.LOW_VOLTAGE
+            Case ModuloInfo.STAAvisosEnum.TensionBaja
                 Return tension_baja
-            Case ModuloInfo.STAAvisosEnum.TARE_ACTIVE
+            Case ModuloInfo.STAAvisosEnum.TaraActiva
                 Return tara_activa
-            Case ModuloInfo.STAAvisosEnum.TOLER_IREFF
+            Case ModuloInfo.STAAvisosEnum.IrefSolapado
                 Return advertencias_iref
-            Case ModuloInfo.STAAvisosEnum.UNKNOW
+            Case ModuloInfo.STAAvisosEnum.AdvertenciaDesconocida
                 Return advertencia_desconocida
             ' Values without a case return Nothing, so callers must handle it.
             Case Else

@@ -23,7 +23,7 @@ Module InformeNG
     ''' </summary>
     Public Event InformeGenerado(ByVal [file] As String, ByVal correcto As Boolean)
 
-    Sub GenerarInformePDF(ByVal objects As Object())
+    Sub GenerarInformePDF(ByVal ParamArray objects As Object())
 
         ' Set first so every translated string in the report follows the selected language rather
         ' than this thread's default.
@@ -468,7 +468,7 @@ Module InformeNG
                         ' Sensores is zero-based, so sensor i is Item(i - 1). AndAlso keeps it
                         ' from being indexed for slots beyond cPESAJE_N_SENSORES.
                         If i <= _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES AndAlso Not _dispositivo.Sensores.Item(i - 1).cPESAJE_PESO_NETO_SENSORES = Single.MinValue Then
-                            If _dispositivo.Sensores.Item(i - 1).cPESAJE_ESTADO_SENSOR = Dispositivos.Sensor.EstadoSensor.Bien Then
+                            If _dispositivo.Sensores.Item(i - 1).cPESAJE_ESTADO_SENSOR = Dispositivos.Sensor.EstadoSensor.Ok Then
                                 If i <= _dispositivo.Sensores.Count Then
                                     strHTML &= "<li class=""etiqueta"">" & Traducciones.Glob.sensor & " " & i & " " & Traducciones.Glob.peso & ": </li><li class=""equipo"">se" & i & "</li>" & separador & "<li class=""valor"">" & Math.Round(_dispositivo.Sensores.Item(i - 1).cPESAJE_PESO_NETO_SENSORES).ToString & "</li>"
                                 End If
@@ -523,9 +523,9 @@ Module InformeNG
                         End If
 
                         If _dispositivo.PoseeReles Then
-                            ' Only DESCONECTADO prints as open; every other relay state prints as
+                            ' Only Abierto prints as open; every other relay state prints as
                             ' closed.
-                            If _dispositivo.Reles(i - 1).cIO_ESTADO_RELE_ACTUAL = Dispositivos.Rele.EstadoReleEnum.DESCONECTADO Then
+                            If _dispositivo.Reles(i - 1).cIO_ESTADO_RELE_ACTUAL = Dispositivos.Rele.EstadoReleEnum.Abierto Then
                                 strHTML &= "<li class=""etiqueta"">" & Traducciones.Glob.estado_rele & ": </li><li class=""equipo"">rsta</li>" & separador & "<li class=""valor"">" & Traducciones.Glob.abierto & "</li>"
                             Else
                                 strHTML &= "<li class=""etiqueta"">" & Traducciones.Glob.estado_rele & ": </li><li class=""equipo"">rsta</li>" & separador & "<li class=""valor"">" & Traducciones.Glob.cerrado & "</li>"
@@ -677,7 +677,7 @@ Module InformeNG
 
                 For i = 1 To numSeñales
                     If i <= _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES AndAlso Not _dispositivo.Sensores.Item(i - 1).cPESAJE_SEÑAL_SENSOR = Single.MinValue Then
-                        If _dispositivo.Sensores.Item(i - 1).cPESAJE_ESTADO_SENSOR = Dispositivos.Sensor.EstadoSensor.Bien Then
+                        If _dispositivo.Sensores.Item(i - 1).cPESAJE_ESTADO_SENSOR = Dispositivos.Sensor.EstadoSensor.Ok Then
                             If i <= _dispositivo.Sensores.Count Then
                                 strHTML &= "<li class=""etiqueta"">" & Traducciones.Glob.sensor & " " & i & " " & Traducciones.Glob.sennal & ": </li><li class=""equipo"">se" & i & "</li>" & separador & "<li class=""valor"">" & MetodosAuxiliares.DarFormatoADecimalesConPunto(_dispositivo.Sensores.Item(i - 1).cPESAJE_SEÑAL_SENSOR, 2) & "</li>"
                             End If
@@ -688,7 +688,7 @@ Module InformeNG
                         End If
                     ElseIf i = _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES + 1 And _dispositivo.ModuloCadena.cCADE_MODE = Dispositivos.ModuloCadena.TipoCompensacionEnum.hardware Then
                         Dim strSeñal = MetodosAuxiliares.DarFormatoADecimalesConPunto(_dispositivo.ModuloCadena.cCADE_SEÑAL_SENSOR_HARDWARE, 2)
-                        If _dispositivo.ModuloInfo.cINFO_STA_ERRORES.HasFlag(Dispositivos.ModuloInfo.STAErroresEnum.ERROR_11) Then
+                        If _dispositivo.ModuloInfo.cINFO_STA_ERRORES.HasFlag(Dispositivos.ModuloInfo.STAErroresEnum.SensorCadenaRota) Then
                             strSeñal = Traducciones.Glob.err11
                         End If
                         strHTML &= "<li class=""etiqueta"">" & Traducciones.Glob.sensor & " " & i & " " & Traducciones.Glob.sennal & ": </li><li class=""equipo"">se" & i & "</li>" & separador & "<li class=""valor"">" & strSeñal & "</li>"
@@ -775,17 +775,17 @@ Module InformeNG
     ''' </summary>
     Private Function ObtenerDescripcionErrSegunConfigReg(tipoErr As Dispositivos.ModuloInfo.STAErroresEnum) As String
         Select Case tipoErr
-            Case Dispositivos.ModuloInfo.STAErroresEnum.ERROR_2
+            Case Dispositivos.ModuloInfo.STAErroresEnum.SensorOCelulaRota
                 Return Traducciones.Glob.error_sensor_celula_rota_descripcion & vbNewLine & Traducciones.Glob.error_sensor_celula_rota_accion
-            Case Dispositivos.ModuloInfo.STAErroresEnum.ERROR_4
+            Case Dispositivos.ModuloInfo.STAErroresEnum.DesbordamientoNegativo
                 Return Traducciones.Glob.error_desbordamiento_negativo_descripcion & vbNewLine & Traducciones.Glob.error_desbordamiento_positivo_accion
-            Case Dispositivos.ModuloInfo.STAErroresEnum.ERROR_8
+            Case Dispositivos.ModuloInfo.STAErroresEnum.DesbordamientoPositivo
                 Return Traducciones.Glob.error_desbordamiento_positivo_descripcion & vbNewLine & Traducciones.Glob.error_desbordamiento_positivo_accion
-            Case Dispositivos.ModuloInfo.STAErroresEnum.ERROR_16
+            Case Dispositivos.ModuloInfo.STAErroresEnum.PendienteNegativa
                 Return Traducciones.Glob.error_pendiente_negativa_descripcion & vbNewLine & Traducciones.Glob.error_pendiente_negativa_accion
-            Case Dispositivos.ModuloInfo.STAErroresEnum.ERROR_32
+            Case Dispositivos.ModuloInfo.STAErroresEnum.ErrorCabina
                 Return Traducciones.Glob.error_cabina_descripcion & vbNewLine & Traducciones.Glob.error_cabina_accion
-            Case Dispositivos.ModuloInfo.STAErroresEnum.ERROR_64
+            Case Dispositivos.ModuloInfo.STAErroresEnum.ErrorEeprom
                 Return Traducciones.Glob.error_eeprom_descripcion & vbNewLine & Traducciones.Glob.error_eeprom_accion
             Case 128
                 Return Traducciones.Glob.error_pendiente_saturada_descripcion & vbNewLine & Traducciones.Glob.error_pendiente_saturada_accion
@@ -810,11 +810,11 @@ Module InformeNG
     ''' </summary>
     Private Function ObtenerDescripcionAdvSegunConfigReg(tipoAdv As Dispositivos.ModuloInfo.STAAvisosEnum) As String
         Select Case tipoAdv
-            Case Dispositivos.ModuloInfo.STAAvisosEnum.AVISO_2
+            Case Dispositivos.ModuloInfo.STAAvisosEnum.TensionBaja
                 Return Traducciones.Glob.tension_baja
-            Case Dispositivos.ModuloInfo.STAAvisosEnum.AVISO_16
+            Case Dispositivos.ModuloInfo.STAAvisosEnum.IrefSolapado
                 Return Traducciones.Glob.advertencias_iref
-            Case Dispositivos.ModuloInfo.STAAvisosEnum.AVISO_32
+            Case Dispositivos.ModuloInfo.STAAvisosEnum.AdvertenciaDesconocida
                 Return Traducciones.Glob.advertencia_desconocida
             Case Else
                 Return String.Empty

@@ -49,7 +49,7 @@ Module Logger
             'contamos los que sobran
             Dim nComputar As Integer = archivos.Count() - MAX_FILES
             'borramos los más antiguos
-            For i As Integer = 0 To nComputar
+            For i As Integer = 0 To nComputar - 1
                 File.Delete(archivos(i))
             Next
         End If
@@ -62,7 +62,7 @@ Module Logger
     ''' y comprueba cuantos LOG hay.
     ''' </remarks>
     Private Sub CrearFichero()
-        Dim sPath As String = Application.StartupPath + "\logs"
+        Dim sPath As String = Path.Combine(Application.StartupPath, "logs")
         Dim sFuente As String = String.Empty
         Dim dtFecha As Date = New Date()
         Dim startTime As Date = Date.Now
@@ -70,7 +70,7 @@ Module Logger
 
         ' The name is fixed once, at the first write of the run. A 14-digit yyyyMMddHHmmss stamp
         ' makes name order match creation order for the files this module creates.
-        If String.IsNullOrEmpty(fileName) Then fileName = sPath + "\" + Date.Now.ToString("yyyyMMddHHmmss") + EXTENSION
+        If String.IsNullOrEmpty(fileName) Then fileName = Path.Combine(sPath, Date.Now.ToString("yyyyMMddHHmmss") + EXTENSION)
 
         ' Pruning only happens when the folder already existed. It runs before the current file is
         ' opened and again on every message.
@@ -136,7 +136,7 @@ Module Logger
             ' prefix is added.
             If Not String.IsNullOrEmpty(archivo) Then
                 ' Only the file name is kept, so "src\Form1.vb" becomes "Form1.vb".
-                Dim indice As Integer = archivo.LastIndexOf("\")
+                Dim indice As Integer = archivo.LastIndexOfAny({"\"c, "/"c})
                 If indice < 0 Then
                     traza = objTraza.GetFileName()
                 Else
@@ -153,11 +153,11 @@ Module Logger
     ''' <param name="tipoMensaje">Tipo de mensaje</param>
     ''' <param name="sMensaje">Descripción del mensaje</param>
     ''' <param name="objExcepcion">Opjeto Excepcion con la Información de la excepción</param>
-    ''' <param name="objTraza">StackFrame desde donde se produce el mensaje[Opcional]</param>
+    ''' <param name="objTraza">StackFrame desde donde se produce el mensaje</param>
     Public Sub Añadir(ByVal tipoMensaje As TipoMensaje,
             ByVal sMensaje As String,
             ByVal objExcepcion As Exception,
-            Optional ByVal objTraza As StackFrame = Nothing)
+            ByVal objTraza As StackFrame)
         ' objExcepcion is dereferenced here and must not be Nothing. Its message appears twice,
         ' because ToString also includes it.
         Guardar(tipoMensaje, sMensaje + vbNewLine + vbTab +

@@ -514,13 +514,13 @@ Module MetodosAuxiliares
     Public Function ObtenerNombreAlarma(ByVal nombre As Alarma.TipoNombre) As Object
         ' Values not listed here return "-".
         Select Case nombre
-            Case Alarma.TipoNombre.COMPLETO
+            Case Alarma.TipoNombre.Completa
                 Return Traducciones.Glob.alarma_completo
             Case Alarma.TipoNombre.SOBRECARGA
                 Return Traducciones.Glob.alarma_sobrecarga
             Case Alarma.TipoNombre.AUXILIAR
                 Return Traducciones.Glob.alarma_auxiliar
-            Case Alarma.TipoNombre.VACIA
+            Case Alarma.TipoNombre.Vacía
                 Return Traducciones.Glob.alarma_vacia
             Case Alarma.TipoNombre.DESTENSADA
                 Return Traducciones.Glob.alarma_destensada
@@ -649,7 +649,7 @@ Module MetodosAuxiliares
         _sf = New StringFormat()
 
         ' establecemos la alineacion a la derecha
-        If tipoDato <> ProtocoloNG.Tipos.ETipoDato.Alfanumerico Then
+        If tipoDato <> ProtocoloNG.Tipos.ETipoDato.Cadena Then
             _sf.LineAlignment = StringAlignment.Center
             _sf.Alignment = StringAlignment.Far
         End If

@@ -169,6 +169,18 @@ Public Class PictureBoxToolsNG
         Cargando
         Correcta
         Incorrecta
+        ' Other names the panels use for the same two results.
+        OK = Correcta
+        Correcto = Correcta
+        Exito = Correcta
+        Recibido = Correcta
+        Cambiado = Correcta
+        ERR = Incorrecta
+        [Error] = Incorrecta
+        Erroneo = Incorrecta
+        Incorrecto = Incorrecta
+        CONERRORES = Incorrecta
+        NoRecibido = Incorrecta
     End Enum
 
     Public Delegate Sub PictureBoxToolsNGEventHandler(ByVal sender As PictureBoxToolsNG, ByVal e As EventArgs)

@@ -123,7 +123,7 @@ Public Class ctrlAlarmaModif
         ' onCambioNivelAlarma re-enables it.
         If Not lblUnidades.Text.Equals(_dispositivo.ModuloPesaje.cUNIDADES_toString) Then
             txtNivel.Text = String.Empty
-            If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_API_MENU_FAMILIA.ToString()) Then
+            If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_API_MENU.ToString()) Then
                 EstablecerUnidadesPorApi()
             End If
             txtNivel.Enabled = False
@@ -172,7 +172,7 @@ Public Class ctrlAlarmaModif
         Dim operacion As ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum = e.Trama.CapaAplicacion.CodigoOperacion.Orden
         ' Only failed write operations are handled here. Failed reads are retried by
         ' ComprobarValores.
-        If operacion <> ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.GET Then
+        If operacion <> ProtocoloNG.Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.Lectura Then
             Select Case cmd
                 Case 63
                     'Nivel
@@ -242,13 +242,13 @@ Public Class ctrlAlarmaModif
 
     Private Function ObtenerNombreAlarma(ByVal nombre As ProtocoloNG.Dispositivos.Alarma.TipoNombre, ByVal cultura As Globalization.CultureInfo)
         Select Case nombre
-            Case ProtocoloNG.Dispositivos.Alarma.TipoNombre.Completo
+            Case ProtocoloNG.Dispositivos.Alarma.TipoNombre.Completa
                 Return Traducciones.Glob.alarma_completo
             Case ProtocoloNG.Dispositivos.Alarma.TipoNombre.Sobrecarga
                 Return Traducciones.Glob.alarma_sobrecarga
             Case ProtocoloNG.Dispositivos.Alarma.TipoNombre.Auxiliar
                 Return Traducciones.Glob.alarma_auxiliar
-            Case ProtocoloNG.Dispositivos.Alarma.TipoNombre.Vacia
+            Case ProtocoloNG.Dispositivos.Alarma.TipoNombre.Vacía
                 Return Traducciones.Glob.alarma_vacia
             Case ProtocoloNG.Dispositivos.Alarma.TipoNombre.Destensada
                 Return Traducciones.Glob.alarma_destensada
@@ -390,7 +390,7 @@ Public Class ctrlAlarmaModif
         End If
         ' FirmwareChanged is only followed while the menu family is missing, so the units are set
         ' once it arrives.
-        If Not _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_API_MENU_FAMILIA.ToString()) Then
+        If Not _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_API_MENU.ToString()) Then
             AddHandler _dispositivo.ModuloInfo.FirmwareChanged, AddressOf onUnidadesRecibidas
         End If
 

@@ -32,7 +32,7 @@ Public Class frmCero
 
         ' If no zero value has been received yet, input stays disabled until PesajeCeroChanged
         ' arrives. That event also triggers OnCeroRealizado.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.PESAJE_CERO.ToString()) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_CERO.ToString()) Then
             txtValor.Text = _dispositivo.ModuloPesaje.cPESAJE_CERO.ToString()
         Else
             txtValor.Enabled = False
@@ -182,7 +182,7 @@ Public Class frmCero
 
         ' The zero command is sent twice, 50 ms apart.
         For cont = 0 To 1
-            _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Pesaje.PESAJE_CERO, &HFF, payload, True)
+            _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Pesaje.cPESAJE_CERO, &HFF, payload, True)
             Thread.Sleep(50)
         Next
 

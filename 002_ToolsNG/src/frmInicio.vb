@@ -33,6 +33,8 @@ Public Class frmInicio
     ''' </summary>
     ''' <param name="sender">Gestión de la conexión establecida</param>
     Private Sub IniciarFrmPrincipal(sender As Object, e As EventArgs)
+        ' El evento llega desde el hilo que recibe las tramas: los formularios se crean en el de la IU.
+        If Me.InvokeRequired Then Me.BeginInvoke(New Action(Of Object, EventArgs)(AddressOf IniciarFrmPrincipal), sender, e) : Return
         ' Only a GestionarConexion sender opens the main window; other senders are ignored.
         If TypeOf (sender) Is GestionarConexion Then
             Dim frm As New frmPrincipal(CType(sender, GestionarConexion).Dispositivo)
@@ -45,6 +47,7 @@ Public Class frmInicio
     ''' Muestra el mensaje de error de conexión fallida
     ''' </summary>
     Private Sub ConexionFallida(sender As Object, e As EventArgs)
+        If Me.InvokeRequired Then Me.BeginInvoke(New Action(Of Object, EventArgs)(AddressOf ConexionFallida), sender, e) : Return
         ' The failure handler detaches itself so later failures do not show the message again.
         RemoveHandler conexionNG.ComunicacionFallida, AddressOf ConexionFallida
         MessageBox.Show(Traducciones.Glob.conexion_terminada, Traducciones.Glob.err, MessageBoxButtons.OK, MessageBoxIcon.Stop)
@@ -54,7 +57,8 @@ Public Class frmInicio
     Private Sub frmInicio_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'Inicialiar aplicación con prioridad elevada para optimizar la velocidad de los procesos
         Dim proceso As Process = Process.GetCurrentProcess()
-        proceso.PriorityClass = ProcessPriorityClass.High
+        ' Sin permisos (Mono sin root) no se puede subir la prioridad; se sigue con la normal.
+        Try : proceso.PriorityClass = ProcessPriorityClass.High : Catch ex As ComponentModel.Win32Exception : End Try
         Dim thd As Threading.Thread = Threading.Thread.CurrentThread
         thd.Priority = Threading.ThreadPriority.Highest
 

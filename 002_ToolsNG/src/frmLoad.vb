@@ -101,7 +101,7 @@ Public Class frmLoad
 
     Private Sub ModificarUnidades(ByVal sender As Object, ByVal e As ComandoEventArgs)
 
-        If Not IsNothing(_dispositivo) And _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPesajeUnidades.ToString) Then
+        If Not IsNothing(_dispositivo) And _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cUNIDADES.ToString) Then
             lblUnidades.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
         End If
     End Sub

@@ -211,7 +211,7 @@ Public Class frmPrincipal
             If _dispositivo.PoseeModuloCadena Then
                 btnAsistenteCadena.Enabled = errores.HasFlag(ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum.NO_ZERO_VALUE_RECEIVED) And
                 (CType(_dispositivo.ModuloCadena.cCADE_MODE, ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum) <> _
-                ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum.no_load)
+                ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum.None)
             End If
             If _dispositivo.PoseeCables Then
                 btnAjusteSensores.Enabled = errores.HasFlag(ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum.NO_ZERO_VALUE_RECEIVED)
@@ -241,7 +241,7 @@ Public Class frmPrincipal
                                  {0, 0, 0, 0, 0}, True)
         Thread.Sleep(TIEMPO_ESPERA_TERMINAR_WORKERS)
 
-        If _dispositivo.PoseeAlarmas AndAlso Not _dispositivo.ValorRecibido(_dispositivo.ModuloAlarma, Comando.Alarma.FLAG_ALARMA.ToString) Then
+        If _dispositivo.PoseeAlarmas AndAlso Not _dispositivo.ValorRecibido(_dispositivo.ModuloAlarma, Comando.Alarma.cALARM_RELES_NUMERO.ToString) Then
             _dispositivo.EnviarTrama(1, 1, 1,
                                      0, 66, 0,
                                      {0, 0, 0, 0, 0}, True)
@@ -330,7 +330,7 @@ Public Class frmPrincipal
                 End If
             Next
 
-            If _dispositivo.ModuloCadena.cCADE_MODE = ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum.calibrated_smartcore And _
+            If _dispositivo.ModuloCadena.cCADE_MODE = ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum.Hardware And _
                 _dispositivo.ModuloCadena.cCADE_SEÑAL_SENSOR_HARDWARE = Single.MinValue Then
                 ' The hardware sensor is addressed as the index after the last sensor: with 4
                 ' sensors, it is 4.
@@ -354,7 +354,7 @@ Public Class frmPrincipal
     ''' no-zero-value flag.
     ''' </summary>
     Private Sub GestionarCambioCompensacionCadena(sender As Object, e As EventArgs)
-        btnAsistenteCadena.Enabled = (Not _dispositivo.ModuloCadena.cCADE_MODE = ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum.no_load) And _
+        btnAsistenteCadena.Enabled = (Not _dispositivo.ModuloCadena.cCADE_MODE = ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum.None) And _
             _dispositivo.ModuloInfo.cINFO_STA_ERRORES.HasFlag(CType(ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum.NO_ZERO_VALUE_RECEIVED, ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum))
 
     End Sub
@@ -421,8 +421,8 @@ Public Class frmPrincipal
     ''' afterwards.
     ''' </summary>
     Private Sub ModificarIUPorCantSensores(sender As Object, e As EventArgs)
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.MAX_NUMBER_SENSORS.ToString) And
-            _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.NUM_SENSORS.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_NUM_MAX_SENSORES.ToString) And
+            _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_N_SENSORES.ToString) Then
             RemoveHandler _dispositivo.ModuloPesaje.SensoresNumMaxChanged, AddressOf ModificarIUPorCantSensores
             RemoveHandler _dispositivo.ModuloPesaje.NumSensoresChanged, AddressOf ModificarIUPorCantSensores
             btnAjusteSensores.Enabled = True
@@ -443,8 +443,8 @@ Public Class frmPrincipal
         btnAjusteSensores.Visible = (_dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = Enumerados.FAMILIAS_MENU.Familia_cables)
         btnReset.Visible = My.Settings.Modo_Depuracion = 1
 
-        If (_dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.MAX_NUMBER_SENSORS.ToString) And
-        _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.NUM_SENSORS.ToString)) Then
+        If (_dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_NUM_MAX_SENSORES.ToString) And
+        _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_N_SENSORES.ToString)) Then
             ModificarIUPorCantSensores(Nothing, Nothing)
         End If
         If Not _dispositivo.PoseeModuloCadena Then
@@ -454,7 +454,7 @@ Public Class frmPrincipal
         ' -1 means the chain mode has not arrived yet; the button then keeps its designer state.
         If CType(_dispositivo.ModuloCadena.cCADE_MODE, ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum) <> -1 Then
             btnAsistenteCadena.Enabled = CType(_dispositivo.ModuloCadena.cCADE_MODE, ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum) <> _
-              ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum.no_load
+              ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum.None
         End If
 
         If _dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = Enumerados.FAMILIAS_MENU.Familia_Multiplus_MCE Then
@@ -587,7 +587,7 @@ Public Class frmPrincipal
         If _comunicacion.Conexiones.Count > 0 AndAlso Not String.IsNullOrWhiteSpace(_comunicacion.Conexiones(0).Nombre) Then
             Dim conexion As String = _comunicacion.Conexiones(0).Nombre
             Dim datos() As String
-            If _comunicacion.Conexiones(0).Tipo = ProtocoloNG.Comunicacion.Conexion.TipoConexionEnum.Serie Then
+            If _comunicacion.Conexiones(0).Tipo = ProtocoloNG.Comunicacion.Conexion.TipoConexionEnum.SerialPort Then
                 datos = conexion.Split(":"c)
                 If datos.Length = 2 Then
                     conexion = datos(0) & ": " & datos(1)

@@ -153,8 +153,9 @@ Namespace Comunicacion
 
                 newSocket = New System.Net.Sockets.TcpClient
                 Dim result As IAsyncResult = newSocket.BeginConnect(IP, Port, Nothing, Nothing)
-                ' Waits at most 1000 ms; if the connect takes longer, Nothing is returned.
+                ' Waits at most 1000 ms; if the connect takes longer or is refused, Nothing is returned.
                 Dim success As Boolean = result.AsyncWaitHandle.WaitOne(1000, False)
+                If success Then Try : newSocket.EndConnect(result) : Catch ex As Exception : success = False : End Try
                 If Not success Then
                     System.Diagnostics.Debug.WriteLine("Protocolo-> Cerrando el socket...")
                     If Not IsNothing(newSocket) AndAlso newSocket.Connected Then newSocket.Close()

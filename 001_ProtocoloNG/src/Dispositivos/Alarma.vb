@@ -13,6 +13,8 @@ Namespace Dispositivos
       Auxiliar
       Vacía
       Destensada
+      ' Alarma de pesaje con que ToolsNG escala la salida analógica.
+      AlarmaDePesajemg
     End Enum
 
     Public Enum Estado

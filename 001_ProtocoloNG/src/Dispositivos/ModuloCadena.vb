@@ -318,6 +318,10 @@ Namespace Dispositivos
             Hardware = 1
             Software = 2
             None = 4
+            ' Modos 3, 4 y 5 del equipo (2 ^ índice), que distinguen el asistente de cadena y el informe.
+            VolumenMaximoDeCarga = 8
+            FinalCarrera = 16
+            TC_un_cable_y_contrapeso = 32
         End Enum
 
         ''' <summary>

@@ -36,6 +36,9 @@ Namespace Dispositivos
             ''' Bit = 32 Advertencia desconocida.
             ''' </summary>
             AdvertenciaDesconocida = 32
+            ' Bits que consulta el panel de advertencias de ToolsNG.
+            FaseReferencia = 64
+            HayAdvertenciasCorregidas = 128
         End Enum
         ''' <summary>
         ''' Valor de la palabra de; STA_ERRORES
@@ -97,6 +100,10 @@ Namespace Dispositivos
             ''' Bit = 8192 Comando desconocido.
             ''' </summary>
             ComandoDesconocido = 8192
+            ' Bits con que ToolsNG habilita cero, load, IRef, asistente de cadena y ajuste de sensores.
+            NO_ZERO_VALUE_RECEIVED = 16384
+            TEMPERATURE_SENSOR_ERROR = 32768
+            SYSTEM_NOT_OK = 65536
 
         End Enum
         ''' <summary>

@@ -1179,6 +1179,13 @@ Namespace Dispositivos
             ''' </summary>
             <System.ComponentModel.Description("-")>
             Desconocido = 128
+            ' Tipos de cable del MCE (API 10307) que distinguen los paneles de ToolsNG.
+            RELE = 256
+            CELULA_NO_ACTIVA = 512
+            Amplificador_Cuenta = 1024
+            Digital_SC_Codificado = 2048
+            candybar = 4096
+            candybardual = 8192
         End Enum
 
         Public Enum Unidades

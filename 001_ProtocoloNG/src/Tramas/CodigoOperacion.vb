@@ -14,6 +14,10 @@ Public Class CodigoOperacion
   Public Enum OrdenCodigoOperacionEnum
     Lectura = 1
     Escritura = 0
+    ' Órdenes que comparan los paneles de ToolsNG; el bit de orden de la trama solo da 0 o 1.
+    NACK = 2
+    RESET = 3
+    ORDEN_CODIGO_OPERACION_ERROR = 4
   End Enum
 
   Public Enum TipoCodigoOperacionEnum
