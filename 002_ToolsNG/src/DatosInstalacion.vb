@@ -81,10 +81,13 @@ Public Module DatosInstalacion
     Private _imagenGrafico As Bitmap
     Private _comunicacion As Comunicacion = Comunicacion.GetInstance
     ''' <summary>
-    ''' Taken once, when the module is first used, from the first device of the first connection.
-    ''' Later changes to the connection list are not seen here.
+    ''' The first device of the first connection, read on each use so that a reconnection is seen.
     ''' </summary>
-    Private _dispositivo As Dispositivo = _comunicacion.Conexiones.Item(0).Dispositivos.Item(0)
+    Private ReadOnly Property _dispositivo As Dispositivo
+        Get
+            Return _comunicacion.Conexiones.Item(0).Dispositivos.Item(0)
+        End Get
+    End Property
 
     ''' <summary>
     ''' Runs once, before the module is first used. It loads the stored values, which the getters

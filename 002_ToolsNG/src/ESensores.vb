@@ -67,7 +67,7 @@ Public Class ESensores
         Get
             _bmp = New Bitmap(Me.chartSensores.Width, Me.chartSensores.Height)
             DrawToBitmap_Seguro(Me.chartSensores)
-            Dim ruta As String = Application.StartupPath & "\report\chart.bmp"
+            Dim ruta As String = System.IO.Path.Combine(Application.StartupPath, "report", "chart.bmp")
             _bmp.Save(ruta, System.Drawing.Imaging.ImageFormat.Bmp)
             Return ruta
         End Get

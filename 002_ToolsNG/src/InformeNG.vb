@@ -46,7 +46,7 @@ Module InformeNG
                 ' wkhtmltopdf takes the footer as a separate HTML file, so the embedded footer
                 ' resource is copied to disk first. File.Create overwrites any footer already
                 ' there.
-                Dim pathToFooterHtml = Application.StartupPath & "\report\footer.html"
+                Dim pathToFooterHtml = Path.Combine(Application.StartupPath, "report", "footer.html")
                 Dim fsfooterHTML = System.IO.File.Create(pathToFooterHtml)
 
                 Dim assembly As Assembly = Assembly.GetExecutingAssembly()
@@ -65,14 +65,14 @@ Module InformeNG
                 ' contain spaces. -T and -B set the top and bottom page margins, and the bottom
                 ' margin leaves room for the footer. The trailing space separates these options
                 ' from the input and output arguments appended later.
-                Dim pdflibPath = """" & Application.StartupPath & "\report\pdflib\wkhtmltopdf.exe"" -T 5mm -B 10mm --footer-html """ & pathToFooterHtml & """ "
+                Dim pdflibPath = """" & Path.Combine(Application.StartupPath, "report", "pdflib", "wkhtmltopdf.exe") & """ -T 5mm -B 10mm --footer-html """ & pathToFooterHtml & """ "
 
-                Dim tmpFileHTML = Application.StartupPath & "\report\tmp.html"
+                Dim tmpFileHTML = Path.Combine(Application.StartupPath, "report", "tmp.html")
                 Dim fsHtml = System.IO.File.Create(tmpFileHTML)
                 GenerarInformeHTML(_dispositivo, fsHtml, opstensiones)
                 fsHtml.Close()
 
-                Dim call2shell = pdflibPath & """file:///" & tmpFileHTML & """ """ & [file] & """"
+                Dim call2shell = pdflibPath & """" & New Uri(tmpFileHTML).AbsoluteUri & """ """ & [file] & """"
 
                 ' Wait is True, so this blocks until wkhtmltopdf exits. The temporary page and
                 ' footer must stay on disk until then, which is why they are deleted only
@@ -145,7 +145,7 @@ Module InformeNG
     Private Function GenerarHEAD() As String
         Dim strHTML = String.Empty
 
-        strHTML &= "<head><title>Tools NG</title>"
+        strHTML &= "<head><title>Tools NG</title><meta charset=""" & System.Text.Encoding.Default.WebName & """>"
         strHTML &= "<style type=""text/css"">"
         Dim assembly As Assembly = Assembly.GetExecutingAssembly()
         ' The stylesheet is copied into the page so the temporary HTML needs no separate CSS file
@@ -199,7 +199,7 @@ Module InformeNG
 
         ' The logo is referenced by an absolute path under the startup folder. wkhtmltopdf can
         ' load it because the page itself is opened as a local file.
-        strHTML &= "<img src=""" & Application.StartupPath & "\" & My.Settings.Empresa_Logo & """/>"
+        strHTML &= "<img src=""" & Path.Combine(Application.StartupPath, My.Settings.Empresa_Logo) & """/>"
         strHTML &= "<h2>" &
         My.Settings.Empresa_Nombre & "<br/>" &
         My.Settings.Empresa_Direccion & "<br/>" &

@@ -255,18 +255,23 @@ Public Class frmDatosInf
     ''' re-enable the button. VB relaxed delegates allow a handler without parameters.
     ''' </summary>
     Private Sub CerrarFrmCargando()
-        ' Si hay informe, lo abrimos
-        If Not IsNothing(_ruta) Then
-            ' Abrimos el informe generado
-            _proceso = Process.Start(_ruta)
-            ' Esperamos a que se cierre el resultado obtenido, entonces cerramos el frmCargando
-            _proceso.WaitForExit(TIEMPO_ESPERA_HILO_ABRIR_INFORME)
-            ' If the viewer is still open after the 4 s wait, the loading form is not stopped
-            ' here.
-            If _proceso.HasExited Then
+        ' Si hay informe, lo abrimos (only when the report was made and no error was shown)
+        If Not _mensajeMostrado AndAlso IO.File.Exists(_ruta) Then
+            Try
+                ' Abrimos el informe generado
+                _proceso = Process.Start(_ruta)
+                ' Esperamos a que se cierre el resultado obtenido, entonces cerramos el frmCargando
+                ' If the viewer is still open after the 4 s wait, the loading form is not stopped
+                ' here.
+                If IsNothing(_proceso) OrElse _proceso.WaitForExit(TIEMPO_ESPERA_HILO_ABRIR_INFORME) Then
+                    _frmGenerandoInforme.DetenerFormulario()
+                End If
+            Catch ex As Exception
+                ' No program opens the PDF here (e.g. no xdg-open): the report stays on disk.
+                Logger.Añadir(Logger.TipoMensaje.LERROR, "CerrarFrmCargando: " & ex.Message, ex, New StackFrame(0, True))
                 _frmGenerandoInforme.DetenerFormulario()
-            End If
-        Else
+            End Try
+        ElseIf Not _mensajeMostrado Then
             ' Si no hay informe, mostramos el mensaje de error
             _mensajeMostrado = True
             MessageBox.Show(Traducciones.Glob.ha_ocurrido_un_error_al_generar_el_informe, Traducciones.Glob.err, MessageBoxButtons.OK, MessageBoxIcon.Error)
