@@ -10,8 +10,8 @@ Public Module Enumerados
     Public Enum FAMILIAS_MENU
         ''' <summary>Familia de los equipos de cables (Omega).</summary>
         Familia_cables = ProtocoloNG.eFamilias.Omega
-        ''' <summary>Familia Multiplus MCE: sin Load y con borrado de media. Ninguna de 101-107.</summary>
-        Familia_Multiplus_MCE = 108
+        ''' <summary>Familia de cinta (MBT): sin Load y con borrado de la media de cinta (843), que solo esta familia tiene.</summary>
+        Familia_Multiplus_MCE = ProtocoloNG.eFamilias.MBT
     End Enum
 
     ''' <summary>

@@ -1,4 +1,4 @@
-Imports System.ComponentModel
+﻿Imports System.ComponentModel
 Imports ProtocoloNG
 Imports System.Threading
 
@@ -90,8 +90,7 @@ Public Class frmCero
             End If
 
             lblEstadoAjuste.Visible = False
-            ' The countdown loop sleeps for value + 1 seconds, so this leaves about 2 s for the
-            ' reply. For example, 10 s counts 11 ticks and allows 13 s.
+            ' The reply is awaited from the moment the command is sent (GestionarCero).
             pboxCero.TiempoEsperaPeticionSinResponder = CInt(txtValor.Text) + 3
             _valor = CInt(txtValor.Text)
             Dim cont As Integer = 0
@@ -180,6 +179,8 @@ Public Class frmCero
         Dim h = BitConverter.GetBytes(CSng(valor))
         Array.Copy(h, payload, h.Length)
 
+        ' The icon waits for the reply, so ValorNoRecibido reports a zero that never comes.
+        Me.Invoke(New Action(Sub() pboxCero.Estado = PictureBoxToolsNG.EstadoPeticion.Cargando))
         ' The zero command is sent twice, 50 ms apart.
         For cont = 0 To 1
             _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Pesaje.cPESAJE_CERO, &HFF, payload, True)

@@ -19,6 +19,7 @@ Public Class frmInfoEmpresa
             If txtDireccion.Text <> My.Settings.Empresa_Direccion Then Return True
             If txtTelefono.Text <> My.Settings.Empresa_Telefono Then Return True
             If txtFax.Text <> My.Settings.Empresa_Fax Then Return True
+            If txtEmail.Text <> My.Settings.Empresa_Email Then Return True
             If TxtUrl.Text <> My.Settings.Empresa_Web Then Return True
             If txtLogo.Text <> My.Settings.Empresa_Logo Then Return True
 
@@ -91,7 +92,7 @@ Public Class frmInfoEmpresa
         _datosEditados = True
 
         Dim fichero As New OpenFileDialog
-        fichero.InitialDirectory = CStr(39)
+        fichero.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
         fichero.RestoreDirectory = True
         If fichero.ShowDialog() = DialogResult.OK Then txtLogo.Text = fichero.FileName
         _rutaImagenEmpresa = fichero.FileName

@@ -502,7 +502,7 @@ Public Class frmPrincipal
         tslblCantTrRx.Text = _dispositivo.TramasRecibidas.ToString.PadLeft(8, " "c) + "/ " + _tramasIncorrectas.ToString
     End Sub
 
-    Private Sub GestionarResetDesactivado()
+    Private Sub GestionarResetDesactivado(dispositivo As ProtocoloNG.Dispositivos.Dispositivo, realizado As Boolean)
         MessageBox.Show("El autoreset se ha desactivado correctamente.")
     End Sub
 
@@ -879,6 +879,7 @@ Public Class frmPrincipal
     End Sub
 
     Private Sub RibbonButton1_Click_1(sender As System.Object, e As System.EventArgs) Handles btnReset.Click
+        RemoveHandler _dispositivo.ModuloInalambrico.ResetRealizadoChanged, AddressOf GestionarResetDesactivado
         AddHandler _dispositivo.ModuloInalambrico.ResetRealizadoChanged, AddressOf GestionarResetDesactivado
         _dispositivo.EnviarTrama(
             1, 0, 1,
@@ -1113,7 +1114,7 @@ Public Class frmPrincipal
                     End If
 
                     If Not IsNothing(_frmRealizandoReset) Then
-                        MetodosAuxiliares.CerrarForm(_frmRealizandoReset)
+                        _frmRealizandoReset.DetenerFormulario()
                     End If
                     _resetEnCursoDesdeAplicacion = False
                     MessageBox.Show(Traducciones.Glob.ajuste_incorrecto, Traducciones.Glob.err, MessageBoxButtons.OK, MessageBoxIcon.Stop)

@@ -103,7 +103,7 @@ Public Class DispositivoSustituto
                     Case Else               ' Omega12_4RMa and the other 4R models
                         menus = 1 + 2 + 8 + 16 + 32 + 64 + 128 : alarmas = 4 : reles = 4
                 End Select
-            Case 107, 108                   ' belt family (108: Multiplus MCE, clear average)
+            Case 107, 108                   ' belt family (107: clear average, no load)
                 menus = 0 : sensores = 1 : maxSensores = 1 : cadena = False : cinta = True
             Case Else
                 menus = 1 + 2 + 32 + 64 : alarmas = 3 : reles = 3 : sensores = 1 : maxSensores = 1
