@@ -1073,6 +1073,9 @@ Public Class frmPrincipal
     ''' </summary>
     Private Sub OnResetRealizado(sender As Object, e As ProtocoloNG.Delegates.ComandoEventArgs)
         SyncLock _syncObjReset
+            ' The device's answer may be reported twice (frame after the request, then the echo); the
+            ' repeat, while the wait started here still runs, is not a reset from the device.
+            If _resetRealizado AndAlso Not IsNothing(_bckGestionarReset) AndAlso _bckGestionarReset.IsBusy Then Return
             _resetRealizado = True
             If Not IsNothing(_frmRealizandoReset) Then _frmRealizandoReset.Detener = True
             btnCero.Image = My.Resources.CERO
