@@ -71,6 +71,7 @@ Public Class frmInfoEmpresa
             ' Set before Close so the confirmation finds the data saved and closes without a
             ' warning; the browse flag alone would still report edits.
             _datosGuardados = True
+            My.Settings.Save()
             MessageBox.Show(Traducciones.Glob.datos_guardados, Traducciones.Glob.informacion, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Me.Close()
 
