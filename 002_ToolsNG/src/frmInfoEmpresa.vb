@@ -19,6 +19,7 @@ Public Class frmInfoEmpresa
             If txtDireccion.Text <> My.Settings.Empresa_Direccion Then Return True
             If txtTelefono.Text <> My.Settings.Empresa_Telefono Then Return True
             If txtFax.Text <> My.Settings.Empresa_Fax Then Return True
+            If txtEmail.Text <> My.Settings.Empresa_Email Then Return True
             If TxtUrl.Text <> My.Settings.Empresa_Web Then Return True
             If txtLogo.Text <> My.Settings.Empresa_Logo Then Return True
 
@@ -70,6 +71,7 @@ Public Class frmInfoEmpresa
             ' Set before Close so the confirmation finds the data saved and closes without a
             ' warning; the browse flag alone would still report edits.
             _datosGuardados = True
+            My.Settings.Save()
             MessageBox.Show(Traducciones.Glob.datos_guardados, Traducciones.Glob.informacion, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Me.Close()
 
@@ -91,7 +93,7 @@ Public Class frmInfoEmpresa
         _datosEditados = True
 
         Dim fichero As New OpenFileDialog
-        fichero.InitialDirectory = CStr(39)
+        fichero.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
         fichero.RestoreDirectory = True
         If fichero.ShowDialog() = DialogResult.OK Then txtLogo.Text = fichero.FileName
         _rutaImagenEmpresa = fichero.FileName
