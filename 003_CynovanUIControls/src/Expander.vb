@@ -313,6 +313,15 @@ Public Class Expander
         End If
     End Sub
 
+    ''' <summary>
+    ''' Docked children are laid out in the content area below the header too.
+    ''' </summary>
+    Public Overrides ReadOnly Property DisplayRectangle As Rectangle
+        Get
+            Return GetDisplayRectangle()
+        End Get
+    End Property
+
     Protected Friend Overridable Function GetDisplayRectangle() As Rectangle
         ' The content area starts 5 pixels below the header, inside Padding and Margin, one pixel
         ' short in each size.
