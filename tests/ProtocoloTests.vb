@@ -92,13 +92,27 @@ End Class
 Public Class ProtocoloTests
 
     ''' <summary>
-    ''' Frames are handled on this thread (BackgroundWorker.ProgressChanged and the heartbeat
-    ''' timer), as in the program's UI thread, so the wait pumps the message loop.
+    ''' Frames (BackgroundWorker.ProgressChanged) are posted here and run one by one on the test
+    ''' thread while Esperar waits, as on the program's UI thread. Mono's
+    ''' WindowsFormsSynchronizationContext cannot do this: it posts to one control made on whichever
+    ''' thread used it first, which xunit need not run this test on.
     ''' </summary>
+    Private Class HiloDeLaPrueba
+        Inherits SynchronizationContext
+        Public ReadOnly Cola As New Concurrent.ConcurrentQueue(Of Action)
+        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+            Cola.Enqueue(Sub() d(state))
+        End Sub
+    End Class
+
+    ''' <summary>Runs the posted frames and pumps the message loop (heartbeat timer) meanwhile.</summary>
     Private Shared Function Esperar(condicion As Func(Of Boolean), Optional ms As Integer = 5000) As Boolean
         Dim reloj = Stopwatch.StartNew()
+        Dim hilo = CType(SynchronizationContext.Current, HiloDeLaPrueba)
+        Dim tarea As Action = Nothing
         Do Until condicion()
             If reloj.ElapsedMilliseconds > ms Then Return False
+            Do While hilo.Cola.TryDequeue(tarea) : tarea() : Loop
             Application.DoEvents()
             Thread.Sleep(10)
         Loop
@@ -106,7 +120,7 @@ Public Class ProtocoloTests
     End Function
 
     Private Shared Function Conectar(dev As DispositivoSimulado) As Conexion
-        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        SynchronizationContext.SetSynchronizationContext(New HiloDeLaPrueba())
         Dim cnn As Conexion = Comunicacion.GetInstance().Conectar("127.0.0.1", dev.Puerto)
         Assert.NotNull(cnn)
         Return cnn

@@ -91,6 +91,7 @@ Module Logger
     ''' <param name="eTipo">Tipo de mensaje</param>
     ''' <param name="sMensaje">Descripción del mensaje</param>
     ''' <param name="objTraza">StackFrame desde donde se produce el mensaje[Opcional]</param>
+    <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)>
     Private Sub Guardar(ByVal eTipo As TipoMensaje,
             ByVal sMensaje As String,
             Optional ByVal objTraza As StackFrame = Nothing)
