@@ -30,7 +30,7 @@ Public Class CtrlCadenaFinal
     Private _controlIniciado As Boolean
     Private _dispositivo As Dispositivo
     Private _numPantallaTotal As Integer
-    Private _valorCadObtenido As Integer
+    Private _valorCadObtenido As Integer = Integer.MinValue
     Private _numPantallaActual As Integer
     Private _idioma As Globalization.CultureInfo
     Private _bwSolicitarValorMaxCade As BackgroundWorker
@@ -42,6 +42,7 @@ Public Class CtrlCadenaFinal
     Private _timerCompensacionNoRecibida As System.Windows.Forms.Timer
     Private _mensajeMostrado As Boolean
     Private _manejadorAñadido As Boolean
+    Private _manejadorGuardarAñadido As Boolean
     Private _btnSalirLocation As Point
     Private _tControlSolicitarValorMax As AutoResetEvent
 
@@ -49,6 +50,17 @@ Public Class CtrlCadenaFinal
 
 #Region "Métodos públicos"
 
+    Public Sub New()
+        InitializeComponent()
+
+        ' El worker avisa por _tControlSolicitarValorMax al terminar, lo que espera Parar.
+        _bwSolicitarValorMaxCade = New BackgroundWorker
+        AddHandler _bwSolicitarValorMaxCade.RunWorkerCompleted, Sub() _tControlSolicitarValorMax.Set()
+        _tControlSolicitarValorMax = New AutoResetEvent(False)
+        _timerCompensacionNoRecibida = New System.Windows.Forms.Timer
+        _syncObj = New Object
+        _btnSalirLocation = btnSalir.Location
+    End Sub
 
     Public Sub MostrarPantalla(Optional ByVal valorCadena As Integer = Integer.MinValue, Optional ByVal posicionCabina As IControlCadena.EPosicionCabina = IControlCadena.EPosicionCabina.NoAplica) Implements IControlCadena.MostrarPantalla
         ' Resets the sentinel so polling restarts and the wait text shows until a new value
@@ -90,6 +102,11 @@ Public Class CtrlCadenaFinal
 
         ReiniciarControlesIU(_numPantallaTotal)
         ModificarVisibilidadBotones()
+
+        ' Espera del valor pedido por el worker; OnValorMaxCadenaNoRecibido salta si no llega.
+        If _dispositivo.ModuloCadena.cCADE_MODE = ModuloCadena.TipoCompensacionEnum.VolumenMaximoDeCarga AndAlso _valorCadObtenido = Integer.MinValue Then
+            _timerCompensacionNoRecibida.Start()
+        End If
     End Sub
 
     Public Sub AplicarIdioma(ByVal idioma As System.Globalization.CultureInfo) Implements IControlCadena.AplicarIdioma
@@ -165,6 +182,7 @@ Public Class CtrlCadenaFinal
         _mensajeErrorMostrado = False
         _mensajeMostrado = False
         _manejadorAñadido = False
+        _manejadorGuardarAñadido = False
     End Sub
 
 #End Region
@@ -293,8 +311,8 @@ Public Class CtrlCadenaFinal
 
         ' Polls until _valorCadObtenido leaves the Integer.MinValue sentinel, sending a read of
         ' variable 340 every 250 ms. Only AsignarValorCadenaRecibido sets it in this mode, so the
-        ' loop ends only when the device answers.
-        While _valorCadObtenido = Integer.MinValue
+        ' loop ends when the device answers or Parar cancels the worker.
+        While _valorCadObtenido = Integer.MinValue AndAlso Not _bwSolicitarValorMaxCade.CancellationPending
 
             ' arbol=1 bloque=1 modulo=1 grupo=0 variable=340 (INT32)
             _dispositivo.EnviarTrama(1, 1, 1, 0, 340, ProtocoloNG.Tipos.ETipoDato.Entero, {0, 0, 0, 0, 0}, True)
@@ -311,10 +329,11 @@ Public Class CtrlCadenaFinal
         End If
 
         ' The reply to the write arrives through ValorMaxCadenaChanged and is checked in
-        ' OnValorMaxCadenaChanged.
-        If Not _manejadorAñadido Then
+        ' OnValorMaxCadenaChanged; with no reply, pboxEstado's timeout checks it the same way.
+        If Not _manejadorGuardarAñadido Then
             AddHandler _dispositivo.ModuloCadena.ValorMaxCadenaChanged, AddressOf OnValorMaxCadenaChanged
-            _manejadorAñadido = True
+            AddHandler pboxEstado.ValorNoRecibido, AddressOf OnValorMaxCadenaChanged
+            _manejadorGuardarAñadido = True
         End If
 
         ' The integer is sent as a 4-byte Single in a 5-byte frame whose last byte stays zero. For
@@ -335,9 +354,9 @@ Public Class CtrlCadenaFinal
             ' Detaching first stops later notifications from repeating the confirmation and its
             ' message boxes.
             RemoveHandler _dispositivo.ModuloCadena.ValorMaxCadenaChanged, AddressOf OnValorMaxCadenaChanged
-            If _manejadorAñadido Then
+            If _manejadorGuardarAñadido Then
                 RemoveHandler pboxEstado.ValorNoRecibido, AddressOf OnValorMaxCadenaChanged
-                _manejadorAñadido = False
+                _manejadorGuardarAñadido = False
             End If
 
             ' Confirmation compares the rounded device value with the sent value. Sent 1200 and a

@@ -30,7 +30,7 @@ Public Class CtrlCadenaInicio
     Private _numPantallaTotal As Integer
 
     Private _posCabina As IControlCadena.EPosicionCabina
-    Private _isPrimeraEjecucion As Boolean
+    Private _isPrimeraEjecucion As Boolean = True
 
 #End Region
 
@@ -232,8 +232,8 @@ Public Class CtrlCadenaInicio
         ' is displayed again. _posCabina is not reset, and the event still passes the position
         ' that was chosen.
         ReiniciarControlesIU()
-        ' This flag starts False and only Parar sets it to True. ProcesoAsistenteCadenaIniciado is
-        ' therefore raised at most once after each Parar.
+        ' This flag starts True and Parar sets it again, so ProcesoAsistenteCadenaIniciado is raised
+        ' on the first Siguiente of each run.
         If _isPrimeraEjecucion Then
             _isPrimeraEjecucion = False
             RaiseEvent ProcesoAsistenteCadenaIniciado(True)

@@ -30,6 +30,7 @@ Public Class GestorAsistenteCadena
         Me.Controls.Add(controlFinal)
 
         AddHandler controlInicio.ProcesoFinalizado, AddressOf OnProcesoFinalizado
+        AddHandler controlInicio.ProcesoAsistenteCadenaIniciado, AddressOf OnProcesoAsistenteCadenaIniciado
         AddHandler controlFinal.ProcesoFinalizado, AddressOf OnProcesoFinalizado
         AddHandler controlFinal.ProcesoIncorrecto, AddressOf OnProcesoIncorrecto
     End Sub
@@ -51,11 +52,15 @@ Public Class GestorAsistenteCadena
         controlFinal.Parar()
     End Sub
 
-    Private Sub Mostrar(ByVal control As IControlCadena, Optional ByVal posicion As IControlCadena.EPosicionCabina = IControlCadena.EPosicionCabina.NoAplica)
+    Private Sub Mostrar(ByVal control As IControlCadena, Optional ByVal valor As Integer = Integer.MinValue, Optional ByVal posicion As IControlCadena.EPosicionCabina = IControlCadena.EPosicionCabina.NoAplica)
         _controlActual = control
         controlInicio.Visible = control Is controlInicio
         controlFinal.Visible = control Is controlFinal
-        control.MostrarPantalla(Integer.MinValue, posicion)
+        control.MostrarPantalla(valor, posicion)
+    End Sub
+
+    Private Sub OnProcesoAsistenteCadenaIniciado(ByVal iniciado As Boolean)
+        Logger.Añadir(Logger.TipoMensaje.INFO, "ToolsNG-> Asistente de cadena iniciado: " & iniciado.ToString, Nothing)
     End Sub
 
     Private Sub OnProcesoIncorrecto()
@@ -63,14 +68,21 @@ Public Class GestorAsistenteCadena
     End Sub
 
     ''' <summary>
-    ''' Retroceder vuelve a la pantalla de inicio; si no, la de inicio pasa a la siguiente y la final
-    ''' termina el asistente, correcto solo si el valor guardado quedó confirmado (estado Correcta).
+    ''' Retroceder vuelve a la pantalla de inicio; si no, la
+    ''' pantalla pasa a su siguiente con su valor y la posición elegida, y la final termina el
+    ''' asistente, correcto solo si el valor guardado quedó confirmado (estado Correcta).
+    ''' La final avisa también desde el hilo de recepción del protocolo; se pasa al hilo de la IU.
     ''' </summary>
     Private Sub OnProcesoFinalizado(ByVal sender As Object, ByVal e As CadenaEventArgs)
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of Object, CadenaEventArgs)(AddressOf OnProcesoFinalizado), sender, e)
+            Return
+        End If
+        Dim control As IControlCadena = sender
         If e.Retroceder Then
             Mostrar(controlInicio)
-        ElseIf sender Is controlInicio Then
-            Mostrar(controlInicio.ControlSiguiente, e.PosicionCabina)
+        ElseIf Not control.IsPantallaFinal Then
+            Mostrar(control.ControlSiguiente, control.ValorCadena, e.PosicionCabina)
         Else
             RaiseEvent AsistenteTerminado(controlFinal.pboxEstado.Estado = PictureBoxToolsNG.EstadoPeticion.Correcta)
         End If
