@@ -4,16 +4,23 @@ Imports System.Globalization
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports DeviceStandIn
+Imports ProtocoloNG.Comunicacion
 Imports ProtocoloNG.Dispositivos
 Imports ToolsNG
 Imports Xunit
 
 Public Class AsistenteCadenaTests
 
-    Shared Sub New()
-        ' A control built on the test thread would install a WinForms context that nothing pumps,
-        ' and xunit would wait on it after the test.
+    Implements IDisposable
+
+    ' A control built on the test thread would install a WinForms context that nothing pumps, and
+    ' xunit would wait on it after the test; the other test classes keep the default.
+    Public Sub New()
         WindowsFormsSynchronizationContext.AutoInstall = False
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        WindowsFormsSynchronizationContext.AutoInstall = True
     End Sub
 
     Private Shared Sub Pulsar(control As Control, boton As String)
@@ -29,17 +36,13 @@ Public Class AsistenteCadenaTests
         Return condicion()
     End Function
 
-    ''' <summary>Connects to a stand-in whose chain mode (344) is set (3 max load volume, 4 end of travel).</summary>
-    Private Shared Function Conectar(equipo As DispositivoSustituto, modo As Byte, ByRef conexion As GestionarConexion) As Dispositivo
-        Dim ajustes = GetType(GestionarConexion).Assembly.GetType("ToolsNG.My.MySettings").GetProperty("Default", BindingFlags.Public Or BindingFlags.Static).GetValue(Nothing)
-        CType(ajustes, System.Configuration.ApplicationSettingsBase)("DireccionesTcpIp") = "127.0.0.1:" & equipo.Puerto
-        conexion = New GestionarConexion
-        Dim fin As New Threading.ManualResetEventSlim
-        AddHandler conexion.ComunicacionEstablecida, Sub(s, e) fin.Set()
-        conexion.IniciarComunicacionTCPIP(True)
-        Assert.True(fin.Wait(8000))
-        Dim disp As Dispositivo = conexion.Dispositivo
+    ''' <summary>Connects to a stand-in whose chain mode (344) is set first: 3 max load volume, 4 end of travel.</summary>
+    Private Shared Function Conectar(equipo As DispositivoSustituto, modo As Byte, ByRef cnn As Conexion) As Dispositivo
         equipo.Responder(ProtocoloNG.Tramas.Trama.Crear(1, 16, 0, 0, 0, 344, 0, String.Empty, {modo, 0, 0, 0, 0}).TramaBytes)
+        cnn = Comunicacion.GetInstance().Conectar("127.0.0.1", equipo.Puerto)
+        Dim c As Conexion = cnn
+        Assert.True(Esperar(Function() c.Dispositivos.Count > 0))
+        Dim disp As Dispositivo = c.Dispositivos(0)
         disp.EnviarTrama(1, 1, 1, 0, 344, 0, {0, 0, 0, 0, 0})
         Assert.True(Esperar(Function() disp.ModuloCadena.cCADE_MODE = CInt(2 ^ modo)))
         Return disp
@@ -49,7 +52,7 @@ Public Class AsistenteCadenaTests
     Public Sub PasaDelInicioAlFinalConLaPosicionYVuelveAtras()
         Dim equipo As New DispositivoSustituto(10300)
         equipo.Iniciar()
-        Dim conexion As GestionarConexion = Nothing
+        Dim conexion As Conexion = Nothing
         Try
             Dim disp As Dispositivo = Conectar(equipo, 3, conexion)
             Dim gestor As New GestorAsistenteCadena
@@ -71,7 +74,7 @@ Public Class AsistenteCadenaTests
             Assert.Same(gestor.controlInicio, gestor.ControlActual)
             gestor.Parar()
         Finally
-            If conexion IsNot Nothing Then conexion.CerrarConexion()
+            If conexion IsNot Nothing Then conexion.Cerrar()
             equipo.Detener()
         End Try
     End Sub
@@ -82,7 +85,7 @@ Public Class AsistenteCadenaTests
     Public Sub TerminaCorrectoSoloConElValorGuardadoYConfirmado(guardar As Boolean)
         Dim equipo As New DispositivoSustituto(10300)
         equipo.Iniciar()
-        Dim conexion As GestionarConexion = Nothing
+        Dim conexion As Conexion = Nothing
         Try
             Dim disp As Dispositivo = Conectar(equipo, 4, conexion)
             Dim gestor As New GestorAsistenteCadena
@@ -102,7 +105,7 @@ Public Class AsistenteCadenaTests
             Assert.Equal(If(guardar, 1200.0F, 150.0F), BitConverter.ToSingle(equipo.Leer(340, 0), 0))
             gestor.Parar()
         Finally
-            If conexion IsNot Nothing Then conexion.CerrarConexion()
+            If conexion IsNot Nothing Then conexion.Cerrar()
             equipo.Detener()
         End Try
     End Sub
