@@ -45,7 +45,11 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
     End Sub
 
     Public Overloads Sub AplicarIdioma(ByVal idioma As System.Globalization.CultureInfo) Implements IToolsNGExpander.AplicarIdioma
-
+        Thread.CurrentThread.CurrentCulture = idioma
+        lblTitulo.Text = Traducciones.Glob.Belt_Config
+        lblAnchoCinta.Text = Traducciones.Glob.Belt_width & ":"
+        Label1.Text = Traducciones.Glob.Belt_Time
+        Label2.Text = Traducciones.Glob.Belt_Average
     End Sub
 
     Public Overloads Sub Iniciar(ByRef dispositivo As Dispositivo, Optional ByRef objetos() As Object = Nothing) Implements IToolsNGExpander.Iniciar
@@ -173,6 +177,7 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
         AddHandler _dispositivo.ModuloCinta.BeltTimeChanged, AddressOf OnBeltTimeChanged
         AddHandler _dispositivo.ModuloCinta.BeltWidthChanged, AddressOf OnBeltWidthChanged
         AddHandler _dispositivo.ModuloCinta.BeltAverageChanged, AddressOf onBeltAverageChanged
+        AddHandler _dispositivo.ModuloCinta.ComandoNoReconocido, AddressOf OnComandoConError
 
     End Sub
 

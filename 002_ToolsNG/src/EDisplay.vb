@@ -45,6 +45,9 @@ Public Class EDisplay
     End Sub
 
     Public Sub AplicarIdioma(idioma As System.Globalization.CultureInfo) Implements IToolsNGExpander.AplicarIdioma
+        Threading.Thread.CurrentThread.CurrentCulture = idioma
+        lblTitulo.Text = Traducciones.Glob.Display_configuration
+        lblTOff.Text = Traducciones.Glob.Display_time_off & ":"
     End Sub
 
     Public Sub Iniciar(ByRef dispositivo As Dispositivos.Dispositivo, Optional ByRef objetos As Object() = Nothing) Implements IToolsNGExpander.Iniciar
@@ -57,6 +60,7 @@ Public Class EDisplay
             If Not _iniciado Then
                 _iniciado = True
                 AddHandler _dispositivo.ModuloDisplay.TiempoOffDisplayChanged, AddressOf OnDisplayTiempoOff
+                AddHandler _dispositivo.ModuloDisplay.ComandoNoReconocido, AddressOf OnComandoConError
 
                 pboxTOff.Visible = False
                 _bckComprobarValores = New System.ComponentModel.BackgroundWorker
@@ -76,6 +80,7 @@ Public Class EDisplay
         If _iniciado Then
             _iniciado = False
             RemoveHandler _dispositivo.ModuloDisplay.TiempoOffDisplayChanged, AddressOf OnDisplayTiempoOff
+            RemoveHandler _dispositivo.ModuloDisplay.ComandoNoReconocido, AddressOf OnComandoConError
 
             ' Waits up to 210 ms for the worker to signal before asking it to cancel.
             If Not _tControlComprobarValores.WaitOne(TIEMPO_ESPERA_TERMINAR_WORKER) Then

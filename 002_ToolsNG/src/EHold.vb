@@ -181,10 +181,12 @@ Public Class EHold
     Private Sub AñadirManejadores()
         AddHandler _dispositivo.ModuloCadena.TiempoAdelantoChanged, AddressOf OnTiempoAdelantoChanged
         AddHandler _dispositivo.ModuloCadena.TiempoRetrasoChanged, AddressOf OnTiempoRetrasoChanged
+        AddHandler _dispositivo.ModuloCadena.ComandoNoReconocido, AddressOf OnComandoConError
     End Sub
     Private Sub EliminarManejadores()
         RemoveHandler _dispositivo.ModuloCadena.TiempoAdelantoChanged, AddressOf OnTiempoAdelantoChanged
         RemoveHandler _dispositivo.ModuloCadena.TiempoRetrasoChanged, AddressOf OnTiempoRetrasoChanged
+        RemoveHandler _dispositivo.ModuloCadena.ComandoNoReconocido, AddressOf OnComandoConError
     End Sub
     Private Sub OnTiempoAdelantoChanged(sender As Object, e As EventArgs)
         ' The raw value is in tenths of a second: 25 becomes 2.5 and shows as "2.5 s".

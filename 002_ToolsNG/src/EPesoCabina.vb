@@ -217,6 +217,7 @@ Public Class EPesoCabina
 
         'Pesaje
         AddHandler _dispositivo.ModuloPesaje.PesoCabinaChanged, AddressOf OnPesoCabinaRecibido
+        AddHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
 
         AddHandler _dispositivo.ModuloPesaje.UnidadesChanged, AddressOf GestionarPeticionPesoCabina
         AddHandler _dispositivo.ModuloPesaje.UnidadesChanged, AddressOf OnUnidadesChanged
@@ -244,6 +245,7 @@ Public Class EPesoCabina
 
         ' Pesaje
         RemoveHandler _dispositivo.ModuloPesaje.PesoCabinaChanged, AddressOf OnPesoCabinaRecibido
+        RemoveHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
 
         RemoveHandler _dispositivo.ModuloPesaje.UnidadesChanged, AddressOf GestionarPeticionPesoCabina
         RemoveHandler _dispositivo.ModuloPesaje.UnidadesChanged, AddressOf OnUnidadesChanged

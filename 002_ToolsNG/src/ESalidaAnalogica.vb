@@ -97,10 +97,12 @@ Public Class ESalidaAnalogica
     Private Sub AñadirManejadores()
         AddHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf IniciarSalidaAnalogica
         AddHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf RellenarSalidaAnalogica
+        AddHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
     End Sub
 
     Private Sub EliminarManejadores()
         RemoveHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf RellenarSalidaAnalogica
+        RemoveHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
     End Sub
 
     ''' <summary>
@@ -112,12 +114,12 @@ Public Class ESalidaAnalogica
         RemoveHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf IniciarSalidaAnalogica
 
         ' Progress bars take whole numbers, so both the scale and the values are in tenths of a
-        ' volt. A 10 V maximum gives 100.
+        ' volt (a 10 V maximum gives 100) or of a milliamp (4-20 mA gives 40-200).
         pbVolt.Maximum = _dispositivo.ValorMaxSalidaAnalogicaVoltios * 10
         pbVolt.Minimum = 0
 
-        pbMa.Maximum = _dispositivo.ValorMaxSalidaAnalogicaVoltios * 10
-        pbMa.Minimum = 0
+        pbMa.Maximum = 200
+        pbMa.Minimum = 40
 
         'Cambiamos el texto de la correspondencia en voltios
         lblValoresVolt.Text = "0-" + _dispositivo.ValorMaxSalidaAnalogicaVoltios.ToString() + " V"
@@ -189,7 +191,7 @@ Public Class ESalidaAnalogica
             miliamperios = 20
         End If
 
-        MetodosAuxiliares.AsignarValorProgressBar(voltios * 10, pbMa)
+        MetodosAuxiliares.AsignarValorProgressBar(miliamperios * 10, pbMa)
         MetodosAuxiliares.AsignarValorProgressBar(voltios * 10, pbVolt)
         MetodosAuxiliares.AsignarTextoIfNotFocused(MetodosAuxiliares.DarFormatoADecimalesConPunto(voltios, 1) + " V", lblVActual)
         MetodosAuxiliares.AsignarTextoIfNotFocused(MetodosAuxiliares.DarFormatoADecimalesConPunto(miliamperios, 1) + " mA", lblMaActual)

@@ -150,6 +150,7 @@ Public Class ETipoSensor
         RemoveHandler _dispositivo.ModuloPesaje.DiametroRTM1Changed, AddressOf OnTipoDiametroCambiado
         RemoveHandler _dispositivo.ModuloPesaje.DiametroRTM2Changed, AddressOf OnTipoDiametroCambiado
         RemoveHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
+        RemoveHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
         RemoveHandler pboxTipoSensor.ValorNoRecibido, AddressOf OnTipoSensorCambiado
         RemoveHandler pboxDiamCable.ValorNoRecibido, AddressOf OnTipoDiametroCambiado
     End Sub
@@ -163,6 +164,7 @@ Public Class ETipoSensor
             AddHandler _dispositivo.ModuloPesaje.DiametroRTM1Changed, AddressOf OnTipoDiametroCambiado
             AddHandler _dispositivo.ModuloPesaje.DiametroRTM2Changed, AddressOf OnTipoDiametroCambiado
             AddHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
+            AddHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
 
             If Not _manejadoresImagenesAñadidos Then
                 ' Timeouts reuse the change handlers, so a request with no answer updates the
@@ -387,6 +389,8 @@ Public Class ETipoSensor
             _expanderInicializado = True
 
             AñadirManejadores()
+            ' The device sets its cable types when its API arrives, before this panel starts.
+            AsignarValoresIniciales()
             OcultarPictureBox(Me)
 
             ' Cleared before each new worker starts, so a signal left over from an earlier run

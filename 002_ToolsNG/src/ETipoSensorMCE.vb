@@ -166,6 +166,9 @@ Public Class ETipoSensorMCE
                 _dispositivo.EnviarTrama(1, 1, 1, 0, 138, 0, {0, 0, 0, 0, 0}, True)
             End If
 
+            ' -1 means the available sensor types are not set yet.
+            If _dispositivo.ModuloPesaje.cPESAJE_TIPO_SENS_DISPONIBLE = -1 Then SolicitarTipoCablePorApi()
+
             System.Threading.Thread.Sleep(TIEMPO_ESPERA_ACTUALIZAR_VALORES)
             If ActualizacionSolicitada Then
                 SolicitarParametrosDispositivo()
@@ -232,6 +235,7 @@ Public Class ETipoSensorMCE
             AddHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
 
             AddHandler _dispositivo.ModuloPesaje.SuspensionChanged, AddressOf EstablecerSuspensionCambiada
+            AddHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
 
             If Not _manejadoresImagenesAñadidos Then
                 AddHandler pboxTipoSensor.ValorNoRecibido, AddressOf OnTipoSensorCambiado
@@ -373,6 +377,7 @@ Public Class ETipoSensorMCE
             RemoveHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
 
             RemoveHandler _dispositivo.ModuloPesaje.SuspensionChanged, AddressOf EstablecerSuspensionCambiada
+            RemoveHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
 
             RemoveHandler pboxTipoSensor.ValorNoRecibido, AddressOf OnTipoSensorCambiado
             RemoveHandler pboxDiamCable.ValorNoRecibido, AddressOf OnTipoDiametroCambiado

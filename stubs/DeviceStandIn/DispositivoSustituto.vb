@@ -142,7 +142,7 @@ Public Class DispositivoSustituto
         Poner(139, F(250))
         Poner(140, F(62.5F, 0))                                   ' net weight per sensor + state
         Poner(141, B(1, 140))
-        Poner(142, I(0))
+        Poner(142, I(If(pesoCabina, 5, 0)))                       ' sensor type index: 5 RTM1 (the RT's cables), 0 SWK
         Poner(143, B(0))
         Poner(144, B(0))
         Poner(146, F(70, 0))                                      ' gross weight per sensor + state

@@ -476,6 +476,12 @@ Namespace Dispositivos
                 Dim _dato() As Byte = tramaNG.CapaAplicacion.ObtenerDatos(True)
                 Dim _sensor As Sensor = Nothing
 
+                ' An error reply is reported as unrecognised and stores nothing.
+                If trama.CapaAplicacion.CodigoOperacion.Estado = ProtocoloNG.Tramas.CodigoOperacion.EstadoCodigoOperacionEnum.Err Then
+                    OnComandoNoReconocido(Me, New Delegates.ComandoEventArgs(Parent, trama, Nothing))
+                    Exit Sub
+                End If
+
                 ' _nKey is the frame index. A sensor is picked only when the index lies inside
                 ' Parent.Sensores; otherwise per-sensor frames leave the sensors untouched.
                 If Not IsNothing(Parent) AndAlso

@@ -1,0 +1,57 @@
+' Right-hand panels of the main window (sensor type, cab weight, analogue output, belt, display)
+' against the device stand-in (stubs/DeviceStandIn).
+Imports System.Windows.Forms
+Imports ProtocoloNG.Comunicacion
+Imports ProtocoloNG.Dispositivos
+Imports DeviceStandIn
+Imports ToolsNG
+Imports Xunit
+
+Public Class PanelesDerechaTests
+
+    Private Shared Function Esperar(condicion As Func(Of Boolean), Optional ms As Integer = 8000) As Boolean
+        Dim fin As DateTime = Now.AddMilliseconds(ms)
+        While Not condicion() AndAlso Now < fin
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+        Return condicion()
+    End Function
+
+    ''' <summary>Connects to a stand-in of the given API and waits for the device's API (the panels decide on it).</summary>
+    Private Shared Function Conectar(equipo As DispositivoSustituto, ByRef cnn As Conexion) As Dispositivo
+        equipo.Iniciar()
+        cnn = Comunicacion.GetInstance().Conectar("127.0.0.1", equipo.Puerto)
+        Dim c As Conexion = cnn
+        Assert.True(Esperar(Function() c.Dispositivos.Count > 0), "no device found")
+        Dim disp As Dispositivo = cnn.Dispositivos(0)
+        disp.EnviarTrama(1, 1, 1, 0, 13, 0, New Byte(4) {})
+        disp.EnviarTrama(1, 1, 1, 0, 17, 0, New Byte(4) {})
+        Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_API_MENU = equipo.Api), "API not received")
+        Return disp
+    End Function
+
+    Private Shared Function Control(Of T As Control)(panel As Control, nombre As String) As T
+        Return CType(panel.Controls.Find(nombre, True)(0), T)
+    End Function
+
+    <Fact>
+    Public Sub TipoSensorMuestraElCableDelRTYEnviaElDiametroElegido()
+        Dim equipo As New DispositivoSustituto(10308)
+        Dim cnn As Conexion = Nothing
+        Dim panel As New ETipoSensor
+        Try
+            Dim disp = Conectar(equipo, cnn)
+            panel.Iniciar(disp)
+            Dim tipo = Control(Of ComboBox)(panel, "cboxTipoSensor"), diam = Control(Of ComboBox)(panel, "cboxDiamCable")
+            Assert.True(Esperar(Function() "RTM1".Equals(tipo.SelectedItem) AndAlso "5".Equals(diam.SelectedItem)), "type/diameter not shown: " & CStr(tipo.SelectedItem) & "/" & CStr(diam.SelectedItem))
+            diam.SelectedItem = "8"
+            Assert.True(Esperar(Function() equipo.Leer(149, 0)(0) = ModuloPesaje.DiametrosRTM1Enum.D8), "diameter not written")
+        Finally
+            panel.Parar()
+            If cnn IsNot Nothing Then cnn.Cerrar()
+            equipo.Detener()
+        End Try
+    End Sub
+
+End Class
