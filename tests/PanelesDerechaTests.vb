@@ -54,4 +54,30 @@ Public Class PanelesDerechaTests
         End Try
     End Sub
 
+    ''' <summary>250 kg against a full-load level of 500 kg: half scale on the 10 V and 4-20 mA outputs.</summary>
+    <Fact>
+    Public Sub SalidaAnalogicaDaVoltiosYMiliamperiosDelPesoYElNivel()
+        Dim equipo As New DispositivoSustituto(10300)
+        Dim cnn As Conexion = Nothing
+        Dim panel As New ESalidaAnalogica
+        Try
+            Dim disp = Conectar(equipo, cnn)
+            Dim nivel = BitConverter.GetBytes(500.0F)
+            disp.EnviarTrama(1, 0, 1, 0, 63, 0, {nivel(0), nivel(1), nivel(2), nivel(3), 0})
+            disp.EnviarTrama(1, 1, 1, 0, 66, 0, New Byte(4) {})
+            Assert.True(Esperar(Function() disp.Alarmas.Count = 4), "alarms not created")
+            disp.EnviarTrama(1, 1, 1, 0, 63, 0, New Byte(4) {})
+            Assert.True(Esperar(Function() disp.Alarmas(0).cALARM_NIVEL = 500), "level not read")
+            panel.Iniciar(disp)
+            Dim v = Control(Of Label)(panel, "lblVActual"), ma = Control(Of Label)(panel, "lblMaActual")
+            Assert.True(Esperar(Function() v.Text = "5.0 V" AndAlso ma.Text = "12.0 mA"), v.Text & " / " & ma.Text)
+            Assert.Equal(120, Control(Of ProgressBar)(panel, "pbMa").Value)
+            Assert.Equal(50, Control(Of ProgressBar)(panel, "pbVolt").Value)
+        Finally
+            panel.Parar()
+            If cnn IsNot Nothing Then cnn.Cerrar()
+            equipo.Detener()
+        End Try
+    End Sub
+
 End Class
