@@ -13,6 +13,10 @@ Module GestorFuentes
     Public Function GetFont(tamaño As Single, estilo As FontStyle) As Font
         CargarFuente()
         ' The collection holds only the embedded font, so Families(0) is that font.
+        ' Mono's libgdiplus draws a font made from a private family as empty boxes, so an installed
+        ' font of the same name is used when there is one (Debian: fonts-dseg).
+        Dim instalada As New Font(_pfc.Families(0).Name, tamaño, estilo)
+        If instalada.Name = _pfc.Families(0).Name Then Return instalada
         Return New Font(_pfc.Families(0), tamaño, estilo)
     End Function
 
