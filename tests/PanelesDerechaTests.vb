@@ -31,6 +31,14 @@ Public Class PanelesDerechaTests
         Return disp
     End Function
 
+    ''' <summary>Stops the panel and lets its polling worker end before the connection closes, so no request goes out on it afterwards.</summary>
+    Private Shared Sub Cerrar(panel As IToolsNGExpander, cnn As Conexion, equipo As DispositivoSustituto)
+        panel.Parar()
+        Threading.Thread.Sleep(600)
+        If cnn IsNot Nothing Then cnn.Cerrar()
+        equipo.Detener()
+    End Sub
+
     Private Shared Function Control(Of T As Control)(panel As Control, nombre As String) As T
         Return CType(panel.Controls.Find(nombre, True)(0), T)
     End Function
@@ -48,9 +56,7 @@ Public Class PanelesDerechaTests
             diam.SelectedItem = "8"
             Assert.True(Esperar(Function() equipo.Leer(149, 0)(0) = ModuloPesaje.DiametrosRTM1Enum.D8), "diameter not written")
         Finally
-            panel.Parar()
-            If cnn IsNot Nothing Then cnn.Cerrar()
-            equipo.Detener()
+            Cerrar(panel, cnn, equipo)
         End Try
     End Sub
 
@@ -74,9 +80,7 @@ Public Class PanelesDerechaTests
             Assert.Equal(120, Control(Of ProgressBar)(panel, "pbMa").Value)
             Assert.Equal(50, Control(Of ProgressBar)(panel, "pbVolt").Value)
         Finally
-            panel.Parar()
-            If cnn IsNot Nothing Then cnn.Cerrar()
-            equipo.Detener()
+            Cerrar(panel, cnn, equipo)
         End Try
     End Sub
 
@@ -98,9 +102,7 @@ Public Class PanelesDerechaTests
             intro.Invoke(panel, {caja, New KeyEventArgs(Keys.Enter)})
             Assert.True(Esperar(Function() BitConverter.ToInt32(equipo.Leer(167, 0), 0) = 120), "off-time not written")
         Finally
-            panel.Parar()
-            If cnn IsNot Nothing Then cnn.Cerrar()
-            equipo.Detener()
+            Cerrar(panel, cnn, equipo)
         End Try
     End Sub
 
