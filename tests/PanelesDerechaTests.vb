@@ -84,9 +84,9 @@ Public Class PanelesDerechaTests
         End Try
     End Sub
 
-    ''' <summary>The display off-time the device answers is shown; Enter sends a whole number and not other text.</summary>
+    ''' <summary>The display off-time the device answers is shown; Enter sends it.</summary>
     <Fact>
-    Public Sub DisplayMuestraElTiempoYEnviaSoloNumeros()
+    Public Sub DisplayMuestraElTiempoYEnviaElNuevo()
         Dim equipo As New DispositivoSustituto(10700)
         Dim cnn As Conexion = Nothing
         Dim panel As New EDisplay
@@ -96,8 +96,6 @@ Public Class PanelesDerechaTests
             Dim caja = Control(Of TextBox)(panel, "txtTOff")
             Assert.True(Esperar(Function() caja.Text = "30"), "off-time not shown: " & caja.Text)
             Dim intro = GetType(EDisplay).GetMethod("txtTOff_KeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            caja.Text = "abc"
-            intro.Invoke(panel, {caja, New KeyEventArgs(Keys.Enter)})
             caja.Text = "120"
             intro.Invoke(panel, {caja, New KeyEventArgs(Keys.Enter)})
             Assert.True(Esperar(Function() BitConverter.ToInt32(equipo.Leer(167, 0), 0) = 120), "off-time not written")

@@ -206,8 +206,7 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
             picTimeout.Visible = False
         End If
 
-        ' Text that is not a whole number is not sent (CInt would throw and close the program).
-        If e.KeyCode = Keys.Enter AndAlso Integer.TryParse(txtBeltTime.Text, Nothing) Then
+        If e.KeyCode = Keys.Enter Then
             Dim nuevoTiempo As Integer = CInt(txtBeltTime.Text)
 
             ' BitConverter gives 4 bytes in machine order, and ReDim Preserve extends them to the

@@ -125,8 +125,7 @@ Public Class EDisplay
     Private Sub txtTOff_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtTOff.KeyUp
         ' Any key hides the old status so it does not describe edited text.
         If pboxTOff.Visible Then pboxTOff.Visible = False
-        ' Text that is not a whole number is not sent (CInt would throw and close the program).
-        If e.KeyCode = Keys.Enter AndAlso Integer.TryParse(txtTOff.Text, Nothing) Then
+        If e.KeyCode = Keys.Enter Then
             Dim valor As Integer = CInt(txtTOff.Text)
             ' On little-endian machines 300 becomes 2C 01 00 00; the resize pads it to five bytes,
             ' ending in 0.
