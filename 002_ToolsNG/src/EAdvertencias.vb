@@ -104,6 +104,7 @@ Public Class EAdvertencias
 
     Private Sub EliminarManejadores()
         RemoveHandler _dispositivo.ModuloInfo.STAAvisosChanged, AddressOf Me.OnAdvertenciaDetectada
+        RemoveHandler _dispositivo.ModuloInfo.ComandoNoReconocido, AddressOf OnComandoConError
     End Sub
 
     Private Sub OnAdvertenciaDetectada(sender As Object, e As ProtocoloNG.Delegates.ComandoEventArgs)
@@ -166,6 +167,7 @@ Public Class EAdvertencias
 
         ' Removed again in Parar through EliminarManejadores. Dispose calls Parar.
         AddHandler _dispositivo.ModuloInfo.STAAvisosChanged, AddressOf Me.OnAdvertenciaDetectada
+        AddHandler _dispositivo.ModuloInfo.ComandoNoReconocido, New ProtocoloNG.Delegates.ComandoRecibidoEventHandler(AddressOf OnComandoConError)
         expAdv.Collapse()
 
         'Mostramos el expander solo si hay advertencias o errores

@@ -88,6 +88,7 @@ Public Class EError
     ''' </summary>
     Private Sub AñadirManejadores()
         AddHandler _dispositivo.ModuloInfo.STAErroresChanged, AddressOf OnErrorDetectectado
+        AddHandler _dispositivo.ModuloInfo.ComandoNoReconocido, New Delegates.ComandoRecibidoEventHandler(AddressOf OnComandoConError)
     End Sub
 
     ''' <summary>
@@ -95,6 +96,7 @@ Public Class EError
     ''' </summary>
     Private Sub EliminarManejadores()
         RemoveHandler _dispositivo.ModuloInfo.STAErroresChanged, AddressOf OnErrorDetectectado
+        RemoveHandler _dispositivo.ModuloInfo.ComandoNoReconocido, AddressOf OnComandoConError
         Thread.Sleep(25)
     End Sub
 

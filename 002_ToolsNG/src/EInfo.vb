@@ -193,6 +193,7 @@ Public Class EInfo
         RemoveHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf OnPesoActualChanged_Async
         RemoveHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
         RemoveHandler picDir.ValorNoRecibido, AddressOf OnDireccionCambiada
+        RemoveHandler _dispositivo.ModuloInfo.ComandoNoReconocido, AddressOf OnComandoConError
     End Sub
 
     Private Sub AñadirManejadores()
@@ -204,6 +205,7 @@ Public Class EInfo
         ' displayed. From then on both the weight and the belt average update lblPeso.
         AddHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf IniciarSolicitudPesoActual
         AddHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
+        AddHandler _dispositivo.ModuloInfo.ComandoNoReconocido, New ProtocoloNG.Delegates.ComandoRecibidoEventHandler(AddressOf OnComandoConError)
         ' Stops the picDir handler from being added a second time when Iniciar runs again.
         If Not _manejadoresImgAñadidos Then
             _manejadoresImgAñadidos = True

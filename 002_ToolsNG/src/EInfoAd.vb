@@ -270,6 +270,8 @@ Public Class EInfoAd
         AddHandler _dispositivo.ModuloPesaje.NumSensoresChanged, AddressOf OnNumSensoresChanged
         AddHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
         AddHandler _dispositivo.ModuloInfo.TiempoApagadoChanged, AddressOf OnTiempoApagadoChanged
+        AddHandler _dispositivo.ModuloInfo.ComandoNoReconocido, New Delegates.ComandoRecibidoEventHandler(AddressOf OnComandoConError)
+        AddHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, New Delegates.ComandoRecibidoEventHandler(AddressOf OnComandoConError)
 
         ' ValorNoRecibido goes to the same handlers as a real reply, so a request that gets no
         ' answer also ends with the icon and the box updated.
@@ -294,6 +296,8 @@ Public Class EInfoAd
         RemoveHandler picFPeso.ValorNoRecibido, AddressOf OnFrecuenciaPesoRecibida
         RemoveHandler pboxNumSenSV.ValorNoRecibido, AddressOf OnNumSensoresChanged
         RemoveHandler _dispositivo.ModuloInfo.TiempoApagadoChanged, AddressOf OnTiempoApagadoChanged
+        RemoveHandler _dispositivo.ModuloInfo.ComandoNoReconocido, AddressOf OnComandoConError
+        RemoveHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
     End Sub
 
     ''' <summary>
@@ -316,7 +320,7 @@ Public Class EInfoAd
             txtSw.Text = _dispositivo.ModuloInfo.cINFO_FIRMWARE_VER_toString
         End If
 
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, Comando.Pesaje.cPESAJE_FRE_PESO_ACT.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_FRE_PESO_ACT.ToString) Then
             txtFPeso.Text = _dispositivo.ModuloPesaje.cPESAJE_FRE_PESO_ACT.ToString
 
             If _dispositivo.ModuloPesaje.cPESAJE_FRE_PESO_ACT = 0 Then

@@ -363,6 +363,7 @@ Public Class EPesaje
         End If
 
         AddHandler _dispositivo.ModuloPesaje.PesajeCellChanged, AddressOf OnCellChanged
+        AddHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, New ComandoRecibidoEventHandler(AddressOf OnComandoConError)
 
         If _dispositivo.PoseeCables Then
             AddHandler _dispositivo.ModuloPesaje.TipoSensorChanged, AddressOf SolicitarCell
@@ -384,6 +385,7 @@ Public Class EPesaje
         RemoveHandler picUnidades.ValorNoRecibido, AddressOf OnUnidadesCambiadas
         RemoveHandler picSuspension.ValorNoRecibido, AddressOf OnSuspensionChanged
         RemoveHandler _dispositivo.ModuloPesaje.PesajeCellChanged, AddressOf OnCellChanged
+        RemoveHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
 
         If _dispositivo.PoseeLoad Then
             RemoveHandler _dispositivo.ModuloPesaje.PesajePeso1Changed, AddressOf OnLoadChanged

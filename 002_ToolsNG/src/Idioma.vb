@@ -216,7 +216,7 @@ Public Module Idioma
             Case ModuloInfo.STAErroresEnum.SensorOCelulaRota
                 Return error_sensor_celula_rota_descripcion & vbNewLine & error_sensor_celula_rota_accion
             Case ModuloInfo.STAErroresEnum.DesbordamientoNegativo
-                Return error_desbordamiento_negativo_descripcion & vbNewLine & error_desbordamiento_positivo_accion
+                Return error_desbordamiento_negativo_descripcion & vbNewLine & error_desbordamiento_negativo_accion
             Case ModuloInfo.STAErroresEnum.DesbordamientoPositivo
                 Return error_desbordamiento_positivo_descripcion & vbNewLine & error_desbordamiento_positivo_accion
             Case ModuloInfo.STAErroresEnum.PendienteNegativa
@@ -236,7 +236,7 @@ Public Module Idioma
             Case ModuloInfo.STAErroresEnum.SensorCadenaRota
                 Return error_celula_hw_descripcion & vbNewLine & error_celula_hw_accion
             Case ModuloInfo.STAErroresEnum.ErrorHB
-                Return error_hb_accion & vbNewLine & error_hb_descripcion
+                Return error_hb_descripcion & vbNewLine & error_hb_accion
             Case Else
                 Return error_desconocido_descripcion & vbNewLine & error_desconocido_accion
         End Select

@@ -778,7 +778,7 @@ Module InformeNG
             Case Dispositivos.ModuloInfo.STAErroresEnum.SensorOCelulaRota
                 Return Traducciones.Glob.error_sensor_celula_rota_descripcion & vbNewLine & Traducciones.Glob.error_sensor_celula_rota_accion
             Case Dispositivos.ModuloInfo.STAErroresEnum.DesbordamientoNegativo
-                Return Traducciones.Glob.error_desbordamiento_negativo_descripcion & vbNewLine & Traducciones.Glob.error_desbordamiento_positivo_accion
+                Return Traducciones.Glob.error_desbordamiento_negativo_descripcion & vbNewLine & Traducciones.Glob.error_desbordamiento_negativo_accion
             Case Dispositivos.ModuloInfo.STAErroresEnum.DesbordamientoPositivo
                 Return Traducciones.Glob.error_desbordamiento_positivo_descripcion & vbNewLine & Traducciones.Glob.error_desbordamiento_positivo_accion
             Case Dispositivos.ModuloInfo.STAErroresEnum.PendienteNegativa
@@ -798,7 +798,7 @@ Module InformeNG
             Case 2048
                 Return Traducciones.Glob.error_celula_hw_descripcion & vbNewLine & Traducciones.Glob.error_celula_hw_accion
             Case 4096
-                Return Traducciones.Glob.error_hb_accion & vbNewLine & Traducciones.Glob.error_hb_descripcion
+                Return Traducciones.Glob.error_hb_descripcion & vbNewLine & Traducciones.Glob.error_hb_accion
             Case Else
                 Return Traducciones.Glob.error_desconocido_descripcion & vbNewLine & Traducciones.Glob.error_desconocido_accion
         End Select

@@ -360,14 +360,18 @@ Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' The forced flag is cleared before the check is rerun, so a later close still asks for
-    ''' confirmation unless the check fails again. The worker is created in
-    ''' GestionarFalloComunicacionDispositivo, so that method must have run first.
+    ''' Elapsed of _timerComprobarConexPerdida: when no frame has come from the device for longer
+    ''' than the interval, the connection check runs (again). The forced flag is cleared before the
+    ''' check is rerun, so a later close still asks for confirmation unless the check fails again.
     ''' </summary>
     Private Sub ControlarEstadoConexion()
-        Dim espera As Long = DateDiff(DateInterval.Second, _fechaUltimaTramaRx, Date.Now)
-        If espera <= _timerComprobarConexPerdida.Interval Then
+        _fechaUltimaTramaRx = _dispositivo.UltimaTramaRecibida
+        Dim espera As Double = (Date.Now - _fechaUltimaTramaRx).TotalMilliseconds
+        If IsNothing(_bckComprobarConex) AndAlso espera > _timerComprobarConexPerdida.Interval Then
+            GestionarFalloComunicacionDispositivo(Nothing, Nothing)
+        ElseIf espera > _timerComprobarConexPerdida.Interval AndAlso Not _bckComprobarConex.IsBusy Then
             _desconexionForzada = False
+            _cantTramasLeidasDesconex = _dispositivo.TramasRecibidas
             _bckComprobarConex.RunWorkerAsync()
             Logger.Añadir(Logger.TipoMensaje.INFO, "ToolsNG-> Cerrando la conexión desde el timer que controla que no se reciba el evento de dispositivo desconectado...", Nothing)
         End If
@@ -384,6 +388,7 @@ Public Class frmPrincipal
         Else
             '//-> Timer que comprueba los valores recibidos al iniciar la aplicación.
             AddHandler _timerComprobarValores.Elapsed, AddressOf ComprobarValores
+            AddHandler _timerComprobarConexPerdida.Elapsed, AddressOf ControlarEstadoConexion
             AddHandler _comunicacion.ConexionTerminada, AddressOf GestionarFalloConexion
 
             If Not IsNothing(_dispositivo) Then
@@ -838,7 +843,7 @@ Public Class frmPrincipal
         If Not panelContenido.Width = anchoPDerecho Then
             panelContenido.Width = anchoPDerecho
         End If
-        If Not panelContenido.Height = (altoCtrlPrinipal + 6) Then
+        If Not panelContenido.Height = (altoCtrlPrinipal - 6) Then
             panelContenido.Height = altoCtrlPrinipal - 6
         End If
 

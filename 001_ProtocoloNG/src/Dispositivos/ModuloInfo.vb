@@ -620,6 +620,10 @@ Namespace Dispositivos
                     Dim vOK As Boolean = True
                     Dim indice As Integer = tramaNG.CapaAplicacion.Indice
                     Dim datos() As Byte = tramaNG.CapaAplicacion.ObtenerDatos(True)
+                    If trama.CapaAplicacion.CodigoOperacion.Estado = Tramas.CodigoOperacion.EstadoCodigoOperacionEnum.Err Then
+                        OnComandoNoReconocido(Me, New Delegates.ComandoEventArgs(Parent, trama, Nothing))
+                        Exit Sub
+                    End If
 
 
                     Select Case trama.CapaAplicacion.Comando

@@ -474,6 +474,10 @@ Namespace Dispositivos
                 ' y cómo funciona el equipo.
                 Dim _nKey As Integer = tramaNG.CapaAplicacion.Indice
                 Dim _dato() As Byte = tramaNG.CapaAplicacion.ObtenerDatos(True)
+                If trama.CapaAplicacion.CodigoOperacion.Estado = Tramas.CodigoOperacion.EstadoCodigoOperacionEnum.Err Then
+                    OnComandoNoReconocido(Me, New Delegates.ComandoEventArgs(Parent, trama, Nothing))
+                    Exit Sub
+                End If
                 Dim _sensor As Sensor = Nothing
 
                 ' _nKey is the frame index. A sensor is picked only when the index lies inside
