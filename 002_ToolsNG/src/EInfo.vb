@@ -147,6 +147,7 @@ Public Class EInfo
             If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_DIR_COM.ToString) Then OnDireccionCambiada(Nothing, Nothing)
             If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_SERIAL_NUMBER.ToString) Then txtId.Text = _dispositivo.ModuloInfo.cINFO_SERIAL_NUMBER.ToString
             If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.cUNIDADES.ToString) Then lblUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
+            If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, ProtocoloNG.Comando.Pesaje.cPESAJE_PESO_ACTUAL.ToString) Then OnPesoActualChanged_Async(Nothing, Nothing)
             ' The voltage is rounded to two decimals, e.g. 12.3456 is shown as 12.35.
             If _dispositivo.ValorRecibido(_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_POWER_VOLT.ToString) Then txtVoltaje.Text = Math.Round(_dispositivo.ModuloInfo.cINFO_POWER_VOLT, 2).ToString
         End If
@@ -201,8 +202,9 @@ Public Class EInfo
         AddHandler _dispositivo.ModuloInfo.DirComChanged, AddressOf OnDireccionCambiada
         AddHandler _dispositivo.ModuloPesaje.UnidadesChanged, AddressOf OnUnidadesChanged
         AddHandler _dispositivo.ModuloInfo.VoltajeChanged, AddressOf OnVoltajeDisponible
-        ' The first weight event only swaps in the real weight handlers, so the first value is not
-        ' displayed. From then on both the weight and the belt average update lblPeso.
+        ' The first weight event swaps in the real weight handlers and shows that first value (the
+        ' weight event fires only on a change, so a steady weight would otherwise never show). From
+        ' then on both the weight and the belt average update lblPeso.
         AddHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf IniciarSolicitudPesoActual
         AddHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
         AddHandler _dispositivo.ModuloInfo.ComandoNoReconocido, New ProtocoloNG.Delegates.ComandoRecibidoEventHandler(AddressOf OnComandoConError)
@@ -217,6 +219,7 @@ Public Class EInfo
         RemoveHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf IniciarSolicitudPesoActual
         AddHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf OnPesoActualChanged_Async
         AddHandler _dispositivo.ModuloCinta.BeltAverageChanged, AddressOf OnBeltAverageChanged
+        OnPesoActualChanged_Async(sender, e)
     End Sub
 
     Private Function ObtenerImagenPorApi() As Image

@@ -369,7 +369,7 @@ Public Class frmPrincipal
         Dim espera As Double = (Date.Now - _fechaUltimaTramaRx).TotalMilliseconds
         If IsNothing(_bckComprobarConex) AndAlso espera > _timerComprobarConexPerdida.Interval Then
             GestionarFalloComunicacionDispositivo(Nothing, Nothing)
-        ElseIf espera > _timerComprobarConexPerdida.Interval AndAlso Not _bckComprobarConex.IsBusy Then
+        ElseIf espera > _timerComprobarConexPerdida.Interval AndAlso Not _bckComprobarConex.IsBusy AndAlso Not _mensajeMostrado Then
             _desconexionForzada = False
             _cantTramasLeidasDesconex = _dispositivo.TramasRecibidas
             _bckComprobarConex.RunWorkerAsync()

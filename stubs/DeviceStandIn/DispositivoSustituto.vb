@@ -50,6 +50,13 @@ Public Class DispositivoSustituto
         RellenarTablaPorApi(api, direccion)
     End Sub
 
+    ''' <summary>Raw status words (cmd 9 errors, cmd 8 warnings; wire bit i is flag 2^(i+1)), sent unasked with the weight.</summary>
+    Public Sub PonerPalabrasEstado(errores As Integer, avisos As Integer)
+        SyncLock _bloqueo
+            Poner(9, I(errores)) : Poner(8, I(avisos))
+        End SyncLock
+    End Sub
+
 #Region "Tabla"
     Private Shared Function I(valor As Integer) As Byte()
         Dim b = BitConverter.GetBytes(valor)
@@ -254,6 +261,8 @@ Public Class DispositivoSustituto
         Dim temporizador As New Threading.Timer(Sub()
                                           Try
                                               enviar(Trama.Crear(Direccion, 1, 1, 0, 0, CMD_PESO_ACTUAL, 0, String.Empty, Leer(CMD_PESO_ACTUAL, 0)))
+                                              enviar(Trama.Crear(Direccion, 1, 1, 0, 0, 9, 0, String.Empty, Leer(9, 0)))
+                                              enviar(Trama.Crear(Direccion, 1, 1, 0, 0, 8, 0, String.Empty, Leer(8, 0)))
                                           Catch
                                           End Try
                                       End Sub, Nothing, PERIODO_PESO, PERIODO_PESO)

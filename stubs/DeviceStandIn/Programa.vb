@@ -1,5 +1,6 @@
 ' STAND-IN for the weighing device, not the device: entry point of the console program.
-'   mono DeviceStandIn.exe <puerto> <api> [dirección]
+'   mono DeviceStandIn.exe <puerto> <api> [dirección] [errores avisos]
+' (errores/avisos: raw status words of cmd 9 and cmd 8, sent unasked every second with the weight)
 ' Listens on 127.0.0.1:<puerto> and answers as one device (default address 16) of the model given by
 ' its API number (e.g. 10300, 10307, 10308, 10399, 10700). For a serial run:
 '   socat pty,link=/dev/ttyUSB0,raw,echo=0 tcp:127.0.0.1:<puerto>
@@ -14,6 +15,7 @@ Module Programa
             Return 2
         End If
         Dim equipo As New DispositivoSustituto(api, direccion)
+        If args.Length > 4 Then equipo.PonerPalabrasEstado(CInt(args(3)), CInt(args(4)))
         equipo.Iniciar(puerto)
         Threading.Thread.Sleep(Threading.Timeout.Infinite)
         Return 0
