@@ -30,7 +30,7 @@ Public Class PrincipalTests
         Dim fin As New Threading.ManualResetEventSlim
         AddHandler gestor.ComunicacionEstablecida, Sub(s, e) fin.Set()
         gestor.IniciarComunicacionTCPIP(True)
-        Assert.True(fin.Wait(8000))
+        Assert.True(Esperar(Function() fin.IsSet))
         Return gestor.Dispositivo
     End Function
 
@@ -91,10 +91,10 @@ Public Class PrincipalTests
         equipo.Iniciar()
         Dim gestor As GestionarConexion = Nothing
         Dim panel As EInfo = Nothing
+        Dim frm As New Form
         Try
             Dim dispositivo = Conectar(equipo, gestor)
             panel = New EInfo
-            Dim frm As New Form
             frm.Controls.Add(panel)
             frm.Show()
             panel.Iniciar(dispositivo)
@@ -112,6 +112,8 @@ Public Class PrincipalTests
             Assert.True(Esperar(Function() equipo.Leer(3, 0)(0) = 20 AndAlso dispositivo.ModuloInfo.cINFO_DIR_COM = 20))
         Finally
             If Not IsNothing(panel) Then panel.Parar()
+            Threading.Thread.Sleep(300)
+            frm.Close()
             If Not IsNothing(gestor) Then gestor.CerrarConexion()
             equipo.Detener()
         End Try
