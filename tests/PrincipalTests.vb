@@ -64,6 +64,7 @@ Public Class PrincipalTests
                 frm.Close()
             End If
             If Not IsNothing(gestor) Then gestor.CerrarConexion()
+            Esperar(Function() ProtocoloNG.Comunicacion.Comunicacion.GetInstance().Conexiones.Count = 0, 3000)
             equipo.Detener()
         End Try
     End Sub
@@ -115,6 +116,7 @@ Public Class PrincipalTests
             Threading.Thread.Sleep(300)
             frm.Close()
             If Not IsNothing(gestor) Then gestor.CerrarConexion()
+            Esperar(Function() ProtocoloNG.Comunicacion.Comunicacion.GetInstance().Conexiones.Count = 0, 3000)
             equipo.Detener()
         End Try
     End Sub
