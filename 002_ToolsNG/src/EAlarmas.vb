@@ -33,6 +33,7 @@ Public Class EAlarmas
 			' Only True has an effect: it asks every editor to request its values again.
 			If value = True Then
 				SincronizarValoresDispositivo()
+				If SolicitarUnidadesAlarmas() Then _dispositivo.EnviarTrama(1, 1, 1, 0, 135, 0, {0, 0, 0, 0, 0}, True)
 			End If
 		End Set
 	End Property
@@ -60,6 +61,8 @@ Public Class EAlarmas
 	Private Sub AñadirManejadores()
 		' If alarms are already loaded, the editors are built now instead of waiting for the
 		' event.
+		AddHandler _dispositivo.ModuloAlarma.ComandoNoReconocido, AddressOf IToolsNGExpander_OnComandoConError
+		AddHandler _dispositivo.ModuloIO.ComandoNoReconocido, AddressOf IToolsNGExpander_OnComandoConError
 		If _dispositivo.Alarmas.Count > 0 Then
 			OnAlarmasInicializadas(Nothing, Nothing)
 		Else
@@ -122,6 +125,8 @@ Public Class EAlarmas
 		' A second call does nothing until Iniciar runs again.
 		If _expanderIniciado = False Then Return
 		_expanderIniciado = False
+		RemoveHandler _dispositivo.ModuloAlarma.ComandoNoReconocido, AddressOf IToolsNGExpander_OnComandoConError
+		RemoveHandler _dispositivo.ModuloIO.ComandoNoReconocido, AddressOf IToolsNGExpander_OnComandoConError
 
 		Dim ctrlAlarma As ctrlAlarmaModif = Nothing
 		For i As Integer = 0 To panelAlarmas.Controls.Count - 1

@@ -354,6 +354,7 @@ Public Class ECadenaHold
             RemoveHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
             RemoveHandler _dispositivo.ModuloCadena.CeroCadenaAbajo, AddressOf SolicitarChCell
             RemoveHandler _dispositivo.ModuloCadena.CeroCadenaArriba, AddressOf SolicitarChCell
+            RemoveHandler _dispositivo.ModuloCadena.ComandoNoReconocido, AddressOf OnComandoConError
 
             If _manejadoresImagenesAñadidos Then
                 _manejadoresImagenesAñadidos = False
@@ -381,6 +382,7 @@ Public Class ECadenaHold
             AddHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
             AddHandler _dispositivo.ModuloCadena.CeroCadenaAbajo, AddressOf SolicitarChCell
             AddHandler _dispositivo.ModuloCadena.CeroCadenaArriba, AddressOf SolicitarChCell
+            AddHandler _dispositivo.ModuloCadena.ComandoNoReconocido, AddressOf OnComandoConError
 
             If Not _manejadoresImagenesAñadidos Then
                 _manejadoresImagenesAñadidos = True
@@ -413,7 +415,7 @@ Public Class ECadenaHold
     Private Sub AsignarValoresIniciales()
         ' The cached values shown here were read before this panel subscribed. Hold times are only
         ' filled while empty, so text the user typed is kept.
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_COMP_SW.ToString) Then txtCargaCompensada.Text = Math.Round(_dispositivo.ModuloCadena.cCADE_COMP_HW, 0)
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_COMP_SW.ToString) Then txtCargaCompensada.Text = Math.Round(_dispositivo.ModuloCadena.cCADE_COMP_SW, 0)
         If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_CELL_CH.ToString) Then txtCellCadena.Text = Math.Round(_dispositivo.ModuloCadena.cCADE_CELL_CH, 0).ToString
         ' The device stores tenths. For example, 15 is shown as "1.5", always with a dot whatever
         ' the culture.
@@ -576,7 +578,7 @@ Public Class ECadenaHold
     End Sub
 
     Private Sub OnCompensacionSW(ByVal sender As Object, ByVal e As ComandoEventArgs)
-        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_COMP_HW.ToString) Then
+        If _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_COMP_SW.ToString) Then
             Dim valor As String = txtCargaCompensada.Text
             Dim nuevoValor As Integer = Math.Round(_dispositivo.ModuloCadena.cCADE_COMP_SW)
             Dim unidades As String = lblCargaCompensadaUnd.Text

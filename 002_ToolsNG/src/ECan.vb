@@ -157,6 +157,10 @@ Public Class ECan
                 _dispositivo.EnviarTrama(1, 1, 1, Subsistema.Can, Comando.Can.cCAN_CHANGE_DET, 0, {0, 0, 0, 0, 0}, True)
             End If
 
+            If _cbDoorContactSelectedIndex = -1 Or pboxDoorContact.FechaPeticion <> Date.MinValue Then
+                _dispositivo.EnviarTrama(1, 1, 1, Subsistema.Can, Comando.Can.cCAN_CONTACT, 0, {0, 0, 0, 0, 0}, True)
+            End If
+
             If MetodosAuxiliares.IsControlNullAndNotFocused(txtCarRef, _controlConFoco) Or pboxCarRef.FechaPeticion <> Date.MinValue Then
                 _dispositivo.EnviarTrama(1, 1, 1, Subsistema.Can, Comando.Can.cCAN_CAR_REFERENCE, 0, {0, 0, 0, 0, 0}, True)
             End If

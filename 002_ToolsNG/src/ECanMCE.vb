@@ -235,6 +235,7 @@ Partial Public Class ECanMCE
             AddHandler _dispositivo.ModuloCan.EventTimerChanged, AddressOf OnEventTimerChanged
             AddHandler _dispositivo.ModuloCan.CanIdRxChanged, AddressOf OnCanIdRxChanged
             AddHandler _dispositivo.ModuloCan.CanIdTxChanged, AddressOf OnCanIdTxChanged
+            AddHandler _dispositivo.ModuloCan.ComandoNoReconocido, AddressOf OnComandoConError
             ' The flag is set once and never cleared here, so these three handlers are added at
             ' most once per instance.
             If Not _manejadoresImagenesAñadidos Then
@@ -260,6 +261,7 @@ Partial Public Class ECanMCE
         RemoveHandler _dispositivo.ModuloCan.EventTimerChanged, AddressOf OnEventTimerChanged
         RemoveHandler _dispositivo.ModuloCan.CanIdRxChanged, AddressOf OnCanIdRxChanged
         RemoveHandler _dispositivo.ModuloCan.CanIdTxChanged, AddressOf OnCanIdTxChanged
+        RemoveHandler _dispositivo.ModuloCan.ComandoNoReconocido, AddressOf OnComandoConError
 
         RemoveHandler pboxBaudRate.ValorNoRecibido, AddressOf OnBaudRateChanged
         RemoveHandler pboxLoadDetection.ValorNoRecibido, AddressOf OnLoadDetectionChanged
@@ -388,6 +390,7 @@ Partial Public Class ECanMCE
                                     {_dispositivo.ModuloCan, Comando.Can.cCAN_CHANGE_DET.ToString}}
             AñadirManejadores()
             RellenarElementosIU()
+            AsignarDatosIniciales()
             ' The worker starts only after _dispositivo and _comandosParaComprobar are set,
             ' because the loop and ValoresRecibidos read both.
             _bckComprobarValores = New ComponentModel.BackgroundWorker

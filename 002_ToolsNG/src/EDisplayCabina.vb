@@ -463,6 +463,7 @@ Public Class EDisplayCabina
 
         AddHandler _dispositivo.ModuloDisplayCabina.TipoDisplayCabinaChanged, _
                 AddressOf OnTipoDisplayCabinaRecibido
+        AddHandler _dispositivo.ModuloDisplayCabina.ComandoNoReconocido, AddressOf OnComandoConError
 
         ' This flag is never cleared in this class, so this handler is attached at most once for
         ' the life of the control.
@@ -489,6 +490,8 @@ Public Class EDisplayCabina
             AddressOf Me.ModificarSalidaLed
 
         RemoveHandler picDisplayCabina.ValorNoRecibido, AddressOf OnTipoDisplayCabinaRecibido
+        RemoveHandler _dispositivo.ModuloDisplayCabina.TipoDisplayCabinaChanged, AddressOf OnTipoDisplayCabinaRecibido
+        RemoveHandler _dispositivo.ModuloDisplayCabina.ComandoNoReconocido, AddressOf OnComandoConError
 
     End Sub
 

@@ -339,6 +339,7 @@ Public Class ESensores
 
         AddHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
         AddHandler _dispositivo.ModuloPesaje.UnidadesChanged, AddressOf AsignarUnidadMedida
+        AddHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
 
         If Not _manejadoresImagenesAñadidos Then
             AddHandler Me.pboxSensores.ValorNoRecibido, AddressOf OnNumeroDeSensoresChanged
@@ -352,6 +353,7 @@ Public Class ESensores
         RemoveHandler _dispositivo.ModuloPesaje.NumSensoresChanged, AddressOf SolicitarPesosIniciales
         RemoveHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
         RemoveHandler _dispositivo.ModuloPesaje.UnidadesChanged, AddressOf AsignarUnidadMedida
+        RemoveHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
         RemoveHandler Me.pboxSensores.ValorNoRecibido, AddressOf OnNumeroDeSensoresChanged
 
     End Sub

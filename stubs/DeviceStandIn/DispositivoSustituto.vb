@@ -168,13 +168,13 @@ Public Class DispositivoSustituto
         End If
         ' CAN (21-30)
         If can Then
-            Poner(21, B(2)) : Poner(22, B(0)) : Poner(23, B(1)) : Poner(24, B(0)) : Poner(25, B(10))
+            Poner(21, B(2)) : Poner(22, B(0)) : Poner(23, F(1.2F)) : Poner(24, B(0)) : Poner(25, B(10))
             Poner(26, B(0)) : Poner(27, I(100)) : Poner(28, B(1)) : Poner(29, I(&H181)) : Poner(30, I(&H201))
         End If
         ' Chain and hold (340-350), cab display (353, 360)
         If cadena Then
-            Poner(340, F(150)) : Poner(341, I(15)) : Poner(342, I(10)) : Poner(343, F(0))
-            Poner(344, B(1)) : Poner(349, F(0)) : Poner(350, F(0))
+            Poner(340, F(150)) : Poner(341, I(15)) : Poner(342, I(10)) : Poner(343, F(35))
+            Poner(344, B(1)) : Poner(349, F(0)) : Poner(350, F(512))
         End If
         If (menus And 16) <> 0 Then
             Poner(353, B(0)) : Poner(360, B(0))

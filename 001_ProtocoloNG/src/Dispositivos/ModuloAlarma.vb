@@ -227,6 +227,10 @@ Namespace Dispositivos
                     Dim Alarma_Rele As Alarma = Nothing     ' modulo 61,80
                     Dim isOK As Boolean = False
                     datagramModulo = trama.CapaAplicacion.ObtenerDatos(True)
+                    If trama.CapaAplicacion.CodigoOperacion.Estado = Tramas.CodigoOperacion.EstadoCodigoOperacionEnum.Err Then
+                        OnComandoNoReconocido(Me, New Delegates.ComandoEventArgs(Parent, trama, Nothing))
+                        Exit Sub
+                    End If
                     ' A frame whose Indice is past the end of Parent.Alarmas is dropped, except
                     ' 61 and 66, which never read Alarma_Rele (66 is what creates the alarms).
                     If Parent.Alarmas.Count - 1 >= trama.CapaAplicacion.Indice OrElse trama.CapaAplicacion.Comando = 61 OrElse trama.CapaAplicacion.Comando = 66 Then ' 17/07/2015

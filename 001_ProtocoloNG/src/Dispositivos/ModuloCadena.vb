@@ -199,6 +199,10 @@ Namespace Dispositivos
 
                 Dim Datos() As Byte = tramaNG.CapaAplicacion.ObtenerDatos(True)
                 Dim nIndice As Integer = CInt(tramaNG.CapaAplicacion.Indice)
+                If trama.CapaAplicacion.CodigoOperacion.Estado = Tramas.CodigoOperacion.EstadoCodigoOperacionEnum.Err Then
+                    OnComandoNoReconocido(Me, New Delegates.ComandoEventArgs(Me.Parent, trama, Nothing))
+                    Exit Sub
+                End If
 
                 Select Case trama.CapaAplicacion.Comando
 

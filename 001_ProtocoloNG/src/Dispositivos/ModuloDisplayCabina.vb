@@ -74,6 +74,7 @@ Public Class ModuloDisplayCabina
                     ' Set before the payload is read, so it is True even if reading
                     ' datosRecibidos(0) throws.
                     _tipoDisplayRecibido = True
+                    ComparteEventos = True
                     If SetIntegerValue(_tipoDisplayCabina, datosRecibidos(0)) Or IsComandoPteRecibir(trama.CapaAplicacion.Comando) Then
                         RaiseEvent TipoDisplayCabinaChanged(Me, New Delegates.ComandoEventArgs(Parent, trama, _tipoDisplayCabina))
                     End If
