@@ -310,7 +310,7 @@ Partial Class ECanMCE
         'ECanMCE
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.White
         Me.Controls.Add(Me.Expander31)
         Me.Name = "ECanMCE"
