@@ -1,0 +1,66 @@
+' Rules the chain and alarm panels rest on, through ProtocoloNG against the device stand-in
+' (stubs/DeviceStandIn).
+Imports DeviceStandIn
+Imports ProtocoloNG.Comunicacion
+Imports ProtocoloNG.Dispositivos
+Imports Xunit
+
+Public Class PanelesTests
+
+    Private Shared Function Esperar(condicion As Func(Of Boolean), Optional ms As Integer = 5000) As Boolean
+        Dim fin As DateTime = Now.AddMilliseconds(ms)
+        While Not condicion() AndAlso Now < fin
+            Threading.Thread.Sleep(50)
+        End While
+        Return condicion()
+    End Function
+
+    ''' <summary>Connects to a stand-in of the given model and runs the check with its device once the API is known.</summary>
+    Private Shared Sub ConDispositivo(api As Integer, prueba As Action(Of Dispositivo, DispositivoSustituto))
+        Dim equipo As New DispositivoSustituto(api)
+        equipo.Iniciar()
+        Dim cnn As Conexion = Comunicacion.GetInstance().Conectar("127.0.0.1", equipo.Puerto)
+        Try
+            Assert.True(Esperar(Function() cnn.Dispositivos.Count > 0), "no device found")
+            Dim disp As Dispositivo = cnn.Dispositivos(0)
+            disp.EnviarTrama(1, 1, 1, 0, 13, 0, New Byte(4) {})
+            Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_API_MENU = api), "API not received")
+            prueba(disp, equipo)
+        Finally
+            cnn.Cerrar()
+            equipo.Detener()
+        End Try
+    End Sub
+
+    ''' <summary>Alarm n is bit n of the status word (cmd 61): 5 = alarms 0 and 2 active.</summary>
+    <Fact>
+    Public Sub ElEstadoDeCadaAlarmaSaleDeSuBit()
+        ConDispositivo(10300,
+            Sub(disp, equipo)
+                disp.EnviarTrama(1, 1, 1, 0, 66, 0, New Byte(4) {})
+                Assert.True(Esperar(Function() disp.Alarmas.Count = 4), "alarms not created")
+                disp.EnviarTrama(1, 0, 1, 0, 61, 0, {5, 0, 0, 0, 0})
+                disp.EnviarTrama(1, 1, 1, 0, 61, 0, New Byte(4) {})
+                Assert.True(Esperar(Function() disp.ModuloAlarma.AlarmasStatus = 5), "status not read")
+                Assert.Equal({Alarma.Estado.Activada, 0, Alarma.Estado.Activada, 0},
+                             disp.Alarmas.Select(Function(a) a.cALARM_STATUS).ToArray())
+            End Sub)
+    End Sub
+
+    ''' <summary>A read the device answers with Err reaches the panel's OnComandoConError through its module.</summary>
+    <Theory>
+    <InlineData(340)>
+    <InlineData(61)>
+    Public Sub UnaRespuestaErrLlegaComoComandoNoReconocido(comando As Integer)
+        ' Model 10308 has neither chain nor alarms, so the stand-in answers both with Err.
+        ConDispositivo(10308,
+            Sub(disp, equipo)
+                Dim modulo As ProtocoloNG.Modulo = If(comando = 340, CType(disp.ModuloCadena, ProtocoloNG.Modulo), disp.ModuloAlarma)
+                Dim recibido As Integer = -1
+                AddHandler modulo.ComandoNoReconocido, Sub(s, e) recibido = e.Trama.CapaAplicacion.Comando
+                disp.EnviarTrama(1, 1, 1, 0, comando, 0, New Byte(4) {})
+                Assert.True(Esperar(Function() recibido = comando), "no ComandoNoReconocido")
+            End Sub)
+    End Sub
+
+End Class
