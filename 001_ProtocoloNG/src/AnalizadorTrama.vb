@@ -114,9 +114,9 @@ Friend Class AnalizadorTrama
 
   Friend ReadOnly Property SocketDstPort() As Integer
     Get
-      If Not IsNothing(_socket) And _socket.Connected Then
+      If Not IsNothing(_socket) Then
         SyncLock _socket
-          Return CType(_socket.Client.RemoteEndPoint, System.Net.IPEndPoint).Port
+          If _socket.Connected Then Return CType(_socket.Client.RemoteEndPoint, System.Net.IPEndPoint).Port
         End SyncLock
       End If
       ' Nothing here is 0 for an Integer.

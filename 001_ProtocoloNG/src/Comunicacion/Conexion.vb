@@ -478,7 +478,10 @@ Public Class Conexion
 
         ' Tratamiento de conexiones activas
         If Tipo = TipoConexionEnum.IPv4 Then
-            If _socket.Connected Then _socket.Close()
+            ' Under the lock AnalizadorTrama takes to read the endpoint of a frame already queued.
+            SyncLock _socket
+                If _socket.Connected Then _socket.Close()
+            End SyncLock
 
         ElseIf Tipo = TipoConexionEnum.SerialPort Then
             If Not IsNothing(_sp) AndAlso _sp.IsOpen Then
