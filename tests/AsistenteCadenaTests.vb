@@ -3,46 +3,22 @@
 Imports System.Globalization
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports DeviceStandIn
-Imports ProtocoloNG.Comunicacion
 Imports ProtocoloNG.Dispositivos
+Imports Tests.EntornoPrueba
 Imports ToolsNG
 Imports Xunit
 
 Public Class AsistenteCadenaTests
-
-    Implements IDisposable
-
-    ' A control built on the test thread would install a WinForms context that nothing pumps, and
-    ' xunit would wait on it after the test; the other test classes keep the default.
-    Public Sub New()
-        WindowsFormsSynchronizationContext.AutoInstall = False
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        WindowsFormsSynchronizationContext.AutoInstall = True
-    End Sub
 
     Private Shared Sub Pulsar(control As Control, boton As String)
         Dim btn As Control = control.Controls.Find(boton, True)(0)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(btn, {EventArgs.Empty})
     End Sub
 
-    Private Shared Function Esperar(condicion As Func(Of Boolean)) As Boolean
-        Dim limite As Date = Date.Now.AddSeconds(5)
-        While Not condicion() AndAlso Date.Now < limite
-            Threading.Thread.Sleep(50)
-        End While
-        Return condicion()
-    End Function
-
     ''' <summary>Connects to a stand-in whose chain mode (344) is set first: 3 max load volume, 4 end of travel.</summary>
-    Private Shared Function Conectar(equipo As DispositivoSustituto, modo As Byte, ByRef cnn As Conexion) As Dispositivo
-        equipo.Responder(ProtocoloNG.Tramas.Trama.Crear(1, 16, 0, 0, 0, 344, 0, String.Empty, {modo, 0, 0, 0, 0}).TramaBytes)
-        cnn = Comunicacion.GetInstance().Conectar("127.0.0.1", equipo.Puerto)
-        Dim c As Conexion = cnn
-        Assert.True(Esperar(Function() c.Dispositivos.Count > 0))
-        Dim disp As Dispositivo = c.Dispositivos(0)
+    Private Shared Function Conectar(entorno As EntornoPrueba, modo As Byte) As Dispositivo
+        entorno.Equipo.Responder(ProtocoloNG.Tramas.Trama.Crear(1, 16, 0, 0, 0, 344, 0, String.Empty, {modo, 0, 0, 0, 0}).TramaBytes)
+        Dim disp As Dispositivo = entorno.Conectar()
         disp.EnviarTrama(1, 1, 1, 0, 344, 0, {0, 0, 0, 0, 0})
         Assert.True(Esperar(Function() disp.ModuloCadena.cCADE_MODE = CInt(2 ^ modo)))
         Return disp
@@ -50,11 +26,8 @@ Public Class AsistenteCadenaTests
 
     <Fact>
     Public Sub PasaDelInicioAlFinalConLaPosicionYVuelveAtras()
-        Dim equipo As New DispositivoSustituto(10300)
-        equipo.Iniciar()
-        Dim conexion As Conexion = Nothing
-        Try
-            Dim disp As Dispositivo = Conectar(equipo, 3, conexion)
+        Using entorno As New EntornoPrueba(10300)
+            Dim disp As Dispositivo = Conectar(entorno, 3)
             Dim gestor As New GestorAsistenteCadena
             Dim iniciado As Boolean = False
             AddHandler gestor.controlInicio.ProcesoAsistenteCadenaIniciado, Sub(v) iniciado = v
@@ -73,21 +46,15 @@ Public Class AsistenteCadenaTests
             Pulsar(gestor.controlFinal, "btnAnt")
             Assert.Same(gestor.controlInicio, gestor.ControlActual)
             gestor.Parar()
-        Finally
-            If conexion IsNot Nothing Then conexion.Cerrar()
-            equipo.Detener()
-        End Try
+        End Using
     End Sub
 
     <Theory>
     <InlineData(True)>
     <InlineData(False)>
     Public Sub TerminaCorrectoSoloConElValorGuardadoYConfirmado(guardar As Boolean)
-        Dim equipo As New DispositivoSustituto(10300)
-        equipo.Iniciar()
-        Dim conexion As Conexion = Nothing
-        Try
-            Dim disp As Dispositivo = Conectar(equipo, 4, conexion)
+        Using entorno As New EntornoPrueba(10300)
+            Dim disp As Dispositivo = Conectar(entorno, 4)
             Dim gestor As New GestorAsistenteCadena
             Dim resultado As Boolean? = Nothing
             AddHandler gestor.AsistenteTerminado, Sub(ok) resultado = ok
@@ -102,12 +69,9 @@ Public Class AsistenteCadenaTests
             Pulsar(gestor.controlFinal, If(guardar, "btnGuardarValor", "btnSalir"))
             Assert.True(Esperar(Function() resultado.HasValue))
             Assert.Equal(guardar, resultado.Value)
-            Assert.Equal(If(guardar, 1200.0F, 150.0F), BitConverter.ToSingle(equipo.Leer(340, 0), 0))
+            Assert.Equal(If(guardar, 1200.0F, 150.0F), BitConverter.ToSingle(entorno.Equipo.Leer(340, 0), 0))
             gestor.Parar()
-        Finally
-            If conexion IsNot Nothing Then conexion.Cerrar()
-            equipo.Detener()
-        End Try
+        End Using
     End Sub
 
 End Class

@@ -1,6 +1,5 @@
 ' The installation report (InformeNG) built from a device connected to the stand-in.
 Imports System.Reflection
-Imports DeviceStandIn
 Imports ToolsNG
 Imports Xunit
 
@@ -22,23 +21,16 @@ Public Class InformeTests
     <InlineData(10300)>
     <InlineData(10700)>
     Public Sub ElInformeLlevaLosValoresDelDispositivoYLosDatosDeLaInstalacion(api As Integer)
-        Dim equipo As New DispositivoSustituto(api)
-        equipo.Iniciar()
-        Dim ajustes = CType(GetType(GestionarConexion).Assembly.GetType("ToolsNG.My.MySettings").GetProperty("Default", BindingFlags.Public Or BindingFlags.Static).GetValue(Nothing), System.Configuration.ApplicationSettingsBase)
-        ajustes("DireccionesTcpIp") = "127.0.0.1:" & equipo.Puerto
-        Dim gestor As New GestionarConexion
-        Dim fin As New Threading.ManualResetEventSlim
-        AddHandler gestor.ComunicacionEstablecida, Sub(s, e) fin.Set()
         Dim ruta = IO.Path.GetTempFileName()
-        Try
-            gestor.IniciarComunicacionTCPIP(True)
-            Assert.True(fin.Wait(8000))
+        Using entorno As New EntornoPrueba(api)
+            Dim dispositivo = entorno.ConectarConGestor()
             DatosInstalacion.Montador = "Luis Gil"
             DatosInstalacion.Observaciones = "Revision anual"
             Using fs = IO.File.Create(ruta)
-                GetType(GestionarConexion).Assembly.GetType("ToolsNG.InformeNG").GetMethod("GenerarInformeHTML", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {gestor.Dispositivo, fs, New Tension})
+                GetType(GestionarConexion).Assembly.GetType("ToolsNG.InformeNG").GetMethod("GenerarInformeHTML", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {dispositivo, fs, New Tension})
             End Using
             Dim html = IO.File.ReadAllText(ruta)
+            IO.File.Delete(ruta)
             ' Device values (API, serial number) and the installation data.
             Assert.Contains("<li class=""equipo"">api</li><li class=""signo"">=</li><li class=""valor"">" & api & "</li>", html)
             Assert.Contains("<li class=""valor"">12345</li>", html)
@@ -47,11 +39,7 @@ Public Class InformeTests
             ' The embedded style is in the page; family 103 carries the tension section with its chart.
             Assert.Contains("div.contenedor", html)
             Assert.Equal(api = 10300, html.Contains("<div id=""Tension"" class=""contenedor"">") AndAlso html.Contains("<img src=""chart.bmp""/>"))
-        Finally
-            gestor.CerrarConexion()
-            equipo.Detener()
-            IO.File.Delete(ruta)
-        End Try
+        End Using
     End Sub
 
 End Class

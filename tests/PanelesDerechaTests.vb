@@ -1,42 +1,26 @@
 ' Right-hand panels of the main window (sensor type, cab weight, analogue output, belt, display)
 ' against the device stand-in (stubs/DeviceStandIn).
 Imports System.Windows.Forms
-Imports ProtocoloNG.Comunicacion
 Imports ProtocoloNG.Dispositivos
-Imports DeviceStandIn
+Imports Tests.EntornoPrueba
 Imports ToolsNG
 Imports Xunit
 
 Public Class PanelesDerechaTests
 
-    Private Shared Function Esperar(condicion As Func(Of Boolean), Optional ms As Integer = 8000) As Boolean
-        Dim fin As DateTime = Now.AddMilliseconds(ms)
-        While Not condicion() AndAlso Now < fin
-            Application.DoEvents()
-            Threading.Thread.Sleep(50)
-        End While
-        Return condicion()
-    End Function
-
-    ''' <summary>Connects to a stand-in of the given API and waits for the device's API (the panels decide on it).</summary>
-    Private Shared Function Conectar(equipo As DispositivoSustituto, ByRef cnn As Conexion) As Dispositivo
-        equipo.Iniciar()
-        cnn = Comunicacion.GetInstance().Conectar("127.0.0.1", equipo.Puerto)
-        Dim c As Conexion = cnn
-        Assert.True(Esperar(Function() c.Dispositivos.Count > 0), "no device found")
-        Dim disp As Dispositivo = cnn.Dispositivos(0)
+    ''' <summary>Connects to the stand-in and waits for the device's API (the panels decide on it).</summary>
+    Private Shared Function Conectar(entorno As EntornoPrueba) As Dispositivo
+        Dim disp As Dispositivo = entorno.Conectar()
         disp.EnviarTrama(1, 1, 1, 0, 13, 0, New Byte(4) {})
         disp.EnviarTrama(1, 1, 1, 0, 17, 0, New Byte(4) {})
-        Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_API_MENU = equipo.Api), "API not received")
+        Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_API_MENU = entorno.Equipo.Api), "API not received")
         Return disp
     End Function
 
     ''' <summary>Stops the panel and lets its polling worker end before the connection closes, so no request goes out on it afterwards.</summary>
-    Private Shared Sub Cerrar(panel As IToolsNGExpander, cnn As Conexion, equipo As DispositivoSustituto)
+    Private Shared Sub Parar(panel As IToolsNGExpander)
         panel.Parar()
-        Threading.Thread.Sleep(600)
-        If cnn IsNot Nothing Then cnn.Cerrar()
-        equipo.Detener()
+        Pausa(600)
     End Sub
 
     Private Shared Function Control(Of T As Control)(panel As Control, nombre As String) As T
@@ -45,63 +29,61 @@ Public Class PanelesDerechaTests
 
     <Fact>
     Public Sub TipoSensorMuestraElCableDelRTYEnviaElDiametroElegido()
-        Dim equipo As New DispositivoSustituto(10308)
-        Dim cnn As Conexion = Nothing
-        Dim panel As New ETipoSensor
-        Try
-            Dim disp = Conectar(equipo, cnn)
-            panel.Iniciar(disp)
-            Dim tipo = Control(Of ComboBox)(panel, "cboxTipoSensor"), diam = Control(Of ComboBox)(panel, "cboxDiamCable")
-            Assert.True(Esperar(Function() "RTM1".Equals(tipo.SelectedItem) AndAlso "5".Equals(diam.SelectedItem)), "type/diameter not shown: " & CStr(tipo.SelectedItem) & "/" & CStr(diam.SelectedItem))
-            diam.SelectedItem = "8"
-            Assert.True(Esperar(Function() equipo.Leer(149, 0)(0) = ModuloPesaje.DiametrosRTM1Enum.D8), "diameter not written")
-        Finally
-            Cerrar(panel, cnn, equipo)
-        End Try
+        Using entorno As New EntornoPrueba(10308)
+            Dim panel As New ETipoSensor
+            Try
+                panel.Iniciar(Conectar(entorno))
+                Dim tipo = Control(Of ComboBox)(panel, "cboxTipoSensor"), diam = Control(Of ComboBox)(panel, "cboxDiamCable")
+                Assert.True(Esperar(Function() "RTM1".Equals(tipo.SelectedItem) AndAlso "5".Equals(diam.SelectedItem)), "type/diameter not shown: " & CStr(tipo.SelectedItem) & "/" & CStr(diam.SelectedItem))
+                diam.SelectedItem = "8"
+                Assert.True(Esperar(Function() entorno.Equipo.Leer(149, 0)(0) = ModuloPesaje.DiametrosRTM1Enum.D8), "diameter not written")
+            Finally
+                Parar(panel)
+            End Try
+        End Using
     End Sub
 
     ''' <summary>250 kg against a full-load level of 500 kg: half scale on the 10 V and 4-20 mA outputs.</summary>
     <Fact>
     Public Sub SalidaAnalogicaDaVoltiosYMiliamperiosDelPesoYElNivel()
-        Dim equipo As New DispositivoSustituto(10300)
-        Dim cnn As Conexion = Nothing
-        Dim panel As New ESalidaAnalogica
-        Try
-            Dim disp = Conectar(equipo, cnn)
-            Dim nivel = BitConverter.GetBytes(500.0F)
-            disp.EnviarTrama(1, 0, 1, 0, 63, 0, {nivel(0), nivel(1), nivel(2), nivel(3), 0})
-            disp.EnviarTrama(1, 1, 1, 0, 66, 0, New Byte(4) {})
-            Assert.True(Esperar(Function() disp.Alarmas.Count = 4), "alarms not created")
-            disp.EnviarTrama(1, 1, 1, 0, 63, 0, New Byte(4) {})
-            Assert.True(Esperar(Function() disp.Alarmas(0).cALARM_NIVEL = 500), "level not read")
-            panel.Iniciar(disp)
-            Dim v = Control(Of Label)(panel, "lblVActual"), ma = Control(Of Label)(panel, "lblMaActual")
-            Assert.True(Esperar(Function() v.Text = "5.0 V" AndAlso ma.Text = "12.0 mA"), v.Text & " / " & ma.Text)
-            Assert.Equal(120, Control(Of ProgressBar)(panel, "pbMa").Value)
-            Assert.Equal(50, Control(Of ProgressBar)(panel, "pbVolt").Value)
-        Finally
-            Cerrar(panel, cnn, equipo)
-        End Try
+        Using entorno As New EntornoPrueba(10300)
+            Dim panel As New ESalidaAnalogica
+            Try
+                Dim disp = Conectar(entorno)
+                Dim nivel = BitConverter.GetBytes(500.0F)
+                disp.EnviarTrama(1, 0, 1, 0, 63, 0, {nivel(0), nivel(1), nivel(2), nivel(3), 0})
+                disp.EnviarTrama(1, 1, 1, 0, 66, 0, New Byte(4) {})
+                Assert.True(Esperar(Function() disp.Alarmas.Count = 4), "alarms not created")
+                disp.EnviarTrama(1, 1, 1, 0, 63, 0, New Byte(4) {})
+                Assert.True(Esperar(Function() disp.Alarmas(0).cALARM_NIVEL = 500), "level not read")
+                panel.Iniciar(disp)
+                Dim v = Control(Of Label)(panel, "lblVActual"), ma = Control(Of Label)(panel, "lblMaActual")
+                Assert.True(Esperar(Function() v.Text = "5.0 V" AndAlso ma.Text = "12.0 mA"), v.Text & " / " & ma.Text)
+                Assert.Equal(120, Control(Of ProgressBar)(panel, "pbMa").Value)
+                Assert.Equal(50, Control(Of ProgressBar)(panel, "pbVolt").Value)
+            Finally
+                Parar(panel)
+            End Try
+        End Using
     End Sub
 
     ''' <summary>The display off-time the device answers is shown; Enter sends it.</summary>
     <Fact>
     Public Sub DisplayMuestraElTiempoYEnviaElNuevo()
-        Dim equipo As New DispositivoSustituto(10700)
-        Dim cnn As Conexion = Nothing
-        Dim panel As New EDisplay
-        Try
-            Dim disp = Conectar(equipo, cnn)
-            panel.Iniciar(disp)
-            Dim caja = Control(Of TextBox)(panel, "txtTOff")
-            Assert.True(Esperar(Function() caja.Text = "30"), "off-time not shown: " & caja.Text)
-            Dim intro = GetType(EDisplay).GetMethod("txtTOff_KeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            caja.Text = "120"
-            intro.Invoke(panel, {caja, New KeyEventArgs(Keys.Enter)})
-            Assert.True(Esperar(Function() BitConverter.ToInt32(equipo.Leer(167, 0), 0) = 120), "off-time not written")
-        Finally
-            Cerrar(panel, cnn, equipo)
-        End Try
+        Using entorno As New EntornoPrueba(10700)
+            Dim panel As New EDisplay
+            Try
+                panel.Iniciar(Conectar(entorno))
+                Dim caja = Control(Of TextBox)(panel, "txtTOff")
+                Assert.True(Esperar(Function() caja.Text = "30"), "off-time not shown: " & caja.Text)
+                Dim intro = GetType(EDisplay).GetMethod("txtTOff_KeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                caja.Text = "120"
+                intro.Invoke(panel, {caja, New KeyEventArgs(Keys.Enter)})
+                Assert.True(Esperar(Function() BitConverter.ToInt32(entorno.Equipo.Leer(167, 0), 0) = 120), "off-time not written")
+            Finally
+                Parar(panel)
+            End Try
+        End Using
     End Sub
 
 End Class

@@ -6,6 +6,7 @@ Imports ProtocoloNG
 Imports ProtocoloNG.Comunicacion
 Imports ProtocoloNG.Dispositivos
 Imports ProtocoloNG.Tramas
+Imports Tests.EntornoPrueba
 Imports Xunit
 
 ''' <summary>
@@ -91,36 +92,7 @@ End Class
 ''' </summary>
 Public Class ProtocoloTests
 
-    ''' <summary>
-    ''' Frames (BackgroundWorker.ProgressChanged) are posted here and run one by one on the test
-    ''' thread while Esperar waits, as on the program's UI thread. Mono's
-    ''' WindowsFormsSynchronizationContext cannot do this: it posts to one control made on whichever
-    ''' thread used it first, which xunit need not run this test on.
-    ''' </summary>
-    Private Class HiloDeLaPrueba
-        Inherits SynchronizationContext
-        Public ReadOnly Cola As New Concurrent.ConcurrentQueue(Of Action)
-        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
-            Cola.Enqueue(Sub() d(state))
-        End Sub
-    End Class
-
-    ''' <summary>Runs the posted frames and pumps the message loop (heartbeat timer) meanwhile.</summary>
-    Private Shared Function Esperar(condicion As Func(Of Boolean), Optional ms As Integer = 5000) As Boolean
-        Dim reloj = Stopwatch.StartNew()
-        Dim hilo = CType(SynchronizationContext.Current, HiloDeLaPrueba)
-        Dim tarea As Action = Nothing
-        Do Until condicion()
-            If reloj.ElapsedMilliseconds > ms Then Return False
-            Do While hilo.Cola.TryDequeue(tarea) : tarea() : Loop
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop
-        Return True
-    End Function
-
     Private Shared Function Conectar(dev As DispositivoSimulado) As Conexion
-        SynchronizationContext.SetSynchronizationContext(New HiloDeLaPrueba())
         Dim cnn As Conexion = Comunicacion.GetInstance().Conectar("127.0.0.1", dev.Puerto)
         Assert.NotNull(cnn)
         Return cnn
@@ -151,7 +123,7 @@ Public Class ProtocoloTests
 
     <Fact>
     Public Sub Tcp_EncuentraLosDispositivosYSusValoresLleganASusModulos()
-        Using dev As New DispositivoSimulado(New Dictionary(Of Byte, Integer) From {{&H10, 7}, {&H11, 240}})
+        Using entorno As New EntornoPrueba(), dev As New DispositivoSimulado(New Dictionary(Of Byte, Integer) From {{&H10, 7}, {&H11, 240}})
             dev.Valores(13) = BitConverter.GetBytes(103001).Concat({CByte(0)}).ToArray()
             dev.Valores(124) = BitConverter.GetBytes(12.5F).Concat({CByte(0)}).ToArray()
             dev.Valores(61) = {5, 0, 0, 0, 0}
@@ -195,7 +167,7 @@ Public Class ProtocoloTests
 
     <Fact>
     Public Sub Tcp_DispositivoCalladoSeDaPorDesconectadoYVuelve()
-        Using dev As New DispositivoSimulado(New Dictionary(Of Byte, Integer) From {{&H10, 7}})
+        Using entorno As New EntornoPrueba(), dev As New DispositivoSimulado(New Dictionary(Of Byte, Integer) From {{&H10, 7}})
             dev.Valores(124) = BitConverter.GetBytes(1.0F).Concat({CByte(0)}).ToArray()
             Dim cnn = Conectar(dev)
             cnn.DispositivoDesconectadoTimeOut = 1000
@@ -222,7 +194,7 @@ Public Class ProtocoloTests
 
     <Fact>
     Public Sub Tcp_PausarYReanudar()
-        Using dev As New DispositivoSimulado(New Dictionary(Of Byte, Integer) From {{&H10, 7}})
+        Using entorno As New EntornoPrueba(), dev As New DispositivoSimulado(New Dictionary(Of Byte, Integer) From {{&H10, 7}})
             Dim com = Comunicacion.GetInstance()
             Dim cnn = Conectar(dev)
             Dim tramas As Integer

@@ -2,21 +2,13 @@
 Imports System.IO
 Imports ProtocoloNG.Comunicacion
 Imports ProtocoloNG.Tramas
-Imports DeviceStandIn
+Imports Tests.EntornoPrueba
 Imports Xunit
 
 Public Class StandInTests
 
     Private Const API As Integer = 10300
     Private Const PUERTO_SERIE As String = "/dev/ttyUSB42"
-
-    Private Shared Function Esperar(condicion As Func(Of Boolean), Optional ms As Integer = 8000) As Boolean
-        Dim fin As DateTime = Now.AddMilliseconds(ms)
-        While Not condicion() AndAlso Now < fin
-            Threading.Thread.Sleep(50)
-        End While
-        Return condicion()
-    End Function
 
     ''' <summary>Sees the device and its API, writes the cell value (cmd 127) and reads it back.</summary>
     Private Shared Sub ComprobarEnlace(cnn As Conexion)
@@ -46,28 +38,23 @@ Public Class StandInTests
 
     <Fact>
     Public Sub ConectaPorTcp()
-        Dim equipo As New DispositivoSustituto(API)
-        equipo.Iniciar()
-        Try
-            ComprobarEnlace(Comunicacion.GetInstance().Conectar("127.0.0.1", equipo.Puerto))
-        Finally
-            equipo.Detener()
-        End Try
+        Using entorno As New EntornoPrueba(API)
+            ComprobarEnlace(Com.Conectar("127.0.0.1", entorno.Equipo.Puerto))
+        End Using
     End Sub
 
     <Fact>
     Public Sub ConectaPorPuertoSerieSobreSocat()
-        Dim equipo As New DispositivoSustituto(API)
-        equipo.Iniciar()
-        Dim socat = Process.Start(New ProcessStartInfo("socat", "pty,link=" & PUERTO_SERIE & ",raw,echo=0 tcp:127.0.0.1:" & equipo.Puerto) With {.UseShellExecute = False})
-        Try
-            Assert.True(Esperar(Function() File.Exists(PUERTO_SERIE), 3000), "socat made no " & PUERTO_SERIE)
-            ComprobarEnlace(Comunicacion.GetInstance().Conectar(PUERTO_SERIE))
-        Finally
-            If Not socat.HasExited Then socat.Kill()
-            File.Delete(PUERTO_SERIE)                    ' a killed socat leaves its link behind
-            equipo.Detener()
-        End Try
+        Using entorno As New EntornoPrueba(API)
+            Dim socat = Process.Start(New ProcessStartInfo("socat", "pty,link=" & PUERTO_SERIE & ",raw,echo=0 tcp:127.0.0.1:" & entorno.Equipo.Puerto) With {.UseShellExecute = False})
+            Try
+                Assert.True(Esperar(Function() File.Exists(PUERTO_SERIE), 3000), "socat made no " & PUERTO_SERIE)
+                ComprobarEnlace(Com.Conectar(PUERTO_SERIE))
+            Finally
+                If Not socat.HasExited Then socat.Kill()
+                File.Delete(PUERTO_SERIE)                    ' a killed socat leaves its link behind
+            End Try
+        End Using
     End Sub
 
 End Class
