@@ -1,42 +1,26 @@
 ' Rules the chain and alarm panels rest on, through ProtocoloNG against the device stand-in
 ' (stubs/DeviceStandIn).
-Imports DeviceStandIn
-Imports ProtocoloNG.Comunicacion
 Imports ProtocoloNG.Dispositivos
 Imports Xunit
+Imports Tests.EntornoPrueba
 
 Public Class PanelesTests
 
-    Private Shared Function Esperar(condicion As Func(Of Boolean), Optional ms As Integer = 5000) As Boolean
-        Dim fin As DateTime = Now.AddMilliseconds(ms)
-        While Not condicion() AndAlso Now < fin
-            Threading.Thread.Sleep(50)
-        End While
-        Return condicion()
-    End Function
-
     ''' <summary>Connects to a stand-in of the given model and runs the check with its device once the API is known.</summary>
-    Private Shared Sub ConDispositivo(api As Integer, prueba As Action(Of Dispositivo, DispositivoSustituto))
-        Dim equipo As New DispositivoSustituto(api)
-        equipo.Iniciar()
-        Dim cnn As Conexion = Comunicacion.GetInstance().Conectar("127.0.0.1", equipo.Puerto)
-        Try
-            Assert.True(Esperar(Function() cnn.Dispositivos.Count > 0), "no device found")
-            Dim disp As Dispositivo = cnn.Dispositivos(0)
+    Private Shared Sub ConDispositivo(api As Integer, prueba As Action(Of Dispositivo))
+        Using entorno As New EntornoPrueba(api)
+            Dim disp As Dispositivo = entorno.Conectar()
             disp.EnviarTrama(1, 1, 1, 0, 13, 0, New Byte(4) {})
             Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_API_MENU = api), "API not received")
-            prueba(disp, equipo)
-        Finally
-            cnn.Cerrar()
-            equipo.Detener()
-        End Try
+            prueba(disp)
+        End Using
     End Sub
 
     ''' <summary>Alarm n is bit n of the status word (cmd 61): 5 = alarms 0 and 2 active.</summary>
     <Fact>
     Public Sub ElEstadoDeCadaAlarmaSaleDeSuBit()
         ConDispositivo(10300,
-            Sub(disp, equipo)
+            Sub(disp)
                 disp.EnviarTrama(1, 1, 1, 0, 66, 0, New Byte(4) {})
                 Assert.True(Esperar(Function() disp.Alarmas.Count = 4), "alarms not created")
                 disp.EnviarTrama(1, 0, 1, 0, 61, 0, {5, 0, 0, 0, 0})
@@ -54,7 +38,7 @@ Public Class PanelesTests
     Public Sub UnaRespuestaErrLlegaComoComandoNoReconocido(comando As Integer)
         ' Model 10308 has neither chain nor alarms, so the stand-in answers both with Err.
         ConDispositivo(10308,
-            Sub(disp, equipo)
+            Sub(disp)
                 Dim modulo As ProtocoloNG.Modulo = If(comando = 340, CType(disp.ModuloCadena, ProtocoloNG.Modulo), disp.ModuloAlarma)
                 Dim recibido As Integer = -1
                 AddHandler modulo.ComandoNoReconocido, Sub(s, e) recibido = e.Trama.CapaAplicacion.Comando
