@@ -225,4 +225,18 @@ Public Class ProtocoloTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Tcp_EnlaceSinLectorSeCierraYLaDireccionQuedaLibre()
+        Using entorno As New EntornoPrueba(), dev As New DispositivoSimulado(New Dictionary(Of Byte, Integer) From {{&H10, 7}})
+            Dim cnn = Conectar(dev)
+            ' A reader already stopped (as when the device resets the link) must not keep the link
+            ' listed after a close, or every later Conectar to that address returns Nothing.
+            cnn.Pausar()
+            Assert.True(Esperar(Function() Not cnn.Listening))
+            Com.CerrarTodasConexiones()
+            Assert.True(Esperar(Function() Com.Conexiones.Count = 0, 3000))
+            Com.Cerrar(Conectar(dev))
+        End Using
+    End Sub
+
 End Class

@@ -439,12 +439,13 @@ Public Class Conexion
     End Sub
 
     Private Sub CerrarThread_Sync()
-        ' The outer check avoids taking the lock when the link is already stopped. The check
+        ' The outer check avoids taking the lock when the link is already closed. The check
         ' repeated under the lock stops a second, concurrent close from running CerrarThread again
-        ' once the first has stopped listening.
-        If Listening Then
+        ' once the first has taken the link off the list. A link whose reader has already stopped
+        ' (the device reset the socket, or Pausar) is still listed and is closed too.
+        If Comunicacion.GetInstance().Conexiones.Contains(Me) Then
             SyncLock _syncroot
-                If Listening Then CerrarThread()
+                If Comunicacion.GetInstance().Conexiones.Contains(Me) Then CerrarThread()
             End SyncLock
         End If
     End Sub
