@@ -144,9 +144,7 @@ Public Class ESalidaAnalogica
         Dim porcentaje As Single = 0
 
         'Buscamos si existe la alarma
-        Dim alarmaPesaje As Alarma = _dispositivo.Alarmas.FirstOrDefault(Function(p As Alarma) p.cALARM_NOMBRE = Alarma.TipoNombre.AlarmaDePesajemg)
-        ' No model names that alarm, so the full-load alarm gives the scale, as in the cab display's bar.
-        If IsNothing(alarmaPesaje) Then alarmaPesaje = _dispositivo.Alarmas.FirstOrDefault(Function(p As Alarma) p.cALARM_NOMBRE = Alarma.TipoNombre.Completa)
+        Dim alarmaPesaje As Alarma = _dispositivo.Alarmas.FirstOrDefault(Function(p As Alarma) p.cALARM_NOMBRE = Alarma.TipoNombre.Completa)
 
         If Not IsNothing(alarmaPesaje) Then
             'Si se ha activado la alarma, a tope con la salida

@@ -13,8 +13,6 @@ Namespace Dispositivos
       Auxiliar
       Vacía
       Destensada
-      ' Alarma de pesaje con que ToolsNG escala la salida analógica.
-      AlarmaDePesajemg
     End Enum
 
     Public Enum Estado
