@@ -86,4 +86,24 @@ Public Class PanelesDerechaTests
         End Using
     End Sub
 
+    ''' <summary>Leaving a box with text the device did not take (no number, or a count it refuses) shows the device's value again.</summary>
+    <Theory>
+    <InlineData(10304, GetType(ECan), "txtNodeId", "abc", "10")>
+    <InlineData(10500, GetType(EInfoAd), "txtNumSensSV", "2", "1")>
+    Public Sub AlSalirDeLaCajaVuelveElValorDelEquipo(api As Integer, tipo As Type, caja As String, escrito As String, delEquipo As String)
+        Using entorno As New EntornoPrueba(api)
+            Dim panel = CType(Activator.CreateInstance(tipo), Control)
+            Try
+                CType(panel, IToolsNGExpander).Iniciar(Conectar(entorno))
+                Dim texto = Control(Of TextBox)(panel, caja)
+                Assert.True(Esperar(Function() texto.Text = delEquipo), "value not shown: " & texto.Text)
+                texto.Text = escrito
+                tipo.GetMethod(caja & "_Leave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel, {texto, EventArgs.Empty})
+                Assert.Equal(delEquipo, texto.Text)
+            Finally
+                Parar(CType(panel, IToolsNGExpander))
+            End Try
+        End Using
+    End Sub
+
 End Class

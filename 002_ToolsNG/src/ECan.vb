@@ -540,10 +540,11 @@ Public Class ECan
 
     Private Sub txtNodeId_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNodeId.Leave
         Dim valor As String = txtNodeId.Text
+        Dim numero As Integer
 
-        ' Restores the device value when the field is left with different text, no write is
-        ' pending and a value has been received.
-        If Not (Not String.IsNullOrWhiteSpace(valor) AndAlso CType(valor, Byte) = _dispositivo.ModuloCan.cCAN_NODE_ID) And pboxNodeId.FechaPeticion = Date.MinValue And _dispositivo.ValorRecibido(_dispositivo.ModuloCan, Comando.Can.cCAN_NODE_ID.ToString) Then
+        ' Restores the device value when the field is left with different text (or text that is
+        ' no number), no write is pending and a value has been received.
+        If Not (Integer.TryParse(valor, numero) AndAlso numero = _dispositivo.ModuloCan.cCAN_NODE_ID) And pboxNodeId.FechaPeticion = Date.MinValue And _dispositivo.ValorRecibido(_dispositivo.ModuloCan, Comando.Can.cCAN_NODE_ID.ToString) Then
             txtNodeId.Text = _dispositivo.ModuloCan.cCAN_NODE_ID.ToString
 
             pboxNodeId.Visible = False

@@ -152,8 +152,8 @@ Public Class EInfoAd
                     txtFPeso.Text = VALOR_CANCELAR_PETICION_COMANDO
                     txtFPeso.Enabled = False
                 Case Comando.Pesaje.cPESAJE_N_SENSORES
-                    ' The sensor count is marked cancelled only for this API value.
-                    If _dispositivo.ModuloInfo.cINFO_API_MENU = 105 Then
+                    ' The sensor count is marked cancelled only for this family.
+                    If _dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = 105 Then
                         txtNumSensSV.Text = VALOR_CANCELAR_PETICION_COMANDO
                         txtNumSensSV.Enabled = False
                     End If
@@ -564,7 +564,7 @@ Public Class EInfoAd
         End If
     End Sub
     Private Sub txtNumSensSV_Leave(sender As Object, e As EventArgs) Handles txtNumSensSV.Leave
-        If Not IsNothing(_dispositivo) AndAlso _dispositivo.ModuloInfo.cINFO_API_MENU = 105 Then
+        If Not IsNothing(_dispositivo) AndAlso _dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = 105 Then
             Dim valorTxt As String = txtNumSensSV.Text
 
 
