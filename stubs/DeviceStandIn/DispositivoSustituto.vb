@@ -19,6 +19,8 @@ Public Class DispositivoSustituto
     Private Const CMD_DIR_COM As Integer = 3
     Private Const CMD_API As Integer = 13
     Private Const CMD_PESO_ACTUAL As Integer = 124
+    Private Const CMD_UNIDADES As Integer = 135
+    Private Const CMD_MODO_CADENA As Integer = 344
     ''' <summary>Milliseconds between the unsolicited current-weight frames (cmd 124).</summary>
     Private Const PERIODO_PESO As Integer = 1000
 #End Region
@@ -54,6 +56,13 @@ Public Class DispositivoSustituto
     Public Sub PonerPalabrasEstado(errores As Integer, avisos As Integer)
         SyncLock _bloqueo
             Poner(9, I(errores)) : Poner(8, I(avisos))
+        End SyncLock
+    End Sub
+
+    ''' <summary>Raw chain mode byte (cmd 344): outside 10307 the bit index, 0 Hardware, 1 Software, 2 None, 3 maximum load, 4 end of travel.</summary>
+    Public Sub PonerModoCadena(modo As Byte)
+        SyncLock _bloqueo
+            Poner(CMD_MODO_CADENA, B(modo))
         End SyncLock
     End Sub
 
@@ -102,7 +111,7 @@ Public Class DispositivoSustituto
                     Case 4                  ' Omega12_C: CAN, no relays
                         menus = 1 + 4 + 32 + 64 : alarmas = 4 : can = True
                     Case 7                  ' MCE: cables, CAN (ECanMCE), relays, hold
-                        menus = 1 + 2 + 4 + 32 + 64 : alarmas = 4 : reles = 2 : can = True
+                        menus = 1 + 2 + 4 + 32 + 64 : alarmas = 4 : reles = 4 : can = True
                     Case 8                  ' Omega12_RT: cables, cab weight, no alarms/chain
                         menus = 0 : cadena = False : pesoCabina = True
                     Case 99                 ' Custom ("OMEGA Full"): every menu
@@ -144,7 +153,7 @@ Public Class DispositivoSustituto
         Poner(125, B(5))
         Poner(127, F(1000))
         Poner(132, B(CByte(sensores)))
-        Poner(135, B(0))
+        Poner(CMD_UNIDADES, B(0))
         Poner(138, B(0))
         Poner(139, F(250))
         Poner(140, F(62.5F, 0))                                   ' net weight per sensor + state
@@ -178,10 +187,10 @@ Public Class DispositivoSustituto
             Poner(21, B(2)) : Poner(22, B(0)) : Poner(23, F(1.2F)) : Poner(24, B(0)) : Poner(25, B(10))
             Poner(26, B(0)) : Poner(27, I(100)) : Poner(28, B(1)) : Poner(29, I(&H181)) : Poner(30, I(&H201))
         End If
-        ' Chain and hold (340-350), cab display (353, 360)
+        ' Chain and hold (340-350), cab display (353, 360). The chain starts in a mode the model offers: Software, Hardware (0) on model 7.
         If cadena Then
             Poner(340, F(150)) : Poner(341, I(15)) : Poner(342, I(10)) : Poner(343, F(35))
-            Poner(344, B(1)) : Poner(349, F(0)) : Poner(350, F(512))
+            Poner(CMD_MODO_CADENA, B(If(modelo = 7, 0, 1))) : Poner(349, F(0)) : Poner(350, F(512))
         End If
         If (menus And 16) <> 0 Then
             Poner(353, B(0)) : Poner(360, B(0))
@@ -206,7 +215,8 @@ Public Class DispositivoSustituto
         End SyncLock
     End Function
 
-    ''' <summary>Stores a written value. Index 255 (all) and commands held for any index replace the command's value.</summary>
+    ''' <summary>Stores a written value. Index 255 (all) and commands held for any index replace the command's value.
+    ''' The units written with cmd 135 also go in the last byte of the weight frame (cmd 124), which carries them.</summary>
     Private Function Escribir(cmd As Integer, indice As Integer, datos As Byte()) As Boolean
         SyncLock _bloqueo
             If Not _tabla.ContainsKey(cmd) Then Return False
@@ -215,6 +225,7 @@ Public Class DispositivoSustituto
                 indice = CUALQUIER_INDICE
             End If
             _tabla(cmd)(indice) = datos
+            If cmd = CMD_UNIDADES Then _tabla(CMD_PESO_ACTUAL)(CUALQUIER_INDICE)(4) = datos(0)
             Return True
         End SyncLock
     End Function
