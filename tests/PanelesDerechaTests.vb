@@ -93,8 +93,11 @@ Public Class PanelesDerechaTests
     Public Sub AlSalirDeLaCajaVuelveElValorDelEquipo(api As Integer, tipo As Type, caja As String, escrito As String, delEquipo As String)
         Using entorno As New EntornoPrueba(api)
             Dim panel = CType(Activator.CreateInstance(tipo), Control)
+            panel.CreateControl()
             Try
-                CType(panel, IToolsNGExpander).Iniciar(Conectar(entorno))
+                Dim disp = Conectar(entorno)
+                Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_MENUS_EQUIPO_RECIBIDO), "menus not received")
+                CType(panel, IToolsNGExpander).Iniciar(disp)
                 Dim texto = Control(Of TextBox)(panel, caja)
                 Assert.True(Esperar(Function() texto.Text = delEquipo), "value not shown: " & texto.Text)
                 texto.Text = escrito
