@@ -42,6 +42,8 @@ Public Class AsistenteCadenaTests
             ' Max load volume: the last step reads 340 (150 in the stand-in's table) and shows it.
             Dim texto As Control = gestor.controlFinal.Controls.Find("lblTexto", True)(0)
             Assert.True(Esperar(Function() texto.Text.Contains("150")), texto.Text)
+            ' It shows whole: the label is as tall as the text wrapped at its width (Mono's AutoSize cut it to one line).
+            Assert.True(texto.Height >= texto.GetPreferredSize(New Drawing.Size(texto.Width, 0)).Height, texto.Size.ToString)
 
             Pulsar(gestor.controlFinal, "btnAnt")
             Assert.Same(gestor.controlInicio, gestor.ControlActual)

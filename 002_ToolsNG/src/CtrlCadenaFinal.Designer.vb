@@ -183,14 +183,13 @@ Partial Class CtrlCadenaFinal
         '
         'lblTexto
         '
-        Me.lblTexto.AutoSize = True
         Me.lblTexto.BackColor = System.Drawing.Color.Transparent
         Me.lblTexto.Font = New System.Drawing.Font("Segoe UI", 11.0!)
         Me.lblTexto.Location = New System.Drawing.Point(95, 65)
         Me.lblTexto.MaximumSize = New System.Drawing.Size(252, 0)
         Me.lblTexto.Name = "lblTexto"
         Me.lblTexto.Padding = New System.Windows.Forms.Padding(0, 0, 5, 0)
-        Me.lblTexto.Size = New System.Drawing.Size(245, 40)
+        Me.lblTexto.Size = New System.Drawing.Size(252, 77)
         Me.lblTexto.TabIndex = 183
         Me.lblTexto.Text = "Seleccione la posición inicial de la cabina:"
         '
@@ -227,13 +226,12 @@ Partial Class CtrlCadenaFinal
         '
         'lblErr
         '
-        Me.lblErr.AutoSize = True
         Me.lblErr.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Italic)
         Me.lblErr.ForeColor = System.Drawing.Color.Red
         Me.lblErr.Location = New System.Drawing.Point(121, 228)
         Me.lblErr.MaximumSize = New System.Drawing.Size(179, 0)
         Me.lblErr.Name = "lblErr"
-        Me.lblErr.Size = New System.Drawing.Size(155, 30)
+        Me.lblErr.Size = New System.Drawing.Size(179, 75)
         Me.lblErr.TabIndex = 200
         Me.lblErr.Text = "Es posible que el valor no se pueda almacenar."
         Me.lblErr.Visible = False

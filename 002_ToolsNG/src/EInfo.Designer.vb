@@ -117,7 +117,7 @@ Partial Class EInfo
         Me.lblPeso.TabIndex = 64
         Me.lblPeso.Text = "00000"
         Me.lblPeso.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.lblPeso.TopMargin = 12
+        Me.lblPeso.TopMargin = 0
         Me.lblPeso.UseCompatibleTextRendering = True
         '
         'txtId

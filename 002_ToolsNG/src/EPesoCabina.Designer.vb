@@ -63,7 +63,7 @@ Partial Class EPesoCabina
         Me.lblPesoCabinaData.TabIndex = 89
         Me.lblPesoCabinaData.Text = "00000"
         Me.lblPesoCabinaData.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.lblPesoCabinaData.TopMargin = 6
+        Me.lblPesoCabinaData.TopMargin = 0
         Me.lblPesoCabinaData.UseCompatibleTextRendering = True
         '
         'Expander31

@@ -166,9 +166,10 @@ Public Class EPesoCabina
 
         lblPesoCabinaData.Font = GestorFuentes.GetFont(50, FontStyle.Regular)
 
-        ' The label pair is centred in the control. With widths 187 and 34 in a 262 px control,
+        ' The label pair is centred in Panel1, which holds it (under Mono the font autoscale leaves
+        ' the panel narrower than the control). With widths 187 and 34 in a 262 px panel,
         ' (262 - 221) / 2 = 20.5, which becomes 20 when stored in an Integer.
-        Dim intPadding As Integer = (Me.Width - (lblPesoCabinaData.Width + lblPesoCabinaUnd.Width)) / 2
+        Dim intPadding As Integer = (Panel1.Width - (lblPesoCabinaData.Width + lblPesoCabinaUnd.Width)) / 2
 
         lblPesoCabinaData.Location = New Point(intPadding + 5, lblPesoCabinaData.Location.Y)
         ' The units label sits 3 px to the right of the value label and 1 px lower.

@@ -12,6 +12,10 @@ Module GestorFuentes
 
     Public Function GetFont(tamaño As Single, estilo As FontStyle) As Font
         CargarFuente()
+        ' The embedded font (DSEG7 Classic, as the installed one) is about 1.5 times as wide as the
+        ' font the layouts were made for, so it is asked 1.5 times smaller: "00000" at 50 pt then
+        ' takes about the 187 px that EPesoCabina's layout expects.
+        tamaño /= 1.5F
         ' The collection holds only the embedded font, so Families(0) is that font.
         ' Mono's libgdiplus draws a font made from a private family as empty boxes, so an installed
         ' font of the same name is used when there is one (Debian: fonts-dseg).
