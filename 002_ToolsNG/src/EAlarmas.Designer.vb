@@ -37,13 +37,11 @@ Partial Class EAlarmas
 		'
 		'expAlarmas
 		'
-		Me.expAlarmas.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-            Or System.Windows.Forms.AnchorStyles.Left) _
-            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
 		Me.expAlarmas.BackColor = System.Drawing.Color.Transparent
 		Me.expAlarmas.Body = Me.panelAlarmas
 		Me.expAlarmas.Controls.Add(Me.panelAlarmas)
 		Me.expAlarmas.Controls.Add(Me.PanelCabecera)
+		Me.expAlarmas.Dock = System.Windows.Forms.DockStyle.Fill
 		Me.expAlarmas.Header = Me.PanelCabecera
 		Me.expAlarmas.Location = New System.Drawing.Point(0, 0)
 		Me.expAlarmas.Name = "expAlarmas"

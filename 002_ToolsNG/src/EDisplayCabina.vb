@@ -116,6 +116,10 @@ Public Class EDisplayCabina
 
         lblCompleto.Text = traducciones.Glob.alarma_completo
         lblSobrecarga.Text = traducciones.Glob.alarma_sobrecarga
+        ' The designer placed the overload LED after "Completo"; a longer full-load text would cover it,
+        ' so the LED and its label move right of that label.
+        pboxEstadoAlSobrecarga.Left = Math.Max(pboxEstadoAlSobrecarga.Left, lblCompleto.Right + 6)
+        lblSobrecarga.Left = pboxEstadoAlSobrecarga.Right + 5
         lblTitulo.Text = traducciones.Glob.display_cabina
     End Sub
 
