@@ -38,6 +38,10 @@ Public Class frmInicio
         ' Only a GestionarConexion sender opens the main window; other senders are ignored.
         If TypeOf (sender) Is GestionarConexion Then
             Dim frm As New frmPrincipal(CType(sender, GestionarConexion).Dispositivo)
+            ' Under Mono, the end after the last form (AfterAllFormsClose) left the message loop running
+            ' when the pointer had just entered a control of this window as it closed (Cerrar, or a
+            ' dialog's Yes over it): no window, but the process went on. Its closing ends the loop here.
+            AddHandler frm.FormClosed, AddressOf Application.ExitThread
             frm.Show()
             MetodosAuxiliares.CerrarForm(Me)
         End If
