@@ -1,4 +1,4 @@
-' Right-hand panels of the main window (sensor type, cab weight, analogue output, belt, display)
+' Right-hand panels of the main window (sensor type, cab weight, analogue output, belt, display, cab display) and the CAN panel
 ' against the device stand-in (stubs/DeviceStandIn).
 Imports System.Windows.Forms
 Imports ProtocoloNG.Dispositivos
@@ -105,6 +105,64 @@ Public Class PanelesDerechaTests
                 Assert.Equal(delEquipo, texto.Text)
             Finally
                 Parar(CType(panel, IToolsNGExpander))
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>The belt panel shows the device's width and time; in a window scaled like the main one its average LED lies whole inside the panel.</summary>
+    <Fact>
+    Public Sub CintaMuestraAnchoYTiempoYElLedDeLaMediaEntero()
+        Using entorno As New EntornoPrueba(10700), ventana As New Form With {.AutoScaleDimensions = New Drawing.SizeF(7, 17), .AutoScaleMode = AutoScaleMode.Font, .Font = New Drawing.Font("Segoe UI", 9.75F)}
+            Dim panel As New ECinta With {.Dock = DockStyle.Top, .Size = New Drawing.Size(253, 141)}
+            ventana.Controls.Add(panel)
+            ventana.Show()
+            Try
+                panel.Iniciar(Conectar(entorno))
+                Dim ancho = Control(Of ComboBox)(panel, "cbAnchoCinta"), tiempo = Control(Of TextBox)(panel, "txtBeltTime")
+                Assert.True(Esperar(Function() ancho.SelectedIndex = 1 AndAlso tiempo.Text = "30"), "width/time not shown: " & ancho.SelectedIndex & "/" & tiempo.Text)
+                Dim expander = Control(Of Control)(panel, "Expander31"), led = Control(Of Control)(panel, "pboxAverage")
+                Assert.True(expander.ClientRectangle.Contains(expander.RectangleToClient(led.RectangleToScreen(led.ClientRectangle))), expander.Size.ToString)
+            Finally
+                Parar(panel)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>The cab display combo shows the type the device answers (0 = Led) on SV_2RM, which the program gives a cab display.</summary>
+    <Fact>
+    Public Sub DisplayCabinaMuestraElTipoDelEquipo()
+        Using entorno As New EntornoPrueba(10500)
+            Dim panel As New EDisplayCabina
+            Try
+                panel.Iniciar(Conectar(entorno))
+                Dim tipo = Control(Of ComboBox)(panel, "cbDisplay")
+                Assert.True(Esperar(Function() tipo.SelectedIndex = 0), "type not shown")
+            Finally
+                Parar(panel)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>The CAN load detection shows the device's value in one line of its box, and the chosen one is written.</summary>
+    <Fact>
+    Public Sub CanMuestraLaDeteccionEnteraYEscribeLaElegida()
+        Using entorno As New EntornoPrueba(10304)
+            Dim panel As New ECan
+            panel.CreateControl()
+            Try
+                Dim disp = Conectar(entorno)
+                Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_MENUS_EQUIPO_RECIBIDO), "menus not received")
+                panel.Iniciar(disp)
+                Dim deteccion = Control(Of ComboBox)(panel, "cboxLoadDetection")
+                Assert.True(Esperar(Function() disp.ModuloCan.cCAN_CHANGE_DET_toString <> ""), "value not read")
+                Assert.Equal(disp.ModuloCan.cCAN_CHANGE_DET_toString, deteccion.Text)
+                Using g = deteccion.CreateGraphics()
+                    Assert.True(g.MeasureString(deteccion.Text, deteccion.Font).Width <= deteccion.Width - SystemInformation.VerticalScrollBarWidth, deteccion.Text)
+                End Using
+                deteccion.SelectedIndex = 2
+                Assert.True(Esperar(Function() entorno.Equipo.Leer(24, 0)(0) = 2), "detection not written")
+            Finally
+                Parar(panel)
             End Try
         End Using
     End Sub

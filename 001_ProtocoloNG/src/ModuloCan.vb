@@ -32,7 +32,7 @@ Public Class ModuloCan
     End Enum
 
     Public Enum CANChangeDetectionEnum
-        <Description("Desactivada")> Desactivada = 0
+        <Description("No")> Desactivada = 0
         <Description("Baja")> Baja = 1
         <Description("Media")> Media = 2
         <Description("Alta")> Alta = 3

@@ -46,12 +46,10 @@ Partial Class ECinta
         '
         'Expander31
         '
-        Me.Expander31.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-            Or System.Windows.Forms.AnchorStyles.Left) _
-            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.Expander31.Body = Me.Panel1
         Me.Expander31.Controls.Add(Me.Panel1)
         Me.Expander31.Controls.Add(Me.panelCabecera)
+        Me.Expander31.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Expander31.Header = Me.panelCabecera
         Me.Expander31.Location = New System.Drawing.Point(0, 0)
         Me.Expander31.Name = "Expander31"

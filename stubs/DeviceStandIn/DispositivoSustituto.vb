@@ -121,8 +121,9 @@ Public Class DispositivoSustituto
                 End Select
             Case 107, 108                   ' belt family (107: clear average, no load)
                 menus = 0 : sensores = 1 : maxSensores = 1 : cadena = False : cinta = True
-            Case Else
+            Case Else                       ' cab display on VK, VKO and the 2RM (0) and Custom (99) models of the others
                 menus = 1 + 2 + 32 + 64 : alarmas = 3 : reles = 3 : sensores = 1 : maxSensores = 1
+                If familia <= 102 Or modelo = 0 Or modelo = 99 Then menus += 16
         End Select
 
         ' Info (0-19)
