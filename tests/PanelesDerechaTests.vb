@@ -17,6 +17,15 @@ Public Class PanelesDerechaTests
         Return disp
     End Function
 
+    ''' <summary>Connects, waits for the menus (the panels that poll decide on them) and starts the panel with its handles made.</summary>
+    Private Shared Function IniciarTrasLosMenus(entorno As EntornoPrueba, panel As Control) As Dispositivo
+        panel.CreateControl()
+        Dim disp = Conectar(entorno)
+        Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_MENUS_EQUIPO_RECIBIDO), "menus not received")
+        CType(panel, IToolsNGExpander).Iniciar(disp)
+        Return disp
+    End Function
+
     ''' <summary>Stops the panel and lets its polling worker end before the connection closes, so no request goes out on it afterwards.</summary>
     Private Shared Sub Parar(panel As IToolsNGExpander)
         panel.Parar()
@@ -93,11 +102,8 @@ Public Class PanelesDerechaTests
     Public Sub AlSalirDeLaCajaVuelveElValorDelEquipo(api As Integer, tipo As Type, caja As String, escrito As String, delEquipo As String)
         Using entorno As New EntornoPrueba(api)
             Dim panel = CType(Activator.CreateInstance(tipo), Control)
-            panel.CreateControl()
             Try
-                Dim disp = Conectar(entorno)
-                Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_MENUS_EQUIPO_RECIBIDO), "menus not received")
-                CType(panel, IToolsNGExpander).Iniciar(disp)
+                IniciarTrasLosMenus(entorno, panel)
                 Dim texto = Control(Of TextBox)(panel, caja)
                 Assert.True(Esperar(Function() texto.Text = delEquipo), "value not shown: " & texto.Text)
                 texto.Text = escrito
@@ -148,11 +154,8 @@ Public Class PanelesDerechaTests
     Public Sub CanMuestraLaDeteccionEnteraYEscribeLaElegida()
         Using entorno As New EntornoPrueba(10304)
             Dim panel As New ECan
-            panel.CreateControl()
             Try
-                Dim disp = Conectar(entorno)
-                Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_MENUS_EQUIPO_RECIBIDO), "menus not received")
-                panel.Iniciar(disp)
+                Dim disp = IniciarTrasLosMenus(entorno, panel)
                 Dim deteccion = Control(Of ComboBox)(panel, "cboxLoadDetection")
                 Assert.True(Esperar(Function() disp.ModuloCan.cCAN_CHANGE_DET_toString <> ""), "value not read")
                 Assert.Equal(disp.ModuloCan.cCAN_CHANGE_DET_toString, deteccion.Text)
