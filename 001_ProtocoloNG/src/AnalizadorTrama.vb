@@ -93,18 +93,14 @@ Friend Class AnalizadorTrama
   End Property
 
   ''' <summary>
-  ''' Gives the remote address only while connected with unread data. Returns Nothing when connected
-  ''' with nothing pending, and an empty string with no connected socket.
+  ''' Gives the remote address while connected, and an empty string with no connected socket.
   ''' </summary>
   Friend ReadOnly Property SocketDstIP() As String
     Get
       If Not IsNothing(_socket) Then
         SyncLock _socket
           If _socket.Connected Then
-            If _socket.Available Then
-              Return CType(_socket.Client.RemoteEndPoint, System.Net.IPEndPoint).Address.ToString
-            End If
-            Return Nothing
+            Return CType(_socket.Client.RemoteEndPoint, System.Net.IPEndPoint).Address.ToString
           End If
         End SyncLock
       End If
@@ -135,8 +131,10 @@ Friend Class AnalizadorTrama
       ' One heartbeat goes out at once; the timer then repeats it every 4.5 s.
       MandarHeartBeat()
       If _tipo = Comunicacion.Conexion.TipoConexionEnum.IPv4 Then
+        RemoveHandler _TramasWorker.DoWork, AddressOf ComprobarBufferSocket
         AddHandler _TramasWorker.DoWork, AddressOf ComprobarBufferSocket
       ElseIf _tipo = Comunicacion.Conexion.TipoConexionEnum.SerialPort Then
+        RemoveHandler _TramasWorker.DoWork, AddressOf ComprobarBufferSerialPort
         AddHandler _TramasWorker.DoWork, AddressOf ComprobarBufferSerialPort
       End If
       _TramasWorker.RunWorkerAsync()
@@ -166,7 +164,8 @@ Friend Class AnalizadorTrama
         Try
           Dim cant As Integer = _sp.BytesToRead
           Dim b(cant - 1) As Byte
-          _sp.Read(b, 0, cant)
+          Dim leidos As Integer = _sp.Read(b, 0, cant)
+          If leidos < cant Then ReDim Preserve b(leidos - 1)
           ComprobarDatos(b)
         Catch ex As Exception
           ' A failed read is swallowed; its bytes are lost and polling goes on.
