@@ -141,13 +141,15 @@ Namespace Comunicacion
                 Dim newSocket As Net.Sockets.TcpClient = Nothing
                 Dim AlreadyExists As Boolean = False
 
-                For Each cnn As Conexion In _listaConexiones
-                    ' TCP connections are identified by the name "IP:Port". A match returns
-                    ' Nothing instead of opening a second connection.
-                    If (cnn.Tipo = Conexion.TipoConexionEnum.IPv4) AndAlso (cnn.Nombre.Equals(IP & ":" & CStr(Port))) Then
-                        AlreadyExists = True
-                    End If
-                Next cnn
+                SyncLock _listaConexiones
+                    For Each cnn As Conexion In _listaConexiones
+                        ' TCP connections are identified by the name "IP:Port". A match returns
+                        ' Nothing instead of opening a second connection.
+                        If (cnn.Tipo = Conexion.TipoConexionEnum.IPv4) AndAlso (cnn.Nombre.Equals(IP & ":" & CStr(Port))) Then
+                            AlreadyExists = True
+                        End If
+                    Next cnn
+                End SyncLock
 
                 If AlreadyExists Then Return newCnn
 
@@ -158,7 +160,7 @@ Namespace Comunicacion
                 If success Then Try : newSocket.EndConnect(result) : Catch ex As Exception : success = False : End Try
                 If Not success Then
                     System.Diagnostics.Debug.WriteLine("Protocolo-> Cerrando el socket...")
-                    If Not IsNothing(newSocket) AndAlso newSocket.Connected Then newSocket.Close()
+                    If Not IsNothing(newSocket) Then newSocket.Close()
                 Else
                     newCnn = New Conexion(newSocket)
                     OnConexionEstablecida(newCnn)
@@ -314,7 +316,9 @@ Namespace Comunicacion
             Private Sub OnConexionEstablecida(ByVal conex As Conexion)
                 ' The connection is listed before the event and started only after it, so handlers
                 ' already find it in Conexiones.
-                _listaConexiones.Add(conex)
+                SyncLock _listaConexiones
+                    _listaConexiones.Add(conex)
+                End SyncLock
 
                 If conex.ThrowEvents Then
                     System.Diagnostics.Debug.WriteLine("Protocolo-> Lanzando evento de conexion establecida...")
@@ -327,7 +331,9 @@ Namespace Comunicacion
             Friend Sub OnConexionTerminada(ByVal conex As Conexion)
                 ' The connection is always removed from the list, but the event is raised only for
                 ' connections created with ThrowEvents set.
-                _listaConexiones.Remove(conex)
+                SyncLock _listaConexiones
+                    _listaConexiones.Remove(conex)
+                End SyncLock
 
                 If conex.ThrowEvents Then
                     System.Diagnostics.Debug.WriteLine("Protocolo-> Lanzando evento de conexion terminada...")
