@@ -28,7 +28,7 @@ Public Class ModuloAdc
     Public ReadOnly Property cADC_FILTRO As String
         Get
            
-            If _adcFiltro Then
+            If _adcFiltro >= 0 Then
                 Select Case _adcFiltro
                     Case 0
                         Return "Mínimo"
