@@ -106,13 +106,13 @@ Namespace Dispositivos
         Public ReadOnly Property cCADE_T1_InSeconds As Single
             Get
                 ' The device value is in tens of seconds; e.g. 3 gives 30.
-                Return _tiempoAdelantoHold * 10
+                Return CSng(_tiempoAdelantoHold) * 10
             End Get
         End Property
 
         Public ReadOnly Property cCADE_T2_InSeconds As Single
             Get
-                Return _tiempoRetrasoHold * 10
+                Return CSng(_tiempoRetrasoHold) * 10
             End Get
         End Property
 
