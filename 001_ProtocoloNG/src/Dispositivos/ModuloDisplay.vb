@@ -92,9 +92,9 @@ Public Class ModuloDisplay
     End Sub
 
     Friend Overrides Sub ProcesarComando(ByVal trama As Trama)
+        Dim old_ExistenDatos As Boolean = ExistenDatos
         Try
             tramaNG = trama
-            Dim old_ExistenDatos As Boolean = ExistenDatos
             ExistenDatos = True
             Dim datosRecibidos() As Byte = tramaNG.CapaAplicacion.ObtenerDatos(True)
             ' Decides whether the generic OnComandoRecibido also fires after the setting's own
@@ -105,6 +105,7 @@ Public Class ModuloDisplay
             ' Error frames are reported as unrecognised and return before the Select, so no stored
             ' value is touched.
             If trama.CapaAplicacion.CodigoOperacion.Estado = CodigoOperacion.EstadoCodigoOperacionEnum.Err Then
+                ExistenDatos = old_ExistenDatos
                 OnComandoNoReconocido(Me, New Delegates.ComandoEventArgs(Parent, trama, Nothing))
                 Exit Sub
             End If
@@ -162,6 +163,7 @@ Public Class ModuloDisplay
         Catch ex As Exception
             ' Exceptions are logged and only break when a debugger is attached. The frame then
             ' raises no event.
+            ExistenDatos = old_ExistenDatos
             Debug.WriteLine("AsignarTrama ModuloDisplay: " & ex.Message)
             If Debugger.IsAttached Then Debugger.Break()
         End Try
