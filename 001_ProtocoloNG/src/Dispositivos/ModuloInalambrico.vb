@@ -45,6 +45,7 @@ Namespace Dispositivos
                 ' Frames carrying an error code are reported as unrecognized and skip command
                 ' handling.
                 If (trama.CapaAplicacion.CodigoOperacion.Estado = CodigoOperacion.EstadoCodigoOperacionEnum.Err) Then
+                    Me.ExistenDatos = hayDatos
                     Me.OnComandoNoReconocido(Me, New ComandoEventArgs(Me.Parent, trama, Nothing))
                     Return
                 End If
