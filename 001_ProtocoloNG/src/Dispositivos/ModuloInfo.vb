@@ -302,7 +302,7 @@ Namespace Dispositivos
         Public ReadOnly Property IRefSolapado() As Boolean
             Get
 
-                Return _advertencias.HasFlag(STAAvisosEnum.IrefSolapado)
+                Return _advertencias <> -1 AndAlso _advertencias.HasFlag(STAAvisosEnum.IrefSolapado)
             End Get
         End Property
 
@@ -717,8 +717,8 @@ Namespace Dispositivos
                             End If
                         Case DireccionesComandosEnum.INFO_API_MENU
                             vOK = True
-                            Modulo.SetIntegerValue(_apiMenu, datos)
-                            If Modulo.SetIntegerValue(_apiMenu, datos) Or Me.IsComandoPteRecibir(trama.CapaAplicacion.Comando) Then
+                            Dim apiCambiada As Boolean = Modulo.SetIntegerValue(_apiMenu, datos)
+                            If apiCambiada Or Me.IsComandoPteRecibir(trama.CapaAplicacion.Comando) Then
                                 _apiConocida = ComprobarApi(_apiMenu)
                                 RaiseEvent ApiChanged(Me, New Delegates.ComandoEventArgs(Me.Parent, trama, Me._apiMenu))
                             End If
