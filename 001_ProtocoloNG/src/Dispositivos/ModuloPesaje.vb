@@ -703,7 +703,8 @@ Namespace Dispositivos
                     Case 147
                         NuevoDato = True
 
-                        If Not IsNothing(_sensor) Or (IsComandoPteRecibir(trama.CapaAplicacion.Comando)) Then
+                        IsComandoPteRecibir(trama.CapaAplicacion.Comando)
+                        If Not IsNothing(_sensor) Then
                             With _sensor
                                 SetSingleValue(.cPESAJE_RELATIVE_SIGNAL_SENSOR, _dato)
                             End With
@@ -955,7 +956,7 @@ Namespace Dispositivos
                 ' IsLiteral without IsInitOnly keeps Const fields and skips ReadOnly ones.
                 If campo.IsLiteral AndAlso Not campo.IsInitOnly Then
                     Dim valor As Object = campo.GetValue(Nothing)
-                    If valor.GetType() Is GetType(String) Then valores.Add(CStr(valor))
+                    valores.Add(valor.ToString())
                 End If
             Next
 
