@@ -61,10 +61,10 @@ Namespace Dispositivos
     ''' <remarks></remarks>
     Friend Overrides Sub ProcesarComando(trama As ProtocoloNG.Tramas.Trama)
 
+      ' Saved so that an unrecognised command leaves ExistenDatos as it was before this frame.
+      Dim existenDatosAnterior As Boolean = ExistenDatos
       Try
         tramaNG = trama
-        ' Saved so that an unrecognised command leaves ExistenDatos as it was before this frame.
-        Dim existenDatosAnterior As Boolean = ExistenDatos
         ExistenDatos = True
 
         Dim datos As Byte() = tramaNG.CapaAplicacion.ObtenerDatos(True)
@@ -102,6 +102,7 @@ Namespace Dispositivos
       Catch ex As Exception
         Debug.WriteLine("AsignarTrama ModuloSuma: " & ex.Message)
         If Debugger.IsAttached Then Debugger.Break()
+        ExistenDatos = existenDatosAnterior
       End Try
 
     End Sub
