@@ -88,7 +88,7 @@ Public Class CodigoOperacion
   End Property
 
   Public Overrides Function ToString() As String
-    Return Tipo + Orden + Estado
+    Return Tipo.ToString() & " " & Orden.ToString() & " " & Estado.ToString()
   End Function
 
 End Class
