@@ -27,10 +27,14 @@ Public Class ControlSensor
     Public Sub New(ByVal disp As Dispositivo, ByVal idioma As CultureInfo, ByVal indice As Integer)
         InitializeComponent()
         _dispositivo = disp
-        Me.SensorId = indice
         If Not IsNothing(idioma) Then
             AplicarIdioma(idioma)
+        Else
+            _añadir = Traducciones.Glob.annadir
+            _quitar = Traducciones.Glob.quite
+            _nombre = Traducciones.Glob.sensor
         End If
+        Me.SensorId = indice
     End Sub
 
     Public Sub Iniciar(ByVal peso As Single, ByVal desviacion As Single, ByVal diferencia As Single, ByRef unidadMedida As String)
@@ -117,14 +121,17 @@ Public Class ControlSensor
         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
         'Create a GraphicsPath.
         Dim rect As Rectangle = Me.ClientRectangle
-        Dim my_graphics_path As New Drawing2D.GraphicsPath()
+        Using my_graphics_path As New Drawing2D.GraphicsPath()
         my_graphics_path.StartFigure()
         ' With a 220x69 client area, the arc's box is x=10, y=66, 200x3. The 180° sweep from 180°
         ' traces the upper half, giving a thin curve along the bottom edge.
         my_graphics_path.AddArc(New Rectangle(rect.X + WidthAndHeight, rect.Bottom - flecha, rect.Width - (WidthAndHeight * 2), flecha), 180, 180)
 
         my_graphics_path.CloseFigure()
-        e.Graphics.FillPath(New SolidBrush(borderColor), my_graphics_path)
+        Using brocha As New SolidBrush(borderColor)
+            e.Graphics.FillPath(brocha, my_graphics_path)
+        End Using
+        End Using
     End Sub
     Public Sub ModificarVisibilidad(ByVal visib As Boolean)
         If Me.InvokeRequired Then Me.Invoke(New Action(Of Boolean)(AddressOf Me.ModificarVisibilidad), visib) : Exit Sub
