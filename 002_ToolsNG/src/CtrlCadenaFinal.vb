@@ -176,6 +176,14 @@ Public Class CtrlCadenaFinal
             End Try
         End If
 
+        If _manejadorAñadido Then
+            RemoveHandler _dispositivo.ModuloCadena.ValorMaxCadenaChanged, AddressOf AsignarValorCadenaRecibido
+        End If
+        If _manejadorGuardarAñadido Then
+            RemoveHandler _dispositivo.ModuloCadena.ValorMaxCadenaChanged, AddressOf OnValorMaxCadenaChanged
+            RemoveHandler pboxEstado.ValorNoRecibido, AddressOf OnValorMaxCadenaChanged
+        End If
+
         ' These flags are cleared so the next run shows its messages again and re-attaches the
         ' handler.
         _localizacionesModificadas = False
