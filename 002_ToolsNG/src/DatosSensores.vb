@@ -140,13 +140,13 @@ Public Class DatosSensores
 	Public Property Peso_neto_medio() As Single = 0
 	Public Property Peso_neto() As Single = 0
 	''' <summary>
-	''' The maximum starts at 0, so if all readings are negative it stays 0.
+	''' The maximum starts at Single.MinValue, so it stays there until a valid reading is found.
 	''' </summary>
-	Public Property Peso_neto_maximo() As Single = 0
+	Public Property Peso_neto_maximo() As Single = Single.MinValue
 	''' <summary>
-	''' The minimum search starts at 9999, so readings above that never replace it.
+	''' The minimum starts at Single.MaxValue, so the first valid reading replaces it.
 	''' </summary>
-	Public Property Peso_neto_minimo() As Single = 9999
+	Public Property Peso_neto_minimo() As Single = Single.MaxValue
 	Public Property Peso_neto_desviacion_valor() As Single = 0
 	Public Property Peso_neto_desviacion_porcentaje() As Single = 0
 	Public Property Peso_neto_valor_negativo() As Boolean = False
@@ -154,8 +154,8 @@ Public Class DatosSensores
 
 	Public Property Peso_bruto() As Single = 0
 	Public Property Peso_bruto_medio() As Single = 0
-	Public Property Peso_bruto_maximo() As Single = 0
-	Public Property Peso_bruto_minimo() As Single = 9999
+	Public Property Peso_bruto_maximo() As Single = Single.MinValue
+	Public Property Peso_bruto_minimo() As Single = Single.MaxValue
 	Public Property Peso_bruto_desviacion_porcentaje() As Single = 0
 	Public Property Peso_bruto_desviacion_valor() As Single = 0
 	Public Property Peso_bruto_valor_negativo() As Boolean = False
