@@ -12,7 +12,6 @@ Public Class EAjusteSensoresGrafico
     Public COLOR_VALOR_PESO_OK As Color = Color.FromArgb(99, 217, 102)
 
     Const TIEMPO_ESPERA_ACTUALIZAR_VALORES As Integer = 150
-    Const TIEMPO_ESPERA_PARAR_HILO As Integer = 200
     Const VALOR_MINIMO_REPRESENTAR_GRAFICO As Integer = 2
     Const NOMBRE_HILO_CALCULAR_VALORES As String = "HiloAjusteSensGrafico"
     Public Const NOMBRE_WORKER_VALORES_GRAF As String = "bckGestionarValoresGraf"
@@ -140,10 +139,9 @@ Public Class EAjusteSensoresGrafico
 
         MetodosAuxiliares.DetenerTimer(_timerIniciarGestionarValoresGraf)
 
-        ' Waits up to 200 ms for the running cycle to complete. The event starts unsignalled, so
-        ' if no cycle has completed since the last Reset, this waits the full time and then
-        ' cancels a busy worker.
-        If Not _tControlWorkerGrafico.WaitOne(TIEMPO_ESPERA_PARAR_HILO) Then
+        ' The cycle's end sets the event on this thread, so waiting could not see it: a worker
+        ' still busy since the last Reset is cancelled at once.
+        If Not _tControlWorkerGrafico.WaitOne(0) Then
             Try
                 If Not IsNothing(_bckGestionarValoresGrafico) AndAlso _bckGestionarValoresGrafico.IsBusy Then
                     _bckGestionarValoresGrafico.CancelAsync()
@@ -306,9 +304,6 @@ Public Class EAjusteSensoresGrafico
     Private Sub HallarValoresMaxMinGrafico(ByRef max As Integer, ByRef min As Integer, listaTmpPesos As Generic.List(Of Generic.KeyValuePair(Of Integer, Single)))
         If listaTmpPesos.Count > 0 Then
             max = listaTmpPesos.Max(Function(p) Math.Abs(p.Value))
-            If max <> 0 Then
-                max += (max * 0.3)
-            End If
 
             min = listaTmpPesos.Min(Function(p) p.Value)
         End If
@@ -360,7 +355,7 @@ Public Class EAjusteSensoresGrafico
         End If
 
         ' Cleared at the start of each cycle and set again at the end of AsignarValoresGrafico, so
-        ' Parar can wait for the cycle in progress to finish.
+        ' Parar can tell whether a cycle is in progress.
         _tControlWorkerGrafico.Reset()
 
         _datosSensores = DatosSensores.Calcular(_dispositivo)
