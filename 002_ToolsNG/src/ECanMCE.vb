@@ -236,8 +236,8 @@ Partial Public Class ECanMCE
             AddHandler _dispositivo.ModuloCan.CanIdRxChanged, AddressOf OnCanIdRxChanged
             AddHandler _dispositivo.ModuloCan.CanIdTxChanged, AddressOf OnCanIdTxChanged
             AddHandler _dispositivo.ModuloCan.ComandoNoReconocido, AddressOf OnComandoConError
-            ' The flag is set once and never cleared here, so these three handlers are added at
-            ' most once per instance.
+            ' The flag is cleared when these handlers are removed, so these three handlers are
+            ' added at most once while attached.
             If Not _manejadoresImagenesAñadidos Then
                 _manejadoresImagenesAñadidos = True
                 ' A timeout on a status icon goes to the same handler as a device change, so the
@@ -266,6 +266,7 @@ Partial Public Class ECanMCE
         RemoveHandler pboxBaudRate.ValorNoRecibido, AddressOf OnBaudRateChanged
         RemoveHandler pboxLoadDetection.ValorNoRecibido, AddressOf OnLoadDetectionChanged
         RemoveHandler pboxEventTimer.ValorNoRecibido, AddressOf OnEventTimerChanged
+        _manejadoresImagenesAñadidos = False
     End Sub
 
     Private Sub AsignarDatosIniciales()
@@ -335,19 +336,21 @@ Partial Public Class ECanMCE
         End If
         ' This stores the device value (combo index + 1), not the index, because the check in
         ' cboxBaudRate_SelectedIndexChanged uses the same scale.
-        _cbBaundRateSelectedIndex = BaudRateDispositivo
+        _cbBaundRateSelectedIndex = cboxBaudRate.SelectedIndex + 1
         cboxBaudRate.Enabled = True
     End Sub
 
     Private Sub OnEventTimerChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Dim valorTexto As Integer
+        Dim textoValido As Boolean = Integer.TryParse(txtEventTimer.Text, valorTexto)
         If (pboxEventTimer.FechaPeticion <> Nothing) And pboxEventTimer.Visible Then
             ' The state is Correct only when the text is non-empty and equals the device value. An
             ' empty box counts as Incorrect.
-            pboxEventTimer.Estado = If(Not String.IsNullOrWhiteSpace(txtEventTimer.Text) AndAlso _dispositivo.ModuloCan.cCAN_EVENT_TIMER = CInt(txtEventTimer.Text), PictureBoxToolsNG.EstadoPeticion.Correcto, PictureBoxToolsNG.EstadoPeticion.Incorrecto)
+            pboxEventTimer.Estado = If(textoValido AndAlso _dispositivo.ModuloCan.cCAN_EVENT_TIMER = valorTexto, PictureBoxToolsNG.EstadoPeticion.Correcto, PictureBoxToolsNG.EstadoPeticion.Incorrecto)
 
         End If
         ' The box is not overwritten while it has focus, so a value the user is typing is kept.
-        If Not txtEventTimer.Focused And (String.IsNullOrWhiteSpace(txtEventTimer.Text) OrElse CInt(txtEventTimer.Text) <> _dispositivo.ModuloCan.cCAN_EVENT_TIMER) Then
+        If Not txtEventTimer.Focused And (Not textoValido OrElse valorTexto <> _dispositivo.ModuloCan.cCAN_EVENT_TIMER) Then
             txtEventTimer.Text = _dispositivo.ModuloCan.cCAN_EVENT_TIMER
         End If
         txtEventTimer.Enabled = True
@@ -393,6 +396,7 @@ Partial Public Class ECanMCE
             AsignarDatosIniciales()
             ' The worker starts only after _dispositivo and _comandosParaComprobar are set,
             ' because the loop and ValoresRecibidos read both.
+            _tControlComprobarValores.Reset()
             _bckComprobarValores = New ComponentModel.BackgroundWorker
             AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
             _bckComprobarValores.WorkerSupportsCancellation = True
