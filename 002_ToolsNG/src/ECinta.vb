@@ -41,6 +41,7 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
 
     Public Sub New()
         InitializeComponent()
+        _timerLedOff.SynchronizingObject = Me
         AddHandler _timerLedOff.Elapsed, AddressOf onTimerLedOffTick
     End Sub
 
@@ -79,6 +80,7 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
         _bckComprobarValores = New ComponentModel.BackgroundWorker
         AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
         _bckComprobarValores.WorkerSupportsCancellation = True
+        _tControlComprobarValores.Reset()
         _bckComprobarValores.RunWorkerAsync()
         _iniciado = True
     End Sub
@@ -88,6 +90,9 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
     End Sub
 
     Public Overloads Sub Parar() Implements IToolsNGExpander.Parar
+        If _iniciado Then
+            QuitarManejador()
+        End If
         _iniciado = False
         ' Waits up to 210 ms, just over one 200 ms poll, for the worker's signal; cancellation is
         ' requested only if that wait times out.
@@ -173,7 +178,15 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
         cbAnchoCinta.Enabled = True
     End Sub
 
+    Private Sub QuitarManejador()
+        RemoveHandler _dispositivo.ModuloCinta.BeltTimeChanged, AddressOf OnBeltTimeChanged
+        RemoveHandler _dispositivo.ModuloCinta.BeltWidthChanged, AddressOf OnBeltWidthChanged
+        RemoveHandler _dispositivo.ModuloCinta.BeltAverageChanged, AddressOf onBeltAverageChanged
+        RemoveHandler _dispositivo.ModuloCinta.ComandoNoReconocido, AddressOf OnComandoConError
+    End Sub
+
     Private Sub AñadirManejador()
+        QuitarManejador()
         AddHandler _dispositivo.ModuloCinta.BeltTimeChanged, AddressOf OnBeltTimeChanged
         AddHandler _dispositivo.ModuloCinta.BeltWidthChanged, AddressOf OnBeltWidthChanged
         AddHandler _dispositivo.ModuloCinta.BeltAverageChanged, AddressOf onBeltAverageChanged
@@ -207,7 +220,11 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
         End If
 
         If e.KeyCode = Keys.Enter Then
-            Dim nuevoTiempo As Integer = CInt(txtBeltTime.Text)
+            Dim valorTexto As Double
+            If Not Double.TryParse(txtBeltTime.Text, valorTexto) Then
+                Exit Sub
+            End If
+            Dim nuevoTiempo As Integer = CInt(valorTexto)
 
             ' BitConverter gives 4 bytes in machine order, and ReDim Preserve extends them to the
             ' 5-byte payload used by every frame, e.g. 300 on x86 becomes {44, 1, 0, 0, 0}.
