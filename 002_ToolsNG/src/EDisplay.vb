@@ -66,6 +66,7 @@ Public Class EDisplay
                 _bckComprobarValores = New System.ComponentModel.BackgroundWorker
                 AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
                 _bckComprobarValores.WorkerSupportsCancellation = True
+                _tControlComprobarValores.Reset()
                 _bckComprobarValores.RunWorkerAsync()
 
                 SolicitarComandos()
@@ -82,14 +83,13 @@ Public Class EDisplay
             RemoveHandler _dispositivo.ModuloDisplay.TiempoOffDisplayChanged, AddressOf OnDisplayTiempoOff
             RemoveHandler _dispositivo.ModuloDisplay.ComandoNoReconocido, AddressOf OnComandoConError
 
-            ' Waits up to 210 ms for the worker to signal before asking it to cancel.
-            If Not _tControlComprobarValores.WaitOne(TIEMPO_ESPERA_TERMINAR_WORKER) Then
-                Try
-                    If Not IsNothing(_bckComprobarValores) AndAlso _bckComprobarValores.IsBusy Then _bckComprobarValores.CancelAsync()
-                Catch ex As Exception
-                    Logger.Añadir(Logger.TipoMensaje.LERROR, "Hilo expander Cinta abortado.", ex, New StackFrame(1, True))
-                End Try
-            End If
+            ' Asks the worker to cancel, then waits up to 210 ms for it to signal.
+            Try
+                If Not IsNothing(_bckComprobarValores) AndAlso _bckComprobarValores.IsBusy Then _bckComprobarValores.CancelAsync()
+            Catch ex As Exception
+                Logger.Añadir(Logger.TipoMensaje.LERROR, "Hilo expander Cinta abortado.", ex, New StackFrame(1, True))
+            End Try
+            _tControlComprobarValores.WaitOne(TIEMPO_ESPERA_TERMINAR_WORKER)
         End If
     End Sub
 
@@ -126,7 +126,12 @@ Public Class EDisplay
         ' Any key hides the old status so it does not describe edited text.
         If pboxTOff.Visible Then pboxTOff.Visible = False
         If e.KeyCode = Keys.Enter Then
-            Dim valor As Integer = CInt(txtTOff.Text)
+            Dim valor As Integer
+            Try
+                valor = CInt(txtTOff.Text)
+            Catch ex As InvalidCastException
+                Return
+            End Try
             ' On little-endian machines 300 becomes 2C 01 00 00; the resize pads it to five bytes,
             ' ending in 0.
             Dim parametro As Byte() = BitConverter.GetBytes(valor)
