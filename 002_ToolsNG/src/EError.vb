@@ -130,10 +130,13 @@ Public Class EError
             End If
             ' Each new error set is shown collapsed. The toggle image is reset so it matches the
             ' collapsed state.
-            If expError.Expanded Then
-                expError.Collapse()
-                btnToggle.Image = My.Resources.Expand
-            End If
+            Dim colapsar As Action = Sub()
+                                         If expError.Expanded Then
+                                             expError.Collapse()
+                                             btnToggle.Image = My.Resources.Expand
+                                         End If
+                                     End Sub
+            If expError.InvokeRequired Then expError.Invoke(colapsar) Else colapsar()
         End If
         ' A value of -1 carries no device data, so the host is not notified for it.
         If valor <> -1 Then
