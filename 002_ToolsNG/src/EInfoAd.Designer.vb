@@ -6,9 +6,9 @@ Partial Class EInfoAd
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso components IsNot Nothing Then
+            If disposing Then
                 Parar()
-                components.Dispose()
+                If components IsNot Nothing Then components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
