@@ -16,10 +16,6 @@ Public Class EPanelSensores
     ''' Milliseconds between ticks.
     ''' </summary>
     Private Const TIEMPO_ESPERA_ACTUALIZAR_VALORES As Integer = 150
-    ''' <summary>
-    ''' Milliseconds Parar waits for a running cycle before cancelling it.
-    ''' </summary>
-    Private Const TIEMPO_ESPERA_PARAR_HILO As Integer = 250
 
     Private Const VALOR_MINIMO_REPRESENTAR_GRAFICO As Integer = 5
 
@@ -136,9 +132,14 @@ Public Class EPanelSensores
         'Detenemos el timer
         MetodosAuxiliares.DetenerTimer(_timerActualizarValores)
 
+        RemoveHandler _dispositivo.ModuloPesaje.NumSensoresChanged, AddressOf EstablecerPintarSensores
+        For i = 0 To _dispositivo.Sensores.Count - 1
+            RemoveHandler _dispositivo.Sensores(i).EstadoChanged, AddressOf EstablecerPintarSensores
+        Next
+
         'Deteniendo el hilo que se encarga de actualizar los sensores
-        If Not _tControlActualizarValores.WaitOne(TIEMPO_ESPERA_PARAR_HILO) Then
-            ' Only reached if no cycle finished within TIEMPO_ESPERA_PARAR_HILO.
+        If Not _tControlActualizarValores.WaitOne(0) Then
+            ' Only reached if no cycle has finished since the last one started.
             Try
                 If Not IsNothing(_bwAsignarValoresControles) AndAlso _bwAsignarValoresControles.IsBusy Then _bwAsignarValoresControles.CancelAsync()
             Catch ex
@@ -290,7 +291,7 @@ Public Class EPanelSensores
 
     End Sub
 
-    Private Sub EstablecerPintarSensores()
+    Private Sub EstablecerPintarSensores(ByVal sender As Object, ByVal e As EventArgs)
         _dibujarSensores = True
     End Sub
 
@@ -314,8 +315,10 @@ Public Class EPanelSensores
             ' Removing from the end keeps indices valid. This relies on panelContenido holding
             ' only the sensor controls, in the same order as the list.
             For i = _listaControlSensores.Count - 1 To 0 Step -1
+                Dim controlEliminado As ControlSensor = Me._listaControlSensores(i)
                 Me._listaControlSensores.RemoveAt(i)
                 Me.panelContenido.Controls.RemoveAt(i)
+                controlEliminado.Dispose()
             Next
 
             Dim control As ControlSensor = Nothing
@@ -356,7 +359,7 @@ Public Class EPanelSensores
         If _bwAsignarValoresControles.CancellationPending Then Exit Sub
 
         ' Cleared at the start of each cycle and set again at the end of
-        ' AsignarControlesPorEstadoTension, so Parar can wait for a cycle in progress.
+        ' AsignarControlesPorEstadoTension, so Parar can tell whether a cycle is in progress.
         _tControlActualizarValores.Reset()
 
 
