@@ -239,6 +239,7 @@ Public Class EPesaje
 
         If _manejadorAlarmasAñadido Then
             RemoveHandler _dispositivo.ModuloAlarma.AlarmasInicializadas, AddressOf AñadirAlarmasYRelesPorApi
+            _manejadorAlarmasAñadido = False
         End If
 
         txtNumAlarmas.Visible = _dispositivo.PoseeAlarmas
@@ -299,6 +300,7 @@ Public Class EPesaje
         ' it happens now.
         If _dispositivo.PoseeAlarmas AndAlso (_dispositivo.Alarmas.Count = 0) Then
             AddHandler _dispositivo.ModuloAlarma.AlarmasInicializadas, AddressOf AñadirAlarmasYRelesPorApi
+            _manejadorAlarmasAñadido = True
         Else
             AñadirAlarmasYRelesPorApi(Nothing, Nothing)
         End If
@@ -384,6 +386,9 @@ Public Class EPesaje
         RemoveHandler picCell.ValorNoRecibido, AddressOf OnCellChanged
         RemoveHandler picUnidades.ValorNoRecibido, AddressOf OnUnidadesCambiadas
         RemoveHandler picSuspension.ValorNoRecibido, AddressOf OnSuspensionChanged
+        _manejadoresImagenesAñadidos = False
+        RemoveHandler _dispositivo.ModuloAlarma.AlarmasInicializadas, AddressOf AñadirAlarmasYRelesPorApi
+        _manejadorAlarmasAñadido = False
         RemoveHandler _dispositivo.ModuloPesaje.PesajeCellChanged, AddressOf OnCellChanged
         RemoveHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
 
@@ -675,6 +680,7 @@ Public Class EPesaje
         _bckComprobarValores = New BackgroundWorker
         AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
         _bckComprobarValores.WorkerSupportsCancellation = True
+        _tControlComprobarValores.Reset()
         _bckComprobarValores.RunWorkerAsync()
 
         lblCell.Select()
