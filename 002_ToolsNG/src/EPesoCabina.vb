@@ -253,6 +253,7 @@ Public Class EPesoCabina
 
         RemoveHandler _dispositivo.ModuloPesaje.SuspensionChanged, AddressOf GestionarPeticionPesoCabina
         RemoveHandler _dispositivo.ModuloPesaje.PesajeCeroChanged, AddressOf GestionarPeticionPesoCabina
+        RemoveHandler _dispositivo.ModuloPesaje.PesajeCeroChanged, AddressOf GestionarPeticionPesoCabina
         RemoveHandler _dispositivo.ModuloPesaje.IrefRealizadoChanged, AddressOf GestionarPeticionPesoCabina
 
         RemoveHandler _dispositivo.ModuloPesaje.TipoSensorChanged, AddressOf GestionarPeticionPesoCabina
@@ -395,6 +396,7 @@ Public Class EPesoCabina
             _bckComprobarValores = New System.ComponentModel.BackgroundWorker
             AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
             _bckComprobarValores.WorkerSupportsCancellation = True
+            _tControlComprobarValores.Reset()
             _bckComprobarValores.RunWorkerAsync()
             Logger.Añadir(Logger.TipoMensaje.INFO, "ToolsNG-> Expander de peso de cabina iniciado")
 
