@@ -101,6 +101,7 @@ Public Class ESalidaAnalogica
     End Sub
 
     Private Sub EliminarManejadores()
+        RemoveHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf IniciarSalidaAnalogica
         RemoveHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf RellenarSalidaAnalogica
         RemoveHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
     End Sub
