@@ -53,6 +53,7 @@ Public Class ESensores
     Private _tControlComprobarValores As New System.Threading.AutoResetEvent(False)
     Private _tControlAsignarValores As New System.Threading.AutoResetEvent(False)
     Private _controlConFoco As String = String.Empty
+    Private _manejadoresWorkerGraficoAñadidos As Boolean = False
 
 #End Region
 
@@ -65,6 +66,7 @@ Public Class ESensores
     <System.ComponentModel.Browsable(False)>
     Public ReadOnly Property ImagenGrafico As String Implements IESensores.ImagenGrafico
         Get
+            If Not IsNothing(_bmp) Then _bmp.Dispose()
             _bmp = New Bitmap(Me.chartSensores.Width, Me.chartSensores.Height)
             DrawToBitmap_Seguro(Me.chartSensores)
             Dim ruta As String = System.IO.Path.Combine(Application.StartupPath, "report", "chart.bmp")
@@ -301,9 +303,12 @@ Public Class ESensores
             AplicarIdioma(Idioma.CulturaActual)
             _timerIniciarWorker.Start()
             _bckAsignarValoresGrafico.WorkerSupportsCancellation = True
-            AddHandler _bckAsignarValoresGrafico.RunWorkerCompleted, AddressOf AsignarDatos
-            AddHandler _bckAsignarValoresGrafico.DoWork, AddressOf CalcularValoresGrafico
-            _bckAsignarValoresGrafico.RunWorkerAsync()
+            If Not _manejadoresWorkerGraficoAñadidos Then
+                AddHandler _bckAsignarValoresGrafico.RunWorkerCompleted, AddressOf AsignarDatos
+                AddHandler _bckAsignarValoresGrafico.DoWork, AddressOf CalcularValoresGrafico
+                _manejadoresWorkerGraficoAñadidos = True
+            End If
+            If Not _bckAsignarValoresGrafico.IsBusy Then _bckAsignarValoresGrafico.RunWorkerAsync()
         End If
 
         Me.Visible = showExpander
@@ -592,7 +597,7 @@ Public Class ESensores
 
         Threading.Thread.CurrentThread.Name = NOMBRE_WORKER_ASIGNAR_VALORES_GRAFICO
 
-        If _bckComprobarValores.CancellationPending Then Exit Sub
+        If _bckAsignarValoresGrafico.CancellationPending Then Exit Sub
 
         If Not IsNothing(_valoresMostrados) Then _valoresMostrados.Clear()
         If Not IsNothing(_parametrosGrafico) Then _parametrosGrafico.Clear()
@@ -991,7 +996,7 @@ Public Class ESensores
 
                 If valorPermitidoString.Contains(".") Then valorPermitidoString = valorPermitidoString.Substring(0, valorPermitidoString.IndexOf("."))
                 If valorPermitidoString.Contains(",") Then valorPermitidoString = valorPermitidoString.Substring(0, valorPermitidoString.IndexOf(","))
-                valorPermitido = CSng(valorPermitidoString.Replace(".", ","))
+                valorPermitido = If(String.IsNullOrEmpty(valorPermitidoString), 0, CSng(valorPermitidoString.Replace(".", ",")))
                 If numPuntos <= 1 AndAlso (valorPermitido <= 15 And valorPermitido >= 3) Then
                     If Not String.IsNullOrWhiteSpace(valorPermitidoString) Then
                         iVisualizacion = My.Resources.OK
@@ -1127,6 +1132,7 @@ Public Class ESensores
         EliminarManejadores()
         MetodosAuxiliares.DetenerTimer(_timerIniciarWorker)
 
+        _tControlComprobarValores.Reset()
         If Not _tControlComprobarValores.WaitOne(TIEMPO_ESPERA_TERMINAR_WORKER) Then
 
             Try
