@@ -95,7 +95,8 @@ Public Class ETipoSensor
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub ComprobarValores()
-        While Not IsNothing(_bckComprobarValores) AndAlso Not _bckComprobarValores.CancellationPending
+        Dim worker As System.ComponentModel.BackgroundWorker = _bckComprobarValores
+        While Not IsNothing(worker) AndAlso Not worker.CancellationPending
             ' A FechaPeticion that is not Date.MinValue keeps the read repeating on every pass,
             ' even when a value is already shown.
             If String.IsNullOrWhiteSpace(_cbTipoSensorSelectedItem) Or pboxTipoSensor.FechaPeticion <> Date.MinValue Then
@@ -120,8 +121,8 @@ Public Class ETipoSensor
             If ActualizacionSolicitada Then SolicitarParametrosDispositivo()
         End While
 
-        ' Set only after the loop ends. Parar waits on this event.
-        _tControlComprobarValores.Set()
+        ' Set only after the loop ends, and only by the current worker. Parar waits on this event.
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 #End Region
 
