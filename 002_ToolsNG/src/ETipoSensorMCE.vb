@@ -667,6 +667,7 @@ Public Class ETipoSensorMCE
             ' InvalidOperationException.
             _bwComprobarValores.WorkerSupportsCancellation = True
             AddHandler _bwComprobarValores.DoWork, AddressOf ComprobarValores
+            _tControlComprobarValores.Reset()
             _bwComprobarValores.RunWorkerAsync()
 
             lblDiametro.Select()
