@@ -109,7 +109,9 @@ Partial Public Class FrmSelecConexion
 
         'Centrar lblOpcion y RadioButtons
         Me.picLogo.Location = New Point(CInt((Me.Width - Me.picLogo.Width) / 2), 50)
-        textSize = Me.CreateGraphics.MeasureString(Me.lblOpcion.Text, Me.lblOpcion.Font)
+        Using gMedida As Graphics = Me.CreateGraphics
+            textSize = gMedida.MeasureString(Me.lblOpcion.Text, Me.lblOpcion.Font)
+        End Using
         radioButtonWidth = Me.rbUSB.Width + Me.rbWifi.Width + 15
 
         ' If the prompt is narrower than both radio buttons plus a 15 px gap, the buttons set the
@@ -403,8 +405,14 @@ Partial Public Class FrmSelecConexion
             If animOpacity < 1 Then
                 ' picLoading is faded from its previous frame's image, so its alpha multiplies
                 ' frame by frame. The logo is always rebuilt from the resource at 1 - animOpacity.
-                Me.picLoading.Image = Me.ChangeOpacity(Me.picLoading.Image, Convert.ToSingle(animOpacity))
+                Dim prevLoading As Image = Me.picLoading.Image
+                Dim prevLogo As Image = Me.picLogo.Image
+                Me.picLoading.Image = Me.ChangeOpacity(prevLoading, Convert.ToSingle(animOpacity))
                 Me.picLogo.Image = Me.ChangeOpacity(My.Resources.logo, Convert.ToSingle(1 - animOpacity))
+                prevLoading.Dispose()
+                If Not IsNothing(prevLogo) Then
+                    prevLogo.Dispose()
+                End If
             End If
 
             ' Zero is reached only on the final frame, which is when the connection choices
@@ -448,6 +456,7 @@ Partial Public Class FrmSelecConexion
         attributes.SetColorMatrix(colormatrix, ColorMatrixFlag.[Default], ColorAdjustType.Bitmap)
         g.DrawImage(img, New Rectangle(0, 0, originalImage.Width, originalImage.Height), 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, attributes)
         g.Dispose()
+        attributes.Dispose()
 
         Return originalImage
     End Function
