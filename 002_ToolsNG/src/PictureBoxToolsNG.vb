@@ -284,7 +284,13 @@ Public Class PictureBoxToolsNG
 
                         ' A timer that is already running is not restarted, so the first event can
                         ' come before a full wait after a new request.
-                        If Not Me._timerComprobarImagenInactiva.Enabled Then Me._timerComprobarImagenInactiva.Start()
+                        If Me.InvokeRequired Then
+                            Me.Invoke(New Action(Sub()
+                                                     If Not Me._timerComprobarImagenInactiva.Enabled Then Me._timerComprobarImagenInactiva.Start()
+                                                 End Sub))
+                        Else
+                            If Not Me._timerComprobarImagenInactiva.Enabled Then Me._timerComprobarImagenInactiva.Start()
+                        End If
 
                     End If
 
@@ -316,6 +322,7 @@ Public Class PictureBoxToolsNG
         Me._timerComprobarImagenInactiva.Interval = TiempoEsperaPeticionSinResponder * 1000
 
         AddHandler _timerComprobarImagenInactiva.Tick, AddressOf ComprobarPeticionPendiente
+        AddHandler Me.Disposed, Sub(s, e) Me._timerComprobarImagenInactiva.Dispose()
     End Sub
 
 
