@@ -84,7 +84,10 @@ Public Class ctrlAlarmaModif
             path.AddArc(New Rectangle(rect.X + 5, rect.Bottom - _grosorLinea, rect.Width - (_sidepadding * 2), _grosorLinea), 180, 180)
 
             path.CloseFigure()
-            e.Graphics.FillPath(New SolidBrush(_lineColor), path)
+            Using brush As New SolidBrush(_lineColor)
+                e.Graphics.FillPath(brush, path)
+            End Using
+            path.Dispose()
         End If
     End Sub
 
@@ -351,12 +354,16 @@ Public Class ctrlAlarmaModif
         RemoveHandler _dispositivo.ModuloPesaje.UnidadesChanged, AddressOf onUnidadesRecibidas
         RemoveHandler _dispositivo.ModuloAlarma.AlarmaStatusChanged, AddressOf onCambioEstadoAlarma
         RemoveHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
-        RemoveHandler _dispositivo.Alarmas.Item(_indiceAlarmaVinculada).AlarmaNivelChanged, AddressOf onCambioNivelAlarma
+        If _indiceAlarmaVinculada < _dispositivo.Alarmas.Count Then
+            RemoveHandler _dispositivo.Alarmas.Item(_indiceAlarmaVinculada).AlarmaNivelChanged, AddressOf onCambioNivelAlarma
+        End If
         RemoveHandler picNivel.ValorNoRecibido, AddressOf onCambioNivelAlarma
         RemoveHandler _dispositivo.ModuloInfo.FirmwareChanged, AddressOf onUnidadesRecibidas
         If _dispositivo.PoseeReles Then
             RemoveHandler _dispositivo.ModuloIO.RelesInicializados, AddressOf AñadirManejadorCambioEstadoRele
-            RemoveHandler _dispositivo.Reles(_indiceAlarmaVinculada).EstadoReleChanged, AddressOf onCambioEstadoRele
+            If _indiceAlarmaVinculada < _dispositivo.Reles.Count Then
+                RemoveHandler _dispositivo.Reles(_indiceAlarmaVinculada).EstadoReleChanged, AddressOf onCambioEstadoRele
+            End If
             RemoveHandler picCambioRele.ValorNoRecibido, AddressOf onCambioEstadoRele
         End If
     End Sub
@@ -365,7 +372,7 @@ Public Class ctrlAlarmaModif
     ''' This may run both from the constructor and from AlarmasInicializadas. Each AddHandler call
     ''' adds another subscription.
     ''' </summary>
-    Private Sub AñadirManejadores()
+    Private Sub AñadirManejadores(Optional ByVal sender As Object = Nothing, Optional ByVal e As ComandoEventArgs = Nothing)
         If IsNothing(_dispositivo) Then
             Exit Sub
         End If
@@ -377,7 +384,7 @@ Public Class ctrlAlarmaModif
         End If
         If _dispositivo.PoseeReles Then
             AddHandler _dispositivo.ModuloIO.RelesInicializados, AddressOf AñadirManejadorCambioEstadoRele
-            If _dispositivo.Reles.Count > 0 Then
+            If _indiceAlarmaVinculada < _dispositivo.Reles.Count Then
                 AddHandler _dispositivo.Reles(_indiceAlarmaVinculada).EstadoReleChanged, AddressOf onCambioEstadoRele
                 _añadidoManejadorCambioEstadoRele = True
             End If
@@ -387,6 +394,7 @@ Public Class ctrlAlarmaModif
             If _dispositivo.PoseeReles Then
                 AddHandler picCambioRele.ValorNoRecibido, AddressOf onCambioEstadoRele
             End If
+            _manejadoresImagenesAñadidos = True
         End If
         ' FirmwareChanged is only followed while the menu family is missing, so the units are set
         ' once it arrives.
@@ -422,7 +430,7 @@ Public Class ctrlAlarmaModif
 
         Else
             ' Enter sends the level only if it differs from the device's current rounded level.
-            If e.KeyCode = Keys.Enter AndAlso CDbl(nuevoValor) <> Math.Round(_dispositivo.Alarmas.Item(_indiceAlarmaVinculada).cALARM_NIVEL) Then
+            If e.KeyCode = Keys.Enter AndAlso IsNumeric(nuevoValor) AndAlso CDbl(nuevoValor) <> Math.Round(_dispositivo.Alarmas.Item(_indiceAlarmaVinculada).cALARM_NIVEL) Then
                 ' The level travels as a 4-byte Single in BitConverter's platform byte order,
                 ' padded into a 5-byte payload whose last byte stays 0. Example: 100 gives 00 00
                 ' C8 42 then 00 on a little-endian machine.
@@ -445,7 +453,7 @@ Public Class ctrlAlarmaModif
         Dim nuevoValor As String = txtNivel.Text
         ' When no request is pending, leaving the field reverts any unsent edit to the device's
         ' level.
-        If picNivel.FechaPeticion = Nothing And (String.IsNullOrWhiteSpace(nuevoValor) OrElse CInt(nuevoValor) <> Math.Round(_dispositivo.Alarmas.Item(_indiceAlarmaVinculada).cALARM_NIVEL)) Then
+        If picNivel.FechaPeticion = Nothing And (String.IsNullOrWhiteSpace(nuevoValor) OrElse (IsNumeric(nuevoValor) AndAlso CInt(nuevoValor) <> Math.Round(_dispositivo.Alarmas.Item(_indiceAlarmaVinculada).cALARM_NIVEL))) Then
             txtNivel.Text = Math.Round(_dispositivo.Alarmas.Item(_indiceAlarmaVinculada).cALARM_NIVEL)
             picNivel.Visible = False
         End If
@@ -485,19 +493,20 @@ Public Class ctrlAlarmaModif
 
         _controlInicializado = False
 
-        EliminarManejadores()
+        RemoveHandler _dispositivo.ModuloAlarma.AlarmasInicializadas, AddressOf AñadirManejadores
 
-        ' If the loop has not signalled within 220 ms, cancellation is requested and the method
-        ' returns without waiting further.
-        If Not _tControlComprobarValores.WaitOne(TIEMPO_ESPERA_TERMINAR_WORKER) Then
-            Try
-                If Not IsNothing(_bckComprobarValores) AndAlso _bckComprobarValores.IsBusy Then
-                    _bckComprobarValores.CancelAsync()
-                End If
-            Catch ex As Exception
-                Logger.Añadir(Logger.TipoMensaje.LERROR, "Hilo expander cadena y hold abortado.", ex, New System.Diagnostics.StackFrame(1, True))
-            End Try
-        End If
+        ' Cancellation is requested first and the loop is given up to 220 ms to signal that it
+        ' has exited before the handlers are removed.
+        Try
+            If Not IsNothing(_bckComprobarValores) AndAlso _bckComprobarValores.IsBusy Then
+                _bckComprobarValores.CancelAsync()
+            End If
+        Catch ex As Exception
+            Logger.Añadir(Logger.TipoMensaje.LERROR, "Hilo expander cadena y hold abortado.", ex, New System.Diagnostics.StackFrame(1, True))
+        End Try
+        _tControlComprobarValores.WaitOne(TIEMPO_ESPERA_TERMINAR_WORKER)
+
+        EliminarManejadores()
 
         Logger.Añadir(Logger.TipoMensaje.INFO, "ToolsNG-> Control de alarmas detenido", Nothing)
     End Sub
