@@ -6,7 +6,7 @@ Partial Class frmCargando
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso components IsNot Nothing Then
+            If disposing Then
                 ' Detenemos el timer si está aún en activo
                 If Not IsNothing(_timerTiempoEspera) Then
                     If _timerTiempoEspera.Enabled Then
@@ -14,7 +14,7 @@ Partial Class frmCargando
                     End If
                     _timerTiempoEspera.Dispose()
                 End If
-                components.Dispose()
+                If components IsNot Nothing Then components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
