@@ -84,7 +84,7 @@ Public Class frmCargando
         ' Establecemos timeout de espera por defecto si es erróneo el proporcionado
         If (_tiempoEspera < 0) Then
             ' Only negative values fall back to the default. A timeout of zero is kept.
-            _tiempoEspera = TIEMPO_ESPERA_POR_DEFECTO_CIERRE
+            _tiempoEspera = TIEMPO_ESPERA_POR_DEFECTO_CIERRE * 1000
         End If
 
         ' Establecemos timer
