@@ -50,7 +50,7 @@ Public Class frmCero
         ' width.
         lblSegundos.Location = New Point(txtValor.Location.X + txtValor.Width + 2, lblSegundos.Location.Y)
         lblEstadoAjuste.Visible = False
-        txtValor.Text = 0
+        If Not _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_CERO.ToString()) Then txtValor.Text = 0
 
         If System.IO.File.Exists(My.Settings.Empresa_Logo) Then
             PictureBox2.Image = New System.Drawing.Bitmap(My.Settings.Empresa_Logo)
@@ -164,12 +164,14 @@ Public Class frmCero
         ' Copied once, so changes to _valor during the countdown have no effect.
         Dim valor As Integer = _valor
         Dim cont As Integer = valor
+        Dim worker As BackgroundWorker = _bckGestionarCero
         If valor <> 0 Then
             ' The loop is inclusive, so a value of N shows N+1 ticks, down to "... 0 ...".
             For segundo As Integer = cont To 0 Step -1
                 Debug.WriteLine("En cuenta atras.............")
                 AsignarTextoIfNotFocused("... " & segundo & " ...", btnIniciar)
                 Thread.Sleep(TIEMPO_ESPERA_CUENTA_ATRAS_UN_SEGUNDO)
+                If Not IsNothing(worker) AndAlso worker.CancellationPending Then Return
             Next
         End If
 
