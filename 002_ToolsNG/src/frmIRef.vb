@@ -55,12 +55,20 @@ Public Class frmIRef
         End If
     End Sub
 
+    Private Sub frmIRef_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Dim imagenLogo As Image = PictureBox2.Image
+        PictureBox2.Image = Nothing
+        If imagenLogo IsNot Nothing Then imagenLogo.Dispose()
+    End Sub
+
     Private Sub frmIRef_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         lblEstadoAjuste.Visible = False
 
         If System.IO.File.Exists(My.Settings.Empresa_Logo) Then
-            PictureBox2.Image = New Bitmap(My.Settings.Empresa_Logo)
+            Using logoArchivo As New Bitmap(My.Settings.Empresa_Logo)
+                PictureBox2.Image = New Bitmap(logoArchivo)
+            End Using
         Else
             PictureBox2.Image = My.Resources.IMAGEN_NO_DISPONIBLE
         End If
@@ -97,9 +105,9 @@ Public Class frmIRef
         _bckGestionarIref = New System.ComponentModel.BackgroundWorker
         _bckGestionarIref.WorkerSupportsCancellation = True
         AddHandler _bckGestionarIref.DoWork, AddressOf GestionarPeticionIRef
-        _bckGestionarIref.RunWorkerAsync()
-
         _tControlGestorIref.Reset()
+
+        _bckGestionarIref.RunWorkerAsync()
     End Sub
 #End Region
 
@@ -149,16 +157,16 @@ Public Class frmIRef
         If Not _peticionEnCurso Then Return
 
         ' A timeout shows a failure only when the device does not report the adjustment as done.
-        ' The pending flag is cleared either way, so a later confirmation is ignored.
+        ' The pending flag is cleared only on failure, so otherwise a later confirmation is still accepted.
         If Not _dispositivo.ModuloPesaje.IRefRealizado Then
             pboxIref.Estado = PictureBoxToolsNG.EstadoPeticion.Incorrecta
             lblEstadoAjuste.Visible = True
             lblEstadoAjuste.Text = Traducciones.Glob.ajuste_incorrecto
-            btnIniciar.Text = Traducciones.Glob.iniciar
-            btnIniciar.Enabled = True
+            _peticionEnCurso = False
         End If
 
-        _peticionEnCurso = False
+        btnIniciar.Text = Traducciones.Glob.iniciar
+        btnIniciar.Enabled = True
 
     End Sub
 #End Region
