@@ -11,7 +11,9 @@ Public Class frmLoad
         lblEstadoAjuste.Visible = False
         pboxEstado.Visible = False
         If IO.File.Exists(My.Settings.Empresa_Logo) Then
-            Me.PictureBox2.Image = New Bitmap(My.Settings.Empresa_Logo)
+            Using logo As New Bitmap(My.Settings.Empresa_Logo)
+                Me.PictureBox2.Image = New Bitmap(logo)
+            End Using
         Else
             Me.PictureBox2.Image = My.Resources.Resources.IMAGEN_NO_DISPONIBLE
 
@@ -35,6 +37,13 @@ Public Class frmLoad
 
     End Sub
 
+    Private Sub frmLoad_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Me.PictureBox2.Image IsNot Nothing Then
+            Me.PictureBox2.Image.Dispose()
+            Me.PictureBox2.Image = Nothing
+        End If
+    End Sub
+
     Private Sub panelSeparador_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles panelSeparador.Paint
         DibujarLinea(1, Me.panelSeparador.Width, {Color.Black, Color.Black}, {0.0F, 1.0F}, e, Drawing2D.LinearGradientMode.Horizontal)
 
@@ -42,7 +51,7 @@ Public Class frmLoad
     End Sub
 
     Private Sub txtValor_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtValor.KeyPress
-        ' Only digits and Backspace are accepted, so the CSng and CInt conversions see plain
+        ' Only digits and Backspace are accepted as typed keys, so typed values are plain
         ' integers.
         If Not (e.KeyChar = ControlChars.Back) Then
             e.Handled = Not Char.IsDigit(e.KeyChar)
@@ -57,7 +66,8 @@ Public Class frmLoad
 
     Private Sub btnIniciar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIniciar.Click
         ' An empty box sends nothing.
-        If Not String.IsNullOrWhiteSpace(txtValor.Text) Then
+        Dim valorSolicitado As Single
+        If Single.TryParse(txtValor.Text, valorSolicitado) Then
             lblEstadoAjuste.Visible = False
             ' Input stays disabled until a success or failure handler enables it again.
             btnIniciar.Enabled = False
@@ -67,7 +77,7 @@ Public Class frmLoad
             ' The value is sent as a 4-byte Single copied into a 5-byte buffer whose last byte
             ' stays zero. Five typed digits cap it at 99999, which a Single holds exactly; "1500"
             ' becomes the bytes of 1500.0F followed by 0.
-            bytesDePeso = BitConverter.GetBytes(CSng(txtValor.Text))
+            bytesDePeso = BitConverter.GetBytes(valorSolicitado)
             Array.Copy(bytesDePeso, ValorEnBytes, bytesDePeso.Length)
             _dispositivo.EnviarTrama(1, 0, 1, 0, 122, 255, ValorEnBytes, True)
             pboxEstado.Estado = PictureBoxToolsNG.EstadoPeticion.Cargando
@@ -120,7 +130,8 @@ Public Class frmLoad
 
         ' The typed value counts as confirmed only if it equals the device's value after rounding,
         ' so 1499.6 matches "1500". Any other reported value is treated as a failed adjustment.
-        If CInt(txtValor.Text) = Math.Round(_dispositivo.ModuloPesaje.cPESAJE_PESO1) Then
+        Dim valorEscrito As Double
+        If Double.TryParse(txtValor.Text, valorEscrito) AndAlso CInt(valorEscrito) = Math.Round(_dispositivo.ModuloPesaje.cPESAJE_PESO1) Then
             pboxEstado.Estado = PictureBoxToolsNG.EstadoPeticion.Correcta
             lblEstadoAjuste.Visible = True
             lblEstadoAjuste.Text = Traducciones.Glob.operacion_realizada_correctamente
