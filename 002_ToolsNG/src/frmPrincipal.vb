@@ -417,6 +417,10 @@ Public Class frmPrincipal
         RemoveHandler _dispositivo.ModuloPesaje.NumSensoresChanged, AddressOf ModificarIUPorCantSensores
         RemoveHandler _dispositivo.ModuloCadena.TipoCompensacionChanged, AddressOf GestionarCambioCompensacionCadena
         RemoveHandler _dispositivo.ModuloInfo.STAErroresChanged, AddressOf OnErroresRecibidos
+        RemoveHandler _dispositivo.ModuloCinta.BeltAverageChanged, AddressOf OnAverageClear
+        If Not IsNothing(_dispositivo.ModuloInalambrico) Then
+            RemoveHandler _dispositivo.ModuloInalambrico.ResetRealizadoChanged, AddressOf GestionarResetDesactivado
+        End If
 
     End Sub
 
@@ -536,9 +540,13 @@ Public Class frmPrincipal
         Dim img As Image = My.Resources.IMAGEN_NO_DISPONIBLE
         If IO.File.Exists(IO.Directory.GetCurrentDirectory & "\" & My.Settings.Empresa_Logo) Then
             ' A Bitmap built from a file keeps that file locked while the image is alive.
-            img = New Bitmap(My.Settings.Empresa_Logo)
+            Using tmp As New Bitmap(My.Settings.Empresa_Logo)
+                img = New Bitmap(tmp)
+            End Using
         End If
+        Dim anterior As Image = picLogo.Image
         picLogo.Image = img
+        If Not IsNothing(anterior) Then anterior.Dispose()
         lblEmpresa.Text = My.Settings.Empresa_Nombre
         btnDatosEmpresa.Enabled = True
     End Sub
@@ -1055,7 +1063,7 @@ Public Class frmPrincipal
     ''' Only the change that answers a clear request gets the OK icon and empties the local list.
     ''' Any other change puts the plain icon back.
     ''' </summary>
-    Private Sub OnAverageClear()
+    Private Sub OnAverageClear(ByVal sender As Object, ByVal e As Integer)
         If _limpiarMediaPendiente Then
             MetodosAuxiliares.AsignarImagenRibbonButton(btnClearAvg, My.Resources.edit_clear_all_ok)
             _limpiarMediaPendiente = False
