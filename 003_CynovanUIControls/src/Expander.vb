@@ -217,13 +217,17 @@ Public Class Expander
             Dim rect As New Rectangle(location, bitmap.Size)
             Dim back As New SolidBrush(BackColor)
             graphic.FillRectangle(back, rect)
-            graphic.DrawRectangle(New Pen(back), rect)
+            Using backPen As New Pen(back)
+                graphic.DrawRectangle(backPen, rect)
+            End Using
 
             location = New Point
             rect.Location = location
             rect.Size = New Size(bitmap.Width, HeaderHeight)
             graphic.FillRectangle(_headerBackColor, rect)
-            graphic.DrawRectangle(New Pen(_headerBackColor), rect)
+            Using headerPen As New Pen(_headerBackColor)
+                graphic.DrawRectangle(headerPen, rect)
+            End Using
 
             If ShowIcon And Not IsNothing(Icon) Then
                 ' Centres a 16-pixel-high image whatever ImageSize is: with HeaderHeight 24 the
@@ -243,7 +247,11 @@ Public Class Expander
             ' Leaves room for the square button. With bitmap width 200, Left 5, HeaderHeight 24
             ' and button margin 5, the title gets 166 pixels.
             rect.Size = New Size(bitmap.Width - rect.Left - HeaderHeight - _buttonMargin, HeaderHeight)
-            If Not String.IsNullOrEmpty(Me.ExpanderTitle) Then graphic.DrawString(ExpanderTitle, HeaderFont, New SolidBrush(Me.HeaderTitleForeColor), rect, _strFormat)
+            If Not String.IsNullOrEmpty(Me.ExpanderTitle) Then
+                Using titleBrush As New SolidBrush(Me.HeaderTitleForeColor)
+                    graphic.DrawString(ExpanderTitle, HeaderFont, titleBrush, rect, _strFormat)
+                End Using
+            End If
 
             location = New Point(rect.X - _titleLeftMargin, rect.Y)
             rect.Location = location
@@ -265,11 +273,15 @@ Public Class Expander
                 ' The arrow glyphs are drawn vertically, so they appear turned a quarter turn.
                 stringFormat.FormatFlags = StringFormatFlags.DirectionVertical
                 graphic.DrawString(buttonString, HeaderFont, Brushes.Black, rect, stringFormat)
+                stringFormat.Dispose()
             End If
 
             pevent.Graphics.Clear(BackColor)
             ' The bitmap is offset by Margin, so the margins show as BackColor.
             pevent.Graphics.DrawImage(bitmap, New Point(Margin.Left, Margin.Top))
+            graphic.Dispose()
+            back.Dispose()
+            bitmap.Dispose()
         End If
     End Sub
 
