@@ -18,6 +18,8 @@ Public Class Expander2
     Dim _iconLeftMargin As Integer = 5
     Dim _buttonRightMargin As Integer = 15
     Dim _oldSize As Integer
+    Dim _headerHeight As Integer = 30
+    Dim _imageSizeSet As Boolean = False
 
     ''' <summary>
     ''' Set while State resizes the control, so the Panel1 resize handler does not lay out the
@@ -124,6 +126,7 @@ Public Class Expander2
             Return SplitterDistance
         End Get
         Set(value As Integer)
+            _headerHeight = value
             SplitterDistance = value
         End Set
     End Property
@@ -204,6 +207,8 @@ Public Class Expander2
         End Get
         Set(value As Size)
             imageBox.Size = value
+            _imageSizeSet = True
+            OnPanel1SizeChanged(Me, New EventArgs)
         End Set
     End Property
 
@@ -298,8 +303,8 @@ Public Class Expander2
         If _iniciado = False Then
             _iniciado = True
             Me.Orientation = Orientation.Horizontal
-            ' 30 matches the DefaultValue of HeaderHeight.
-            Me.SplitterDistance = 30
+            ' Starts at 30, the DefaultValue of HeaderHeight, unless HeaderHeight was set earlier.
+            Me.SplitterDistance = _headerHeight
             ' With Panel1 fixed, resizing the control changes only the body and leaves the header
             ' height alone.
             Me.FixedPanel = Windows.Forms.FixedPanel.Panel1
@@ -315,8 +320,10 @@ Public Class Expander2
             Me.titleLabel.TextAlign = ContentAlignment.MiddleLeft
 
             Me.Panel1.Controls.Add(Me.imageBox)
-            Me.imageBox.Height = 16
-            Me.imageBox.Width = 16
+            If Not _imageSizeSet Then
+                Me.imageBox.Height = 16
+                Me.imageBox.Width = 16
+            End If
             Me.imageBox.SizeMode = PictureBoxSizeMode.StretchImage
             ' The icon goes behind the title label, which can overlap it.
             Me.imageBox.SendToBack()
