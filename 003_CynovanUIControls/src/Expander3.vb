@@ -10,6 +10,7 @@ Public Class Expander3
     Private _expanded As Boolean
     Private _contentHeight As Integer
     Private _bottomMargin As Integer = 10
+    Private _bodyTextChangedHandler As EventHandler = AddressOf GestionarCambioTamañoPorTexto
 #End Region
 
 #Region "   Eventos"
@@ -96,6 +97,7 @@ Public Class Expander3
         End Get
         Set(value As Control)
             If Not IsNothing(_body) Then
+                RemoveHandler _body.TextChanged, _bodyTextChangedHandler
                 Me.Controls.Remove(_body)
 
             End If
@@ -105,7 +107,7 @@ Public Class Expander3
             Else
                 _body = value
                 ' A text change in the body recalculates the control's height.
-                AddHandler _body.TextChanged, AddressOf GestionarCambioTamañoPorTexto
+                AddHandler _body.TextChanged, _bodyTextChangedHandler
                 Me.Controls.Add(_body)
                 Me.Controls.SetChildIndex(_body, 0)
             End If
@@ -150,7 +152,9 @@ Public Class Expander3
     ''' the layout and raises both events again.
     ''' </summary>
     Public Sub Expand()
-        _contentHeight = _body.Height
+        If Not IsNothing(_body) Then
+            _contentHeight = _body.Height
+        End If
         Dim _cancelEventArgs As New CancelEventArgs
         ' If a handler sets Cancel, nothing changes and StateChanged is not raised.
         RaiseEvent StateChanging(Me, _cancelEventArgs)
@@ -171,7 +175,9 @@ Public Class Expander3
         If Not _expanded Then
             Return
         End If
-        _contentHeight = _body.Height
+        If Not IsNothing(_body) Then
+            _contentHeight = _body.Height
+        End If
         Dim _cancelEventArgs As New CancelEventArgs
         RaiseEvent StateChanging(Me, _cancelEventArgs)
         If _cancelEventArgs.Cancel Then
@@ -199,7 +205,7 @@ Public Class Expander3
             ' The expanded height is the header, plus the gap above the body, plus the content
             ' height and BottomMargin. For example, 30 + (30 - 30) + 100 + 10 = 140. Collapsed, it
             ' is the header height alone.
-            newHeight += _body.Location.Y - _header.Height + _contentHeight + _bottomMargin
+            newHeight += _body.Location.Y - If(IsNothing(_header), 0, _header.Height) + _contentHeight + _bottomMargin
         End If
 
         Me.Size = New Size(Me.Width, newHeight)
