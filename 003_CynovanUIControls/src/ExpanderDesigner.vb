@@ -72,6 +72,7 @@ Public Class ExpanderDesigner
         Dim p As New Pen(Brushes.Black)
         p.DashStyle = DashStyle.Dash
         pe.Graphics.DrawRectangle(p, rc)
+        p.Dispose()
 
     End Sub
     Private Sub OnComponentChanged(sender As Object, e As ComponentChangedEventArgs)
