@@ -436,6 +436,11 @@ Public Class GanttChart
 
         ' All bitmaps are rebuilt on every paint, sized from the current columns, dates, day width
         ' and item count.
+        If bmpClientArea IsNot Nothing Then bmpClientArea.Dispose()
+        If bmpColumnsHeader IsNot Nothing Then bmpColumnsHeader.Dispose()
+        If bmpDaysHeaders IsNot Nothing Then bmpDaysHeaders.Dispose()
+        If bmpDataRows IsNot Nothing Then bmpDataRows.Dispose()
+        If bmpDaysRows IsNot Nothing Then bmpDaysRows.Dispose()
         bmpClientArea = New Bitmap(Width + 1, Height + 1)
         bmpColumnsHeader = New Bitmap(DataColumnsWidth() + 1, _headerHeight + 1)
         ' Width is days inclusive times cell width, plus 1 px for the right border. Example:
@@ -522,7 +527,7 @@ Public Class GanttChart
             Else
                 myRect.Height -= 2
                 gCHeadres.DrawRectangle(_HeaderBorderPen, myRect)
-                gCHeadres.DrawLine(_HeaderBorderPen, currentX, _headerHeight, currentX + _rowColumnWidth, _headerHeight)
+                gCHeadres.DrawLine(_HeaderBorderPen, currentX - _rowColumnWidth, _headerHeight, currentX, _headerHeight)
             End If
             gCHeadres.DrawString("#", Me.Font, _HeaderForeColorBrush, myRect, _headerStringFormat)
         End If
@@ -694,7 +699,7 @@ Public Class GanttChart
                                     cellRectangle.Width -= aditionalXcoordForGroup
                                     cellRectangle.X += aditionalXcoordForGroup
                                 End If
-                                Dim sf As New StringFormat
+                                Using sf As New StringFormat
                                 sf.FormatFlags = StringFormatFlags.NoWrap
                                 sf.Trimming = StringTrimming.EllipsisCharacter
                                 sf.LineAlignment = StringAlignment.Center
@@ -710,6 +715,7 @@ Public Class GanttChart
                                 End Select
                                 cellString = ListOfItems(r).Values(i).ToString
                                 g.DrawString(cellString, Me.Font, _HeaderForeColorBrush, cellRectangle, sf)
+                                End Using
                             Catch ex As Exception
 
                             End Try
@@ -739,6 +745,7 @@ Public Class GanttChart
                 xCoord = 0
                 yCoord += _rowHeight
             Next
+            g.Dispose()
         End If
     End Sub
     Private Sub PaintBarRows()
@@ -795,6 +802,7 @@ Public Class GanttChart
                 yCoord += _rowHeight
                 calendarDay = FromDate
             Next
+            g.Dispose()
         End If
 
     End Sub
@@ -813,8 +821,11 @@ Public Class GanttChart
         g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
         Dim myRect As Rectangle = New Rectangle(xCoord, yCoord + topMargin, barWidth, barHeigth)
         Dim myPath As Drawing2D.GraphicsPath = RoundRectangle(myRect, lineWidth)
-        g.FillPath(New SolidBrush(item.BackColor), myPath)
+        Using backBrush As New SolidBrush(item.BackColor)
+            g.FillPath(backBrush, myPath)
+        End Using
         g.DrawPath(myPen, myPath)
+        myPath.Dispose()
 
         ' Left tab below the bar: down-right to half the tab height, back to the edge, then a
         ' bottom line inward. 742 mirrors it on the right end.
@@ -834,6 +845,7 @@ Public Class GanttChart
             myRect = New Drawing.Rectangle(myRect.Right + (DayCellWidth + 10) / 2, yCoord, moveLabelToX, _rowHeight)
             g.DrawString(item.Label, _itemLabelFont, _HeaderForeColorBrush, myRect, _headerMonthStringFormat)
         End If
+        myPen.Dispose()
     End Sub
     Private Sub PaintNormalBar(ByVal xCoord As Integer, ByVal yCoord As Integer, ByVal barWidth As Integer, ByVal item As GanttChartItem, ByVal g As Graphics)
 
@@ -843,8 +855,13 @@ Public Class GanttChart
         Dim marginRadio As Integer = barHeigth / 3
         Dim myRect As Rectangle = New Rectangle(xCoord, yCoord + (_rowHeight - barHeigth) / 2, barWidth, barHeigth)
         Dim myPath As Drawing2D.GraphicsPath = RoundRectangle(myRect, marginRadio)
-        g.FillPath(New SolidBrush(item.BackColor), myPath)
-        g.DrawPath(New Pen(item.BorderColor, 2), myPath)
+        Using backBrush As New SolidBrush(item.BackColor)
+            g.FillPath(backBrush, myPath)
+        End Using
+        Using borderPen As New Pen(item.BorderColor, 2)
+            g.DrawPath(borderPen, myPath)
+        End Using
+        myPath.Dispose()
 
         If item.ShowLabel And Not String.IsNullOrEmpty(item.Label) Then
             Dim moveLabelToX As Integer = (DateDiff(DateInterval.Day, item.toDate, ToDate) - 1) * DayCellWidth
@@ -859,7 +876,8 @@ Public Class GanttChart
         ' Only children draw connectors, in the parent's border colour. Top-level items get none.
         If Not IsNothing(item.Parent) Then
             Dim myPath As New GraphicsPath
-            Dim myPen As New Pen(New SolidBrush(item.Parent.BorderColor), 2)
+            Dim myBrush As New SolidBrush(item.Parent.BorderColor)
+            Dim myPen As New Pen(item.Parent.BorderColor, 2)
             Dim moveToY As Integer = 0
             Dim moveToXIndex As Integer = 0
             Dim margin As Integer = 5
@@ -891,7 +909,7 @@ Public Class GanttChart
 
                 ''INICIAMOS EL DIBUJO DE LA LINEA, ruptura y desvio
 
-                g.FillPath(New SolidBrush(item.Parent.BorderColor), myPath)
+                g.FillPath(myBrush, myPath)
                 Select Case primas
                     Case 0
                         g.DrawLine(myPen, xCoord - margin - 2, arrowInY, xCoord - CInt(DayCellWidth / 2), arrowInY)
@@ -930,7 +948,7 @@ Public Class GanttChart
                         myPath.AddLine(arrowInX, yCoord, arrowInX + margin, yCoord - margin)
                         myPath.AddLine(arrowInX + margin, yCoord - margin, arrowInX - margin, yCoord - margin)
                         myPath.AddLine(arrowInX - margin, yCoord - margin, arrowInX, yCoord)
-                        g.FillPath(New SolidBrush(item.Parent.BorderColor), myPath)
+                        g.FillPath(myBrush, myPath)
                         g.DrawLine(myPen, arrowInX, yCoord - margin, arrowInX, yCoord - CInt(_rowHeight / 2))
                         g.DrawLine(myPen, arrowInX, yCoord - CInt(_rowHeight / 2), xCoord + 2, yCoord - CInt(_rowHeight / 2))
 
@@ -938,7 +956,7 @@ Public Class GanttChart
                         myPath.AddLine(xCoord - 2, arrowInY, xCoord - margin - 2, arrowInY - margin) 'dibujoamosla punta de la flecha
                         myPath.AddLine(xCoord - margin - 2, arrowInY - margin, xCoord - margin - 2, arrowInY + margin)
                         myPath.AddLine(xCoord - margin - 2, arrowInY + margin, xCoord - 2, arrowInY)
-                        g.FillPath(New SolidBrush(item.Parent.BorderColor), myPath)
+                        g.FillPath(myBrush, myPath)
 
                         g.DrawLine(myPen, xCoord - 2, arrowInY, xCoord - CInt(DayCellWidth / 2), arrowInY)
                         g.DrawLine(myPen, xCoord - CInt(DayCellWidth / 2), arrowInY, xCoord - CInt(DayCellWidth / 2), yCoord)
@@ -955,13 +973,16 @@ Public Class GanttChart
                         myPath.AddLine(xCoord - 2, arrowInY, xCoord - margin - 2, arrowInY - margin) 'dibujoamosla punta de la flecha
                         myPath.AddLine(xCoord - margin - 2, arrowInY - margin, xCoord - margin - 2, arrowInY + margin)
                         myPath.AddLine(xCoord - margin - 2, arrowInY + margin, xCoord - 2, arrowInY)
-                        g.FillPath(New SolidBrush(item.Parent.BorderColor), myPath)
+                        g.FillPath(myBrush, myPath)
                         g.DrawLine(myPen, xCoord - 2, arrowInY, xCoord - CInt(DayCellWidth / 2) - ((moveToXIndex - 2) * DayCellWidth), arrowInY)
                         g.DrawLine(myPen, xCoord - CInt(DayCellWidth / 2) - ((moveToXIndex - 2) * DayCellWidth), arrowInY, xCoord - CInt(DayCellWidth / 2) - ((moveToXIndex - 2) * DayCellWidth), arrowInY - ((item.VisibleRowIndex - item.Parent.VisibleRowIndex) * _rowHeight))
                         g.DrawLine(myPen, xCoord - CInt(DayCellWidth / 2) - ((moveToXIndex - 2) * DayCellWidth), arrowInY - ((item.VisibleRowIndex - item.Parent.VisibleRowIndex) * _rowHeight), xCoord - DayCellWidth - ((moveToXIndex - 2) * DayCellWidth) + 2, arrowInY - ((item.VisibleRowIndex - item.Parent.VisibleRowIndex) * _rowHeight))
 
                 End Select
             End If
+            myPath.Dispose()
+            myPen.Dispose()
+            myBrush.Dispose()
         End If
 
     End Sub
@@ -1081,15 +1102,20 @@ Public Class GanttChart
     ''' </summary>
     Private Sub hScrollBar_ValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles vScrollBar.Scroll, hScrollBar.Scroll
         Dim origen As ScrollBar = TryCast(sender, Windows.Forms.ScrollBar)
+        origen.Value = e.NewValue
         If origen.Handle = vScrollBar.Handle Then
             ' Repaints from the bitmaps built by the last OnPaint without rebuilding them.
-            ' Vertical scrolls repaint here only when Value is not a multiple of _rowHeight.
+            ' Vertical scrolls repaint here only when the position changes.
             ' Horizontal scrolls always repaint here.
-            If origen.Value Mod _rowHeight <> 0 Then
-                PaintAllBitmaps(CreateGraphics)
+            If e.NewValue <> e.OldValue Then
+                Dim sg As Graphics = CreateGraphics()
+                PaintAllBitmaps(sg)
+                sg.Dispose()
             End If
         Else
-            PaintAllBitmaps(CreateGraphics)
+            Dim sg As Graphics = CreateGraphics()
+            PaintAllBitmaps(sg)
+            sg.Dispose()
         End If
     End Sub
     Private Sub CheckScroll()
@@ -1211,7 +1237,7 @@ Public Class GanttChart
                 If rectTExpand.Contains(e.Location) Then
                     Dim il As ReadOnlyCollection(Of GanttChartItem) = GetFullListOfItems()
                     ' Only groups toggle. Clicks on other item types are ignored.
-                    If il(verticalCoordClicked).Type = GanttChartItemType.Group Then
+                    If verticalCoordClicked < il.Count AndAlso il(verticalCoordClicked).Type = GanttChartItemType.Group Then
                         If il(verticalCoordClicked).ExpandState = GanttCharItemExpandState.Collapse Then
                             il(verticalCoordClicked).ExpandState = GanttCharItemExpandState.Expand
                         Else
