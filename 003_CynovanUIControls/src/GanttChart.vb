@@ -736,7 +736,7 @@ Public Class GanttChart
                             (ListOfItems(r).Parent.UID <> ListOfItems(r + 1).Parent.UID And ListOfItems(r + 1).Parent.UID <> ListOfItems(r).UID) Then
 
                             aditionalXcoordForGroup -= 22
-                        ElseIf ListOfItems(r + 1).Parent.UID <> ListOfItems(r).UID Then
+                        ElseIf IsNothing(ListOfItems(r).Parent) AndAlso ListOfItems(r + 1).Parent.UID <> ListOfItems(r).UID Then
                             aditionalXcoordForGroup = 0
                         End If
                     End If

@@ -19,6 +19,8 @@ Public Class GanttChartItem
     Private _expandState As GanttCharItemExpandState = GanttCharItemExpandState.Expand
 
     Private _UID As String = String.Empty
+    Private Shared _lastUidTime As DateTime = DateTime.MinValue
+    Private Shared ReadOnly _uidLock As New Object
 
     Public ReadOnly Property UID As String
         Get
@@ -139,14 +141,24 @@ Public Class GanttChartItem
     Friend Sub New(ByVal ganttChart As GanttChart)
         Me.GanttChart = ganttChart
         ' The UID is the creation time to the millisecond, 17 digits from year to milliseconds.
-        ' Items created within the same millisecond therefore get the same UID.
-        _UID = DateTime.Now.ToString("yyyyMMddHHmmssfff")
+        ' Items created within the same millisecond take the next unused millisecond instead.
+        _UID = NextUID()
     End Sub
     Friend Sub New(ByRef ganttChart As GanttChart, ByVal ganttChartItem As GanttChartItem)
         Me.GanttChart = ganttChart
         Me.Parent = ganttChartItem
-        _UID = DateTime.Now.ToString("yyyyMMddHHmmssfff")
+        _UID = NextUID()
     End Sub
+
+    Private Shared Function NextUID() As String
+        SyncLock _uidLock
+            Dim t As DateTime = DateTime.Now
+            t = t.AddTicks(-(t.Ticks Mod TimeSpan.TicksPerMillisecond))
+            If t <= _lastUidTime Then t = _lastUidTime.AddMilliseconds(1)
+            _lastUidTime = t
+            Return t.ToString("yyyyMMddHHmmssfff")
+        End SyncLock
+    End Function
 
     Function NewGanttChartitem() As GanttChartItem
         ' The child shares this item's chart and takes this item as Parent. It is added after any
