@@ -66,8 +66,10 @@ Public Class LabelRedondeada
         ' The area outside the rounded shape takes the parent's back color, or white when there is
         ' no parent, so the corners blend with the container.
         If Not IsNothing(Me.Parent) Then
-            g.FillRectangle(New SolidBrush(Me.Parent.BackColor), rect)
-            g.DrawRectangle(New Pen(New SolidBrush(Me.Parent.BackColor)), rect)
+            Using parentBrush As New SolidBrush(Me.Parent.BackColor), parentPen As New Pen(Me.Parent.BackColor)
+                g.FillRectangle(parentBrush, rect)
+                g.DrawRectangle(parentPen, rect)
+            End Using
         Else
             g.FillRectangle(Brushes.White, rect)
             g.DrawRectangle(Pens.White, rect)
@@ -87,9 +89,12 @@ Public Class LabelRedondeada
         path.AddArc(New Rectangle(New Point(0, (rect.Bottom - Radius) - 1), radiusSize), 90, 90)
         path.CloseFigure()
 
-        g.DrawPath(New Pen(New SolidBrush(Me.BackColor)), path)
-        ' ThinLine draws only the outline, while Fill also fills the shape.
-        If _borderStyle = Style.Fill Then g.FillPath(New SolidBrush(Me.BackColor), path)
+        Using backPen As New Pen(Me.BackColor), backBrush As New SolidBrush(Me.BackColor)
+            g.DrawPath(backPen, path)
+            ' ThinLine draws only the outline, while Fill also fills the shape.
+            If _borderStyle = Style.Fill Then g.FillPath(backBrush, path)
+        End Using
+        path.Dispose()
 
         If Not String.IsNullOrEmpty(Text) Then
             Dim sf As New StringFormat()
@@ -109,9 +114,14 @@ Public Class LabelRedondeada
             ' TopMargin only makes the text box taller. With middle alignment, a TopMargin of 10
             ' moves the text 5 pixels down.
             Dim fontRect As New Rectangle(rect.Location, New Size(rect.Width, rect.Height + Me.TopMargin))
-            g.DrawString(Text, Me.Font, New SolidBrush(Me.ForeColor), fontRect, sf)
+            Using foreBrush As New SolidBrush(Me.ForeColor)
+                g.DrawString(Text, Me.Font, foreBrush, fontRect, sf)
+            End Using
+            sf.Dispose()
         End If
 
         e.Graphics.DrawImage(bm, New Point())
+        g.Dispose()
+        bm.Dispose()
     End Sub
 End Class
