@@ -54,7 +54,7 @@ Public Class ModuloMenuItem
 
         Dim rect As Rectangle = ClientRectangle
 
-        Dim path As New Drawing2D.GraphicsPath
+        Using path As New Drawing2D.GraphicsPath
         path.StartFigure()
         ' The ellipse box is inset by LinePadding on each side and sits LineHeight tall at the
         ' bottom. Its upper half, closed by a straight edge, forms the underline. With width 200,
@@ -62,7 +62,10 @@ Public Class ModuloMenuItem
         path.AddArc(New Rectangle(rect.X + _sidePadding, rect.Bottom - _lineHeight, rect.Width - (_sidePadding * 2), _lineHeight), 180, 180)
         path.CloseFigure()
 
-        pevent.Graphics.FillPath(New SolidBrush(_lineColor), path)
+        Using lineBrush As New SolidBrush(_lineColor)
+            pevent.Graphics.FillPath(lineBrush, path)
+        End Using
+        End Using
     End Sub
 
 End Class
