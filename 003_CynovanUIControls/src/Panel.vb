@@ -54,7 +54,9 @@ Public Class Panel
 
         Dim borderBox As New Rectangle(New Point(0, 0), imgOut.Size)
         gOut.Clear(Color.White)
-        gOut.FillRectangle(New SolidBrush(Me.BackColor), borderBox)
+        Using backBrush As New SolidBrush(Me.BackColor)
+            gOut.FillRectangle(backBrush, borderBox)
+        End Using
 
         ' DrawRectangle covers Width+1 pixels, so an unshrunk 100-wide box would put its right
         ' edge at x=100, outside the image; shrinking keeps it at x=99.
@@ -63,6 +65,8 @@ Public Class Panel
         gOut.DrawRectangle(_borderPen, borderBox)
 
         e.Graphics.DrawImage(imgOut, New Point(0, 0))
+        gOut.Dispose()
+        imgOut.Dispose()
     End Sub
 
 #End Region
