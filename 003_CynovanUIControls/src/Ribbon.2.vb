@@ -293,8 +293,11 @@ Public Class RibbonTabPageCollection
          Return Owner.Controls(index)
       End Get
       Set(ByVal value As Object)
-         ' The old entry is removed before Insert validates the new value. A value that is not
-         ' a RibbonTabpage therefore throws after the old page is already gone.
+         ' The new value is validated before the old entry is removed, so a value that is not
+         ' a RibbonTabpage throws while the old page is still in place.
+         If IsNothing(TryCast(value, RibbonTabpage)) Then
+            Throw New ArgumentException("Only RibbonTabpage controls can be hosted in this control.")
+         End If
          Me.RemoveAt(index)
          Me.Insert(index, value)
       End Set
@@ -539,6 +542,7 @@ Public Class RibbonDesigner
                   RaiseComponentChanging(property_desc)
                Catch exc As CheckoutException
                   transaction.Cancel()
+                  Return
                End Try
 
                Dim tab As RibbonTabpage = DirectCast(designer.CreateComponent(GetType(RibbonTabpage)), RibbonTabpage)
@@ -631,16 +635,18 @@ Public Class RibbonDesigner
       Dim selectionService As ISelectionService = DirectCast(GetService(GetType(ISelectionService)), ISelectionService)
       If selectionService IsNot Nothing Then
          Dim currentRibbon As Ribbon = Me.Ribbon
-         For Each selectedObject As Object In selectionService.GetSelectedComponents()
+         Dim selectedObjects As New System.Collections.ArrayList(selectionService.GetSelectedComponents())
+         For Each selectedObject As Object In selectedObjects
             Dim _componentOwner As RibbonTabpage = GetComponentOwner(selectedObject)
             ' The Name comparison skips components whose tab page belongs to a different Ribbon
             ' on the same design surface. It assumes the tab page has a parent.
             If _componentOwner IsNot Nothing AndAlso _componentOwner.Parent.Name = currentRibbon.Name Then
                currentRibbon.ChangeSelectedIndex(currentRibbon.TabPages.IndexOf(_componentOwner))
                ' ChangeSelectedIndex raises SelectedIndexChanged, and that handler selects the
-               ' tab page itself. Selecting the original object again afterwards keeps the
-               ' clicked component selected rather than its tab page.
-               selectionService.SetSelectedComponents(New Object() {selectedObject})
+               ' tab page itself. Selecting the original objects again afterwards keeps the
+               ' clicked components selected rather than their tab page.
+               selectionService.SetSelectedComponents(selectedObjects)
+               Exit For
             End If
          Next
       End If
