@@ -439,6 +439,8 @@ Partial Public Class Ribbon
         g.DrawRectangle(_borderPen, rect)
 
         pevent.Graphics.DrawImage(bmp, New Point)
+        g.Dispose()
+        bmp.Dispose()
     End Sub
 
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
@@ -474,7 +476,9 @@ Partial Public Class Ribbon
                 ' The bottom edge sits on y = TabsHeight, the same row as the top of the page
                 ' frame. Redrawing it in the page colour erases that part of the frame, so the
                 ' selected header opens into its page.
-                g.DrawLine(New Pen(_backColor), rect.Left, rect.Bottom, rect.Right, rect.Bottom)
+                Using p As New Pen(_backColor)
+                    g.DrawLine(p, rect.Left, rect.Bottom, rect.Right, rect.Bottom)
+                End Using
 
                 g.DrawString(page.Text, Font, _headerSelectedForeColor, rect, _strFormat)
 
@@ -483,12 +487,14 @@ Partial Public Class Ribbon
                 ' Unselected headers take the parent's colour so they blend with the area outside
                 ' the page. Their bottom line keeps the page frame closed under them.
                 If Not IsNothing(Parent) Then
-                    g.FillRectangle(New SolidBrush(Parent.BackColor), rect)
+                    Using b As New SolidBrush(Parent.BackColor)
+                        g.FillRectangle(b, rect)
+                    End Using
                 Else
                     g.FillRectangle(_backColor, rect)
                 End If
                 g.DrawLine(_borderPen, rect.Left, rect.Bottom, rect.Right, rect.Bottom)
-                g.DrawString(page.Text, Font, _headerEnabledForeColor, rect, _strFormat)
+                g.DrawString(page.Text, Font, If(page.Enabled, _headerEnabledForeColor, _headerDisabledForeColor), rect, _strFormat)
 
             End If
         Next
@@ -502,7 +508,8 @@ Partial Public Class Ribbon
     Friend Function GetTabRect(index As Integer, Optional g As Graphics = Nothing) As Rectangle
         Dim r As RibbonTabpage = _tabPagesCollection.Item(index)
 
-        If IsNothing(g) Then g = CreateGraphics()
+        Dim ownsG As Boolean = IsNothing(g)
+        If ownsG Then g = CreateGraphics()
 
         Dim sz As SizeF = g.MeasureString(r.Text, Font)
 
@@ -514,7 +521,7 @@ Partial Public Class Ribbon
         ' FirstTabMargin.
         If index = 0 Then
             If _buttonVisible Then
-                Dim br As Rectangle = GetButtonRect()
+                Dim br As Rectangle = GetButtonRect(g)
                 rr.Location = New Point(br.Right + _tabsMargin, 0)
             Else
                 rr.Location = New Point(_firstTabMargin, 0)
@@ -524,6 +531,7 @@ Partial Public Class Ribbon
             rr.Location = New Point(brr.Right + _tabsMargin, 0)
         End If
 
+        If ownsG Then g.Dispose()
         Return rr
     End Function
 
@@ -533,7 +541,8 @@ Partial Public Class Ribbon
     ''' = 44 pixels.
     ''' </summary>
     Friend Function GetButtonRect(Optional g As Graphics = Nothing) As Rectangle
-        If IsNothing(g) Then g = CreateGraphics()
+        Dim ownsG As Boolean = IsNothing(g)
+        If ownsG Then g = CreateGraphics()
 
         Dim sz As New Size(0, 0)
 
@@ -551,11 +560,12 @@ Partial Public Class Ribbon
 
         rr.Location = New Point(_firstTabMargin, 0)
 
+        If ownsG Then g.Dispose()
         Return rr
     End Function
 
     Friend Function GetRibbonTabpages() As RibbonTabpage()
-        Dim ttp(_tabPageCount) As RibbonTabpage
+        Dim ttp(_tabPageCount - 1) As RibbonTabpage
         If TabPagesCount > 0 Then
             For i As Integer = 0 To TabPagesCount - 1
                 ttp(i) = _tabPagesCollection.Item(i)
@@ -574,9 +584,9 @@ Partial Public Class Ribbon
     End Sub
 
     Friend Sub RemoveAllTabs()
+        Me.Controls.Clear()
         _tabPageCount = 0
         ChangeSelectedIndex(-1)
-        Me.Controls.Clear()
     End Sub
 
     ''' <summary>
