@@ -238,7 +238,9 @@ Public Class RibbonButton
             ' each side.
             Dim strArea As New Rectangle(New Point(6, imgArea.Bottom + _textTopMargin), New Size(Width - 12, Height - (imgArea.Bottom + 5)))
             If Enabled Then
-                g.DrawString(Text, Font, New SolidBrush(ForeColor), strArea, _strFormat)
+                Using textBrush As New SolidBrush(ForeColor)
+                    g.DrawString(Text, Font, textBrush, strArea, _strFormat)
+                End Using
             Else
                 g.DrawString(Text, Font, Brushes.Silver, strArea, _strFormat)
             End If
@@ -260,7 +262,9 @@ Public Class RibbonButton
             ' starts at x = 4.
             Dim strArea As New Rectangle(New Point(imgArea.Right + 4, 0), New Size(Width - (imgArea.Right + 4), Height))
             If Enabled Then
-                g.DrawString(Text, Font, New SolidBrush(ForeColor), strArea, _strFormat)
+                Using textBrush As New SolidBrush(ForeColor)
+                    g.DrawString(Text, Font, textBrush, strArea, _strFormat)
+                End Using
             Else
                 g.DrawString(Text, Font, Brushes.Silver, strArea, _strFormat)
             End If
@@ -283,6 +287,8 @@ Public Class RibbonButton
         End If
 
         e.Graphics.DrawImage(buffer, New Point(0, 0))
+        g.Dispose()
+        buffer.Dispose()
     End Sub
     Protected Overrides Sub OnPaintBackground(ByVal pevent As System.Windows.Forms.PaintEventArgs)
         Dim buffer As Bitmap = New Bitmap(Width, Height)
@@ -294,18 +300,27 @@ Public Class RibbonButton
             'Dibujamos el fondo
             If _mouseDown Then
                 g.FillRectangle(_mouseDownBackColor, r)
-                g.DrawRectangle(New Pen(_mouseOverBackcolor), r)
+                Using p As New Pen(_mouseOverBackcolor)
+                    g.DrawRectangle(p, r)
+                End Using
             Else
                 g.FillRectangle(_mouseOverBackcolor, r)
-                g.DrawRectangle(New Pen(_mouseOverBackcolor), r)
+                Using p As New Pen(_mouseOverBackcolor)
+                    g.DrawRectangle(p, r)
+                End Using
             End If
         Else
             Dim d As New SolidBrush(BackColor)
             g.FillRectangle(d, r)
-            g.DrawRectangle(New Pen(d), r)
+            Using p As New Pen(d)
+                g.DrawRectangle(p, r)
+            End Using
+            d.Dispose()
         End If
 
         pevent.Graphics.DrawImage(buffer, New Point(0, 0))
+        g.Dispose()
+        buffer.Dispose()
     End Sub
 #End Region
 
