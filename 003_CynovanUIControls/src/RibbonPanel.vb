@@ -313,7 +313,9 @@ Partial Public Class RibbonPanel
 
         Dim rect As New Rectangle(New Point(0, 0), New Size(bmp.Width, bmp.Height))
         bmpGR.FillRectangle(_backColorBrush, rect)
-        bmpGR.DrawRectangle(New Pen(_backColorBrush), rect)
+        Using backPen As New Pen(_backColorBrush)
+            bmpGR.DrawRectangle(backPen, rect)
+        End Using
         ' Right-edge separator, inset 6 px from the top and the bottom.
         bmpGR.DrawLine(_borderPen, rect.Right - 1, rect.Top + 6, rect.Right - 1, rect.Bottom - 6)
 
@@ -326,6 +328,8 @@ Partial Public Class RibbonPanel
         End If
 
         e.Graphics.DrawImage(bmp, New Point(0, 0))
+        bmpGR.Dispose()
+        bmp.Dispose()
     End Sub
 
     Protected Overrides Function CreateControlsInstance() As Control.ControlCollection
@@ -342,8 +346,8 @@ Partial Public Class RibbonPanel
             Dim left As Integer = Padding.Top
             Dim count_tmp As Integer = 0 ' contador de los botones Big Hidden Para luego calcular mejor el Index
             For i As Integer = 0 To Controls.Count - 1
-                ' Counts every hidden control with a lower index, whatever its type.
-                If item.RibbonButtonIndex > CType(Controls(i), RibbonButton).RibbonButtonIndex And Not Controls(i).Visible Then
+                ' Counts every hidden Big button with a lower index.
+                If CType(Controls(i), RibbonButton).Type = RibbonButton.RibbonButtonType.Big And item.RibbonButtonIndex > CType(Controls(i), RibbonButton).RibbonButtonIndex And Not Controls(i).Visible Then
                     count_tmp += 1
                 End If
             Next
@@ -382,7 +386,7 @@ Partial Public Class RibbonPanel
             ' Rows are 28 px apart. Index 5 with 3 rows is row 2, so y = Padding.Top + 61.
             Dim yy As Integer = Padding.Top + 5 + ((item.RibbonButtonIndex - (column_index * _maxButtonInColumn)) * 28)
             Dim hh As Integer = 24
-            Dim ww As Integer = Padding.Left + 160
+            Dim ww As Integer = 160
             Return New Rectangle(xx, yy, ww, hh)
         End If
 
