@@ -74,6 +74,7 @@ Public Class RibbonTabPageDesigner
                         RaiseComponentChanging(propRibbonTab)
                     Catch ex As CheckoutException
                         trans.Cancel()
+                        Return
                     End Try
                     Dim newRibbonPanel As RibbonPanel = CType(designerHost.CreateComponent(GetType(RibbonPanel)), RibbonPanel)
                     ' The new panel shows its generated name as its text until the user
@@ -99,6 +100,7 @@ Public Class RibbonTabPageDesigner
                         RaiseComponentChanging(parentProp)
                     Catch ex As CheckoutException
                         trans.Cancel()
+                        Return
                     End Try
                     ' The upper bound is evaluated once before the loop, so it runs PanelCount
                     ' times and each pass destroys whichever panel is first at that moment.
