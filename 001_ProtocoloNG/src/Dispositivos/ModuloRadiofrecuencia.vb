@@ -58,18 +58,19 @@ Namespace Dispositivos
     ''' <param name="trama"></param>
     ''' <remarks></remarks>
     Friend Overrides Sub ProcesarComando(trama As ProtocoloNG.Tramas.Trama)
+      ' Saved so that an unrecognised command leaves ExistenDatos as it was before this frame.
+      Dim existenDatosAnterior As Boolean = ExistenDatos
       Try
         tramaNG = trama
-        ' Saved so that an unrecognised command leaves ExistenDatos as it was before this frame.
-        Dim existenDatosAnterior As Boolean = ExistenDatos
         ExistenDatos = True
 
         Dim datos As Byte() = tramaNG.CapaAplicacion.ObtenerDatos(True)
         Dim esComandoRecibidoTrasOrdenEscritura As Boolean = True
         Dim indice As Integer = tramaNG.CapaAplicacion.Indice
 
-        ' This early return leaves ExistenDatos True even though nothing was stored.
+        ' This early return leaves ExistenDatos as it was, as nothing was stored.
         If trama.CapaAplicacion.CodigoOperacion.Estado = Tramas.CodigoOperacion.EstadoCodigoOperacionEnum.Err Then
+          ExistenDatos = existenDatosAnterior
           OnComandoNoReconocido(Me, New Delegates.ComandoEventArgs(Me.Parent, trama, Nothing))
           Exit Sub
         End If
@@ -96,6 +97,7 @@ Namespace Dispositivos
       Catch ex As Exception
         Debug.WriteLine("AsignarTrama ModuloRadioFrecuencia: " & ex.Message)
         If Debugger.IsAttached Then Debugger.Break()
+        ExistenDatos = existenDatosAnterior
       End Try
 
     End Sub

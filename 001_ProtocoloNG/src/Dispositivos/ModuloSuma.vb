@@ -71,9 +71,9 @@ Namespace Dispositivos
         Dim esComandoRecibidoTrasOrdenEscritura As Boolean = True
         Dim indice As Integer = tramaNG.CapaAplicacion.Indice
 
-        ' An Err status raises ComandoNoReconocido and returns with ExistenDatos already set to
-        ' True.
+        ' An Err status raises ComandoNoReconocido and returns with ExistenDatos as it was.
         If trama.CapaAplicacion.CodigoOperacion.Estado = Tramas.CodigoOperacion.EstadoCodigoOperacionEnum.Err Then
+          ExistenDatos = existenDatosAnterior
           OnComandoNoReconocido(Me, New Delegates.ComandoEventArgs(Me.Parent, trama, Nothing))
           Exit Sub
         End If
