@@ -185,6 +185,7 @@ Public Class DataGridViewFilter
             End If
 
         Next
+        g.Dispose()
     End Sub
 #End Region
 

@@ -796,6 +796,7 @@ Public Class RibbonButtonCollection
         Set(value As Object)
             ' Replacing an item removes the old control, then inserts the new value at the same
             ' index.
+            If Not TypeOf value Is RibbonButton Then Throw New ArgumentException("Este control solo puede contener controles que implementen la interfaz IRibbonButton")
             Me.RemoveAt(index)
             Me.Insert(index, value)
         End Set

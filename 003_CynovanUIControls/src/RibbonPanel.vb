@@ -397,9 +397,7 @@ Partial Public Class RibbonPanel
     End Function
 
     Friend Function GetRibbonButtons() As Control()
-        ' VB array bounds are inclusive, so the array has one extra slot and the last element
-        ' is always Nothing. With no buttons it is a single Nothing.
-        Dim res(RibbonButtonCount) As Control
+        Dim res(RibbonButtonCount - 1) As Control
         If RibbonButtonCount > 0 Then
             For i As Integer = 0 To RibbonButtonCount - 1
                 res(i) = _ribbonButtons(i)

@@ -69,9 +69,8 @@ Public Class RibbonTabpage
     End Sub
 
     Friend Function GetRibbonPanels() As RibbonPanel()
-        ' One slot longer than PanelCount, and the last is Nothing. This relies on PanelCount
-        ' matching the number of panels in _panels.
-        Dim res(PanelCount) As RibbonPanel
+        ' This relies on PanelCount matching the number of panels in _panels.
+        Dim res(PanelCount - 1) As RibbonPanel
         If PanelCount > 0 Then
             For i As Integer = 0 To PanelCount - 1
                 res(i) = _panels(i)
