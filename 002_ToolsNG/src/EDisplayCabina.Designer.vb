@@ -6,8 +6,10 @@ Partial Class EDisplayCabina
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso components IsNot Nothing Then
+            If disposing Then
                 Me.Parar()
+            End If
+            If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
         Finally

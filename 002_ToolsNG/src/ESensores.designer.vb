@@ -8,8 +8,10 @@ Partial Class ESensores
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso components IsNot Nothing Then
+            If disposing Then
                 Parar()
+            End If
+            If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
         Finally
