@@ -777,6 +777,7 @@ Public Class ECadenaHold
             _bckComprobarValores = New BackgroundWorker
             AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
             _bckComprobarValores.WorkerSupportsCancellation = True
+            _tControlComprobarValores.Reset()
             _bckComprobarValores.RunWorkerAsync()
             AsignarValoresIniciales()
             lblCargaCompensada.Select()

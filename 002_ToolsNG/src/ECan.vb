@@ -462,6 +462,7 @@ Public Class ECan
                 _bckComprobarValores = New BackgroundWorker
                 AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
                 _bckComprobarValores.WorkerSupportsCancellation = True
+                _tControlComprobarValores.Reset()
                 _bckComprobarValores.RunWorkerAsync()
 
                 lblBaudRate.Select()

@@ -167,6 +167,7 @@ Public Class EDisplayCabina
             AddHandler _bckComprobarValores.DoWork, AddressOf Me.ComprobarValores
             ' Without this, the CancelAsync call in Parar would throw InvalidOperationException.
             _bckComprobarValores.WorkerSupportsCancellation = True
+            _tControlComprobarValores.Reset()
             _bckComprobarValores.RunWorkerAsync()
 
             Logger.Añadir(Logger.TipoMensaje.INFO, _

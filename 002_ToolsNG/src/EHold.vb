@@ -241,6 +241,7 @@ Public Class EHold
                 _bckComprobarValores = New BackgroundWorker
                 AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
                 _bckComprobarValores.WorkerSupportsCancellation = True
+                _tControlComprobarValores.Reset()
                 _bckComprobarValores.RunWorkerAsync()
             End If
 
