@@ -452,7 +452,8 @@ Partial Public Class ECanMCE
 
     Private Sub txtEventTimer_Leave(sender As Object, e As EventArgs) Handles txtEventTimer.Leave
         Dim tmp As String = txtEventTimer.Text
-        If Not String.IsNullOrWhiteSpace(tmp) AndAlso CInt(tmp) <> _dispositivo.ModuloCan.cCAN_EVENT_TIMER Then
+        Dim valorTmp As Integer
+        If Integer.TryParse(tmp, valorTmp) AndAlso valorTmp <> _dispositivo.ModuloCan.cCAN_EVENT_TIMER Then
             ' Text is reverted to the device value only when no write is pending and a device
             ' value has been received.
             If pboxEventTimer.FechaPeticion = Nothing AndAlso _dispositivo.ValorRecibido(_dispositivo.ModuloCan, Comando.Can.cCAN_EVENT_TIMER.ToString) Then

@@ -447,7 +447,7 @@ Public Class EPesaje
         ' Otherwise it returns when the rounded value already matches.
         If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_PESO1.ToString()) AndAlso String.IsNullOrWhiteSpace(txtLoad.Text) Then
             ' Corrige los posibles no datos
-        ElseIf CInt(txtLoad.Text) = Math.Round(_dispositivo.ModuloPesaje.cPESAJE_PESO1) Then
+        ElseIf IsNumeric(txtLoad.Text) AndAlso CInt(txtLoad.Text) = Math.Round(_dispositivo.ModuloPesaje.cPESAJE_PESO1) Then
             Exit Sub
         End If
 
@@ -489,7 +489,7 @@ Public Class EPesaje
 
         ' The device value overrides differing text: a box holding "1200" with a device value of
         ' 1234.4 becomes "1234".
-        If Not infinito AndAlso Not String.IsNullOrWhiteSpace(txtCell.Text) AndAlso Math.Round(_dispositivo.ModuloPesaje.cPESAJE_CELL) <> CInt(txtCell.Text) Then
+        If Not infinito AndAlso Not String.IsNullOrWhiteSpace(txtCell.Text) AndAlso (Not IsNumeric(txtCell.Text) OrElse Math.Round(_dispositivo.ModuloPesaje.cPESAJE_CELL) <> CInt(txtCell.Text)) Then
             txtCell.Text = Math.Round(_dispositivo.ModuloPesaje.cPESAJE_CELL).ToString()
         End If
 
