@@ -269,7 +269,8 @@ Public Class EPesoCabina
     ''' <remarks></remarks>
     Private Sub ComprobarValores()
 
-        While Not IsNothing(_bckComprobarValores) AndAlso Not _bckComprobarValores.CancellationPending
+        Dim worker As System.ComponentModel.BackgroundWorker = _bckComprobarValores
+        While Not IsNothing(worker) AndAlso Not worker.CancellationPending
 
             ' The weight is requested every TIEMPO_ESPERA_ACTUALIZAR_VALORES ms, but only while
             ' _pedirPesoCabina is True. The request goes out from the worker thread.
@@ -288,7 +289,7 @@ Public Class EPesoCabina
 
         ' The event is set only once the loop has ended, which happens when there is no worker or
         ' cancellation was requested.
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 
     Private Sub SolicitarParametrosDispositivo()

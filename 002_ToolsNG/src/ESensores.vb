@@ -526,7 +526,8 @@ Public Class ESensores
         lLastDatosMostradosTime = DateAdd(DateInterval.Second, -6, Date.Now)
         lLastPesoBrutoTime = DateAdd(DateInterval.Second, -2, Date.Now)
 
-        While Not IsNothing(_bckComprobarValores) AndAlso Not _bckComprobarValores.CancellationPending
+        Dim worker As BackgroundWorker = _bckComprobarValores
+        While Not IsNothing(worker) AndAlso Not worker.CancellationPending
 
             If _dispositivo.ModuloPesaje.cPESAJE_NUM_MAX_SENSORES = Int32.MinValue Then
                 _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.cPESAJE_NUM_MAX_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
@@ -569,7 +570,7 @@ Public Class ESensores
 
         End While
 
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
 
     End Sub
 

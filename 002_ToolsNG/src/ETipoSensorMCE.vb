@@ -144,7 +144,8 @@ Public Class ETipoSensorMCE
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub ComprobarValores()
-        While Not IsNothing(_bwComprobarValores) AndAlso Not _bwComprobarValores.CancellationPending
+        Dim worker As System.ComponentModel.BackgroundWorker = _bwComprobarValores
+        While Not IsNothing(worker) AndAlso Not worker.CancellationPending
             ' The sensor type (command 142) is asked for on every pass while it is unknown or
             ' while its icon has a pending request date, that is, a FechaPeticion other than the
             ' default Date.
@@ -177,7 +178,7 @@ Public Class ETipoSensorMCE
 
         ' Tells the WaitOne in Parar that the loop has ended. Without it Parar always waits the
         ' full timeout.
-        _tControlComprobarValores.Set()
+        If worker Is _bwComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 
     ''' <summary>
