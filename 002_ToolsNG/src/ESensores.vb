@@ -997,7 +997,7 @@ Public Class ESensores
 
                 If valorPermitidoString.Contains(".") Then valorPermitidoString = valorPermitidoString.Substring(0, valorPermitidoString.IndexOf("."))
                 If valorPermitidoString.Contains(",") Then valorPermitidoString = valorPermitidoString.Substring(0, valorPermitidoString.IndexOf(","))
-                valorPermitido = If(String.IsNullOrEmpty(valorPermitidoString), 0, CSng(valorPermitidoString.Replace(".", ",")))
+                valorPermitido = If(Not IsNumeric(valorPermitidoString), 0, CSng(valorPermitidoString.Replace(".", ",")))
                 If numPuntos <= 1 AndAlso (valorPermitido <= 15 And valorPermitido >= 3) Then
                     If Not String.IsNullOrWhiteSpace(valorPermitidoString) Then
                         iVisualizacion = My.Resources.OK
@@ -1023,7 +1023,7 @@ Public Class ESensores
 
     Private Sub txtNumSensores_Leave(sender As Object, e As EventArgs) Handles txtNumSensores.Leave
 
-        If String.IsNullOrWhiteSpace(txtNumSensores.Text) Then Exit Sub
+        If Not IsNumeric(txtNumSensores.Text) Then Exit Sub
         Dim sensAux As String = txtNumSensores.Text
         If CInt(sensAux) = _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES Then Exit Sub
 
@@ -1041,7 +1041,7 @@ Public Class ESensores
     Private Sub txtNumSensores_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtNumSensores.KeyUp
         Me.pboxSensores.Visible = False
 
-        If e.KeyCode = Keys.Enter And Not String.IsNullOrWhiteSpace(txtNumSensores.Text) Then
+        If e.KeyCode = Keys.Enter And IsNumeric(txtNumSensores.Text) Then
             Dim numVisualizado As Int32 = txtNumSensores.Text
             If numVisualizado <> _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES Then
                 If numVisualizado >= 1 And numVisualizado <= _dispositivo.ModuloPesaje.cPESAJE_NUM_MAX_SENSORES Then

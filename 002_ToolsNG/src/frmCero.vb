@@ -81,7 +81,7 @@ Public Class frmCero
     End Sub
 
     Private Sub btnIniciar_Click(sender As Object, e As EventArgs) Handles btnIniciar.Click
-        If Not String.IsNullOrWhiteSpace(txtValor.Text) Then
+        If IsNumeric(txtValor.Text) Then
             Dim val = CInt(txtValor.Text)
             ' Typing allows only digits with MaxLength 2, so 0 to 99 can reach here. Anything
             ' above 30 becomes 30.
