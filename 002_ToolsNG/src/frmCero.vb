@@ -53,7 +53,9 @@ Public Class frmCero
         If Not _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_CERO.ToString()) Then txtValor.Text = 0
 
         If System.IO.File.Exists(My.Settings.Empresa_Logo) Then
-            PictureBox2.Image = New System.Drawing.Bitmap(My.Settings.Empresa_Logo)
+            Using logoArchivo As New System.Drawing.Bitmap(My.Settings.Empresa_Logo)
+                PictureBox2.Image = New System.Drawing.Bitmap(logoArchivo)
+            End Using
         Else
             PictureBox2.Image = My.Resources.IMAGEN_NO_DISPONIBLE
         End If
