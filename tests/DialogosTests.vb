@@ -22,8 +22,11 @@ Public Class DialogosTests
     Public Sub CuentaAtrasDelCeroPorEncimaDe30SeQuedaEn30()
         Using entorno As New EntornoPrueba(10300)
             Dim disp = entorno.ConectarConGestor()
+            disp.EnviarTrama(1, 0, 1, 0, 121, &HFF, BitConverter.GetBytes(5.0F).Concat({CByte(0)}).ToArray(), True)
+            Assert.True(Esperar(Function() disp.ModuloPesaje.cPESAJE_CERO = 5, 3000))
             Using frm As New frmCero(disp)
                 frm.Show()
+                Assert.Equal("5", CType(Miembro(frm, "txtValor"), TextBox).Text)
                 CType(Miembro(frm, "txtValor"), TextBox).Text = "45"
                 Llamar(frm, "btnIniciar_Click", Nothing, EventArgs.Empty)
                 Assert.Equal("30", CType(Miembro(frm, "txtValor"), TextBox).Text)

@@ -86,6 +86,8 @@ Public Class PanelesDerechaTests
                 Dim caja = Control(Of TextBox)(panel, "txtTOff")
                 Assert.True(Esperar(Function() caja.Text = "30"), "off-time not shown: " & caja.Text)
                 Dim intro = GetType(EDisplay).GetMethod("txtTOff_KeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                caja.Text = "abc"
+                intro.Invoke(panel, {caja, New KeyEventArgs(Keys.Enter)})
                 caja.Text = "120"
                 intro.Invoke(panel, {caja, New KeyEventArgs(Keys.Enter)})
                 Assert.True(Esperar(Function() BitConverter.ToInt32(entorno.Equipo.Leer(167, 0), 0) = 120), "off-time not written")
@@ -126,6 +128,9 @@ Public Class PanelesDerechaTests
                 panel.Iniciar(Conectar(entorno))
                 Dim ancho = Control(Of ComboBox)(panel, "cbAnchoCinta"), tiempo = Control(Of TextBox)(panel, "txtBeltTime")
                 Assert.True(Esperar(Function() ancho.SelectedIndex = 1 AndAlso tiempo.Text = "30"), "width/time not shown: " & ancho.SelectedIndex & "/" & tiempo.Text)
+                tiempo.Text = "abc"
+                GetType(ECinta).GetMethod("txtBeltTime_KeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel, {tiempo, New KeyEventArgs(Keys.Enter)})
+                Assert.True(tiempo.Enabled)
                 Dim expander = Control(Of Control)(panel, "Expander31"), led = Control(Of Control)(panel, "pboxAverage")
                 Assert.True(expander.ClientRectangle.Contains(expander.RectangleToClient(led.RectangleToScreen(led.ClientRectangle))), expander.Size.ToString)
             Finally
