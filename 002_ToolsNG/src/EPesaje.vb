@@ -239,6 +239,7 @@ Public Class EPesaje
 
         If _manejadorAlarmasAñadido Then
             RemoveHandler _dispositivo.ModuloAlarma.AlarmasInicializadas, AddressOf AñadirAlarmasYRelesPorApi
+            _manejadorAlarmasAñadido = False
         End If
 
         txtNumAlarmas.Visible = _dispositivo.PoseeAlarmas
@@ -299,6 +300,7 @@ Public Class EPesaje
         ' it happens now.
         If _dispositivo.PoseeAlarmas AndAlso (_dispositivo.Alarmas.Count = 0) Then
             AddHandler _dispositivo.ModuloAlarma.AlarmasInicializadas, AddressOf AñadirAlarmasYRelesPorApi
+            _manejadorAlarmasAñadido = True
         Else
             AñadirAlarmasYRelesPorApi(Nothing, Nothing)
         End If
@@ -384,6 +386,9 @@ Public Class EPesaje
         RemoveHandler picCell.ValorNoRecibido, AddressOf OnCellChanged
         RemoveHandler picUnidades.ValorNoRecibido, AddressOf OnUnidadesCambiadas
         RemoveHandler picSuspension.ValorNoRecibido, AddressOf OnSuspensionChanged
+        _manejadoresImagenesAñadidos = False
+        RemoveHandler _dispositivo.ModuloAlarma.AlarmasInicializadas, AddressOf AñadirAlarmasYRelesPorApi
+        _manejadorAlarmasAñadido = False
         RemoveHandler _dispositivo.ModuloPesaje.PesajeCellChanged, AddressOf OnCellChanged
         RemoveHandler _dispositivo.ModuloPesaje.ComandoNoReconocido, AddressOf OnComandoConError
 
@@ -442,7 +447,7 @@ Public Class EPesaje
         ' Otherwise it returns when the rounded value already matches.
         If _dispositivo.ValorRecibido(_dispositivo.ModuloPesaje, Comando.Pesaje.cPESAJE_PESO1.ToString()) AndAlso String.IsNullOrWhiteSpace(txtLoad.Text) Then
             ' Corrige los posibles no datos
-        ElseIf CInt(txtLoad.Text) = Math.Round(_dispositivo.ModuloPesaje.cPESAJE_PESO1) Then
+        ElseIf IsNumeric(txtLoad.Text) AndAlso CInt(txtLoad.Text) = Math.Round(_dispositivo.ModuloPesaje.cPESAJE_PESO1) Then
             Exit Sub
         End If
 
@@ -484,7 +489,7 @@ Public Class EPesaje
 
         ' The device value overrides differing text: a box holding "1200" with a device value of
         ' 1234.4 becomes "1234".
-        If Not infinito AndAlso Not String.IsNullOrWhiteSpace(txtCell.Text) AndAlso Math.Round(_dispositivo.ModuloPesaje.cPESAJE_CELL) <> CInt(txtCell.Text) Then
+        If Not infinito AndAlso Not String.IsNullOrWhiteSpace(txtCell.Text) AndAlso (Not IsNumeric(txtCell.Text) OrElse Math.Round(_dispositivo.ModuloPesaje.cPESAJE_CELL) <> CInt(txtCell.Text)) Then
             txtCell.Text = Math.Round(_dispositivo.ModuloPesaje.cPESAJE_CELL).ToString()
         End If
 
@@ -675,6 +680,7 @@ Public Class EPesaje
         _bckComprobarValores = New BackgroundWorker
         AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
         _bckComprobarValores.WorkerSupportsCancellation = True
+        _tControlComprobarValores.Reset()
         _bckComprobarValores.RunWorkerAsync()
 
         lblCell.Select()

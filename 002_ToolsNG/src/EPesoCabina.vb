@@ -253,6 +253,7 @@ Public Class EPesoCabina
 
         RemoveHandler _dispositivo.ModuloPesaje.SuspensionChanged, AddressOf GestionarPeticionPesoCabina
         RemoveHandler _dispositivo.ModuloPesaje.PesajeCeroChanged, AddressOf GestionarPeticionPesoCabina
+        RemoveHandler _dispositivo.ModuloPesaje.PesajeCeroChanged, AddressOf GestionarPeticionPesoCabina
         RemoveHandler _dispositivo.ModuloPesaje.IrefRealizadoChanged, AddressOf GestionarPeticionPesoCabina
 
         RemoveHandler _dispositivo.ModuloPesaje.TipoSensorChanged, AddressOf GestionarPeticionPesoCabina
@@ -268,7 +269,8 @@ Public Class EPesoCabina
     ''' <remarks></remarks>
     Private Sub ComprobarValores()
 
-        While Not IsNothing(_bckComprobarValores) AndAlso Not _bckComprobarValores.CancellationPending
+        Dim worker As System.ComponentModel.BackgroundWorker = _bckComprobarValores
+        While Not IsNothing(worker) AndAlso Not worker.CancellationPending
 
             ' The weight is requested every TIEMPO_ESPERA_ACTUALIZAR_VALORES ms, but only while
             ' _pedirPesoCabina is True. The request goes out from the worker thread.
@@ -287,7 +289,7 @@ Public Class EPesoCabina
 
         ' The event is set only once the loop has ended, which happens when there is no worker or
         ' cancellation was requested.
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 
     Private Sub SolicitarParametrosDispositivo()
@@ -395,6 +397,7 @@ Public Class EPesoCabina
             _bckComprobarValores = New System.ComponentModel.BackgroundWorker
             AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
             _bckComprobarValores.WorkerSupportsCancellation = True
+            _tControlComprobarValores.Reset()
             _bckComprobarValores.RunWorkerAsync()
             Logger.Añadir(Logger.TipoMensaje.INFO, "ToolsNG-> Expander de peso de cabina iniciado")
 

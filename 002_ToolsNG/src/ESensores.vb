@@ -53,6 +53,7 @@ Public Class ESensores
     Private _tControlComprobarValores As New System.Threading.AutoResetEvent(False)
     Private _tControlAsignarValores As New System.Threading.AutoResetEvent(False)
     Private _controlConFoco As String = String.Empty
+    Private _manejadoresWorkerGraficoAñadidos As Boolean = False
 
 #End Region
 
@@ -65,6 +66,7 @@ Public Class ESensores
     <System.ComponentModel.Browsable(False)>
     Public ReadOnly Property ImagenGrafico As String Implements IESensores.ImagenGrafico
         Get
+            If Not IsNothing(_bmp) Then _bmp.Dispose()
             _bmp = New Bitmap(Me.chartSensores.Width, Me.chartSensores.Height)
             DrawToBitmap_Seguro(Me.chartSensores)
             Dim ruta As String = System.IO.Path.Combine(Application.StartupPath, "report", "chart.bmp")
@@ -301,9 +303,12 @@ Public Class ESensores
             AplicarIdioma(Idioma.CulturaActual)
             _timerIniciarWorker.Start()
             _bckAsignarValoresGrafico.WorkerSupportsCancellation = True
-            AddHandler _bckAsignarValoresGrafico.RunWorkerCompleted, AddressOf AsignarDatos
-            AddHandler _bckAsignarValoresGrafico.DoWork, AddressOf CalcularValoresGrafico
-            _bckAsignarValoresGrafico.RunWorkerAsync()
+            If Not _manejadoresWorkerGraficoAñadidos Then
+                AddHandler _bckAsignarValoresGrafico.RunWorkerCompleted, AddressOf AsignarDatos
+                AddHandler _bckAsignarValoresGrafico.DoWork, AddressOf CalcularValoresGrafico
+                _manejadoresWorkerGraficoAñadidos = True
+            End If
+            If Not _bckAsignarValoresGrafico.IsBusy Then _bckAsignarValoresGrafico.RunWorkerAsync()
         End If
 
         Me.Visible = showExpander
@@ -521,7 +526,8 @@ Public Class ESensores
         lLastDatosMostradosTime = DateAdd(DateInterval.Second, -6, Date.Now)
         lLastPesoBrutoTime = DateAdd(DateInterval.Second, -2, Date.Now)
 
-        While Not IsNothing(_bckComprobarValores) AndAlso Not _bckComprobarValores.CancellationPending
+        Dim worker As BackgroundWorker = _bckComprobarValores
+        While Not IsNothing(worker) AndAlso Not worker.CancellationPending
 
             If _dispositivo.ModuloPesaje.cPESAJE_NUM_MAX_SENSORES = Int32.MinValue Then
                 _dispositivo.EnviarTrama(1, 1, 1, 0, Pesaje.cPESAJE_NUM_MAX_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
@@ -564,7 +570,7 @@ Public Class ESensores
 
         End While
 
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
 
     End Sub
 
@@ -592,7 +598,7 @@ Public Class ESensores
 
         Threading.Thread.CurrentThread.Name = NOMBRE_WORKER_ASIGNAR_VALORES_GRAFICO
 
-        If _bckComprobarValores.CancellationPending Then Exit Sub
+        If _bckAsignarValoresGrafico.CancellationPending Then Exit Sub
 
         If Not IsNothing(_valoresMostrados) Then _valoresMostrados.Clear()
         If Not IsNothing(_parametrosGrafico) Then _parametrosGrafico.Clear()
@@ -991,7 +997,7 @@ Public Class ESensores
 
                 If valorPermitidoString.Contains(".") Then valorPermitidoString = valorPermitidoString.Substring(0, valorPermitidoString.IndexOf("."))
                 If valorPermitidoString.Contains(",") Then valorPermitidoString = valorPermitidoString.Substring(0, valorPermitidoString.IndexOf(","))
-                valorPermitido = CSng(valorPermitidoString.Replace(".", ","))
+                valorPermitido = If(Not IsNumeric(valorPermitidoString), 0, CSng(valorPermitidoString.Replace(".", ",")))
                 If numPuntos <= 1 AndAlso (valorPermitido <= 15 And valorPermitido >= 3) Then
                     If Not String.IsNullOrWhiteSpace(valorPermitidoString) Then
                         iVisualizacion = My.Resources.OK
@@ -1017,7 +1023,7 @@ Public Class ESensores
 
     Private Sub txtNumSensores_Leave(sender As Object, e As EventArgs) Handles txtNumSensores.Leave
 
-        If String.IsNullOrWhiteSpace(txtNumSensores.Text) Then Exit Sub
+        If Not IsNumeric(txtNumSensores.Text) Then Exit Sub
         Dim sensAux As String = txtNumSensores.Text
         If CInt(sensAux) = _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES Then Exit Sub
 
@@ -1035,7 +1041,7 @@ Public Class ESensores
     Private Sub txtNumSensores_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtNumSensores.KeyUp
         Me.pboxSensores.Visible = False
 
-        If e.KeyCode = Keys.Enter And Not String.IsNullOrWhiteSpace(txtNumSensores.Text) Then
+        If e.KeyCode = Keys.Enter And IsNumeric(txtNumSensores.Text) Then
             Dim numVisualizado As Int32 = txtNumSensores.Text
             If numVisualizado <> _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES Then
                 If numVisualizado >= 1 And numVisualizado <= _dispositivo.ModuloPesaje.cPESAJE_NUM_MAX_SENSORES Then
@@ -1127,6 +1133,7 @@ Public Class ESensores
         EliminarManejadores()
         MetodosAuxiliares.DetenerTimer(_timerIniciarWorker)
 
+        _tControlComprobarValores.Reset()
         If Not _tControlComprobarValores.WaitOne(TIEMPO_ESPERA_TERMINAR_WORKER) Then
 
             Try

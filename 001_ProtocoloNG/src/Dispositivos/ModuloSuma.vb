@@ -61,19 +61,19 @@ Namespace Dispositivos
     ''' <remarks></remarks>
     Friend Overrides Sub ProcesarComando(trama As ProtocoloNG.Tramas.Trama)
 
+      ' Saved so that an unrecognised command leaves ExistenDatos as it was before this frame.
+      Dim existenDatosAnterior As Boolean = ExistenDatos
       Try
         tramaNG = trama
-        ' Saved so that an unrecognised command leaves ExistenDatos as it was before this frame.
-        Dim existenDatosAnterior As Boolean = ExistenDatos
         ExistenDatos = True
 
         Dim datos As Byte() = tramaNG.CapaAplicacion.ObtenerDatos(True)
         Dim esComandoRecibidoTrasOrdenEscritura As Boolean = True
         Dim indice As Integer = tramaNG.CapaAplicacion.Indice
 
-        ' An Err status raises ComandoNoReconocido and returns with ExistenDatos already set to
-        ' True.
+        ' An Err status raises ComandoNoReconocido and returns with ExistenDatos as it was.
         If trama.CapaAplicacion.CodigoOperacion.Estado = Tramas.CodigoOperacion.EstadoCodigoOperacionEnum.Err Then
+          ExistenDatos = existenDatosAnterior
           OnComandoNoReconocido(Me, New Delegates.ComandoEventArgs(Me.Parent, trama, Nothing))
           Exit Sub
         End If
@@ -102,6 +102,7 @@ Namespace Dispositivos
       Catch ex As Exception
         Debug.WriteLine("AsignarTrama ModuloSuma: " & ex.Message)
         If Debugger.IsAttached Then Debugger.Break()
+        ExistenDatos = existenDatosAnterior
       End Try
 
     End Sub
