@@ -19,7 +19,7 @@ Public Class AsistenteCadenaTests
     Private Shared Function Conectar(entorno As EntornoPrueba, modo As Byte) As Dispositivo
         entorno.Equipo.Responder(ProtocoloNG.Tramas.Trama.Crear(1, 16, 0, 0, 0, 344, 0, String.Empty, {modo, 0, 0, 0, 0}).TramaBytes)
         Dim disp As Dispositivo = entorno.Conectar()
-        disp.EnviarTrama(1, 1, 1, 0, 344, 0, {0, 0, 0, 0, 0})
+        disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Cadena.cCADE_MODE, 0, {0, 0, 0, 0, 0})
         Assert.True(Esperar(Function() disp.ModuloCadena.cCADE_MODE = CInt(2 ^ modo)))
         Return disp
     End Function

@@ -22,7 +22,7 @@ Public Class DialogosTests
     Public Sub CuentaAtrasDelCeroPorEncimaDe30SeQuedaEn30()
         Using entorno As New EntornoPrueba(10300)
             Dim disp = entorno.ConectarConGestor()
-            disp.EnviarTrama(1, 0, 1, 0, 121, &HFF, BitConverter.GetBytes(5.0F).Concat({CByte(0)}).ToArray(), True)
+            disp.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_CERO, &HFF, BitConverter.GetBytes(5.0F).Concat({CByte(0)}).ToArray(), True)
             Assert.True(Esperar(Function() disp.ModuloPesaje.cPESAJE_CERO = 5, 3000))
             Using frm As New frmCero(disp)
                 frm.Show()
@@ -69,7 +69,7 @@ Public Class DialogosTests
     Public Sub IRefEnviaElIndiceDeLaEleccion(eleccion As String, indice As Integer)
         Using entorno As New EntornoPrueba(10300)
             Dim disp = entorno.ConectarConGestor()
-            disp.EnviarTrama(1, 1, 1, 0, 148, 0, {0, 0, 0, 0, 0}, True)
+            disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_NUM_MAX_SENSORES, 0, {0, 0, 0, 0, 0}, True)
             Assert.True(Esperar(Function() disp.ModuloPesaje.cPESAJE_NUM_MAX_SENSORES = 12, 3000))
             Dim recibido As Integer = -1
             AddHandler disp.TramaRecibida, Sub(s, e)
@@ -92,7 +92,7 @@ Public Class DialogosTests
             Dim disp = entorno.ConectarConGestor()
             Dim avisos As Integer = 0
             AddHandler disp.ModuloReset.ResetStatusChanged, Sub(s, e) Threading.Interlocked.Increment(avisos)
-            disp.EnviarTrama(1, 0, 1, 0, 241, 0, {1, 0, 0, 0, 0}, True)
+            disp.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Reset.cRESET_ESTANDAR, 0, {1, 0, 0, 0, 0}, True)
             Assert.True(Esperar(Function() avisos > 0, 3000))
             Assert.True(disp.ModuloReset.ResetRealizado)
             Assert.Equal(1, CInt(entorno.Equipo.Leer(241, 0)(0)))

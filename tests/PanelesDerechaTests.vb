@@ -11,8 +11,8 @@ Public Class PanelesDerechaTests
     ''' <summary>Connects to the stand-in and waits for the device's API (the panels decide on it).</summary>
     Private Shared Function Conectar(entorno As EntornoPrueba) As Dispositivo
         Dim disp As Dispositivo = entorno.Conectar()
-        disp.EnviarTrama(1, 1, 1, 0, 13, 0, New Byte(4) {})
-        disp.EnviarTrama(1, 1, 1, 0, 17, 0, New Byte(4) {})
+        disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Info.cINFO_API_MENU, 0, New Byte(4) {})
+        disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Info.cINFO_MENUS_EQUIPO, 0, New Byte(4) {})
         Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_API_MENU = entorno.Equipo.Api), "API not received")
         Return disp
     End Function
@@ -60,10 +60,10 @@ Public Class PanelesDerechaTests
             Try
                 Dim disp = Conectar(entorno)
                 Dim nivel = BitConverter.GetBytes(500.0F)
-                disp.EnviarTrama(1, 0, 1, 0, 63, 0, {nivel(0), nivel(1), nivel(2), nivel(3), 0})
-                disp.EnviarTrama(1, 1, 1, 0, 66, 0, New Byte(4) {})
+                disp.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_NIVEL, 0, {nivel(0), nivel(1), nivel(2), nivel(3), 0})
+                disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_RELES_NUMERO, 0, New Byte(4) {})
                 Assert.True(Esperar(Function() disp.Alarmas.Count = 4), "alarms not created")
-                disp.EnviarTrama(1, 1, 1, 0, 63, 0, New Byte(4) {})
+                disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_NIVEL, 0, New Byte(4) {})
                 Assert.True(Esperar(Function() disp.Alarmas(0).cALARM_NIVEL = 500), "level not read")
                 panel.Iniciar(disp)
                 Dim v = Control(Of Label)(panel, "lblVActual"), ma = Control(Of Label)(panel, "lblMaActual")

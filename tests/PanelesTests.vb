@@ -10,7 +10,7 @@ Public Class PanelesTests
     Private Shared Sub ConDispositivo(api As Integer, prueba As Action(Of Dispositivo))
         Using entorno As New EntornoPrueba(api)
             Dim disp As Dispositivo = entorno.Conectar()
-            disp.EnviarTrama(1, 1, 1, 0, 13, 0, New Byte(4) {})
+            disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Info.cINFO_API_MENU, 0, New Byte(4) {})
             Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_API_MENU = api), "API not received")
             prueba(disp)
         End Using
@@ -21,10 +21,10 @@ Public Class PanelesTests
     Public Sub ElEstadoDeCadaAlarmaSaleDeSuBit()
         ConDispositivo(10300,
             Sub(disp)
-                disp.EnviarTrama(1, 1, 1, 0, 66, 0, New Byte(4) {})
+                disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_RELES_NUMERO, 0, New Byte(4) {})
                 Assert.True(Esperar(Function() disp.Alarmas.Count = 4), "alarms not created")
-                disp.EnviarTrama(1, 0, 1, 0, 61, 0, {5, 0, 0, 0, 0})
-                disp.EnviarTrama(1, 1, 1, 0, 61, 0, New Byte(4) {})
+                disp.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_STATUS, 0, {5, 0, 0, 0, 0})
+                disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_STATUS, 0, New Byte(4) {})
                 Assert.True(Esperar(Function() disp.ModuloAlarma.AlarmasStatus = 5), "status not read")
                 Assert.Equal({Alarma.Estado.Activada, 0, Alarma.Estado.Activada, 0},
                              disp.Alarmas.Select(Function(a) a.cALARM_STATUS).ToArray())

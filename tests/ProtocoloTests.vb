@@ -140,21 +140,21 @@ Public Class ProtocoloTests
                 Assert.Equal(2, cnn.Dispositivos.Count)
 
                 ' API 103001: Omega 12-4R, four alarms and four relays.
-                d.EnviarTrama(1, 1, 1, 0, 13, 0, Ceros)
+                d.EnviarTrama(1, 1, 1, 0, Comando.Info.cINFO_API_MENU, 0, Ceros)
                 Assert.True(Esperar(Function() d.Alarmas.Count = 4))
                 Assert.Equal("OMEGA12-4R", d.DescripcionTipoDispositivo)
                 Assert.Equal(4, d.Reles.Count)
 
                 Dim peso As Object = Nothing
                 AddHandler d.ModuloPesaje.PesoActualChanged, Sub(s, e) peso = e.Valor
-                d.EnviarTrama(1, 1, 1, 0, 124, 0, Ceros)
+                d.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_PESO_ACTUAL, 0, Ceros)
                 Assert.True(Esperar(Function() peso IsNot Nothing))
                 Assert.Equal(12.5F, CSng(peso))
                 Assert.Equal(12.5F, d.ModuloPesaje.cPESAJE_PESO_ACTUAL)
 
                 ' Status word 5: alarms 0 and 2 active.
                 Assert.Equal(CType(-1, Alarma.Estado), d.Alarmas(0).cALARM_STATUS)
-                d.EnviarTrama(1, 1, 1, 0, 61, 0, Ceros)
+                d.EnviarTrama(1, 1, 1, 0, Comando.Alarma.cALARM_STATUS, 0, Ceros)
                 Assert.True(Esperar(Function() d.Alarmas(0).cALARM_STATUS = Alarma.Estado.Activada))
                 Assert.Equal(Alarma.Estado.Desactivada, d.Alarmas(1).cALARM_STATUS)
                 Assert.Equal(Alarma.Estado.Activada, d.Alarmas(2).cALARM_STATUS)
@@ -182,7 +182,7 @@ Public Class ProtocoloTests
                 Assert.False(d.Activo)
 
                 dev.Callado = False
-                d.EnviarTrama(1, 1, 1, 0, 124, 0, Ceros)
+                d.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_PESO_ACTUAL, 0, Ceros)
                 Assert.True(Esperar(Function() conectado IsNot Nothing))
                 Assert.Same(d, conectado)
                 Assert.True(d.Activo)

@@ -20,13 +20,13 @@ Public Class StandInTests
             Dim disp = cnn.Dispositivos(0)
             Assert.Equal(16, disp.ModuloInfo.cINFO_DIR_COM)
 
-            disp.EnviarTrama(1, 1, 1, 0, 13, 0, New Byte(4) {})
+            disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Info.cINFO_API_MENU, 0, New Byte(4) {})
             Assert.True(Esperar(Function() disp.ModuloInfo.cINFO_API_MENU = API), "API not received")
             Assert.Equal(103, disp.ModuloInfo.cINFO_API_MENU_FAMILIA)
 
             Dim valor = BitConverter.GetBytes(1234.5F)
-            disp.EnviarTrama(1, 0, 1, 0, 127, 255, {valor(0), valor(1), valor(2), valor(3), 0})
-            disp.EnviarTrama(1, 1, 1, 0, 127, 0, New Byte(4) {})
+            disp.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_CELL, 255, {valor(0), valor(1), valor(2), valor(3), 0})
+            disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_CELL, 0, New Byte(4) {})
             Assert.True(Esperar(Function() leidas.Any(Function(t) t.CapaAplicacion.Comando = 127 AndAlso
                 t.CapaAplicacion.CodigoOperacion.Orden = CodigoOperacion.OrdenCodigoOperacionEnum.Lectura AndAlso
                 BitConverter.ToSingle(t.CapaAplicacion.Datos, 0) = 1234.5F)), "written value not read back")

@@ -323,7 +323,7 @@ Public Class CtrlCadenaFinal
         While _valorCadObtenido = Integer.MinValue AndAlso Not _bwSolicitarValorMaxCade.CancellationPending
 
             ' arbol=1 bloque=1 modulo=1 grupo=0 variable=340 (INT32)
-            _dispositivo.EnviarTrama(1, 1, 1, 0, 340, ProtocoloNG.Tipos.ETipoDato.Entero, {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Cadena.cCADE_VALUE, ProtocoloNG.Tipos.ETipoDato.Entero, {0, 0, 0, 0, 0}, True)
             Threading.Thread.Sleep(250)
         End While
 
@@ -350,7 +350,7 @@ Public Class CtrlCadenaFinal
         Dim bytesTrama(4) As Byte
         bytesValor = BitConverter.GetBytes(CType(_valorCadObtenido, Single))
         Array.Copy(bytesValor, bytesTrama, bytesValor.Length)
-        _dispositivo.EnviarTrama(1, 0, 1, 0, 340, ProtocoloNG.Tipos.ETipoDato.Entero, bytesTrama, True)
+        _dispositivo.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Cadena.cCADE_VALUE, ProtocoloNG.Tipos.ETipoDato.Entero, bytesTrama, True)
 
     End Sub
 

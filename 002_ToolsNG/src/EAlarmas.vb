@@ -33,7 +33,7 @@ Public Class EAlarmas
 			' Only True has an effect: it asks every editor to request its values again.
 			If value = True Then
 				SincronizarValoresDispositivo()
-				If SolicitarUnidadesAlarmas() Then _dispositivo.EnviarTrama(1, 1, 1, 0, 135, 0, {0, 0, 0, 0, 0}, True)
+				If SolicitarUnidadesAlarmas() Then _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cUNIDADES, 0, {0, 0, 0, 0, 0}, True)
 			End If
 		End Set
 	End Property
@@ -160,7 +160,7 @@ Public Class EAlarmas
 	End Sub
 	Private Sub AsignarValoresIniciales()
 		If _dispositivo.Alarmas.Count = 0 Then
-			_dispositivo.EnviarTrama(1, 1, 1, 0, 66, 0, {0, 0, 0, 0, 0}, True)
+			_dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Alarma.cALARM_RELES_NUMERO, 0, {0, 0, 0, 0, 0}, True)
 			_dispositivo.ModuloAlarma.CrearAlarmasRelesPorApiDisponible(Nothing, Nothing)
 		End If
 
@@ -211,7 +211,7 @@ Public Class EAlarmas
 		' request while the device still reports no alarms.
 		While _altoPanelAlarmas = Integer.MinValue
 			If _dispositivo.Alarmas.Count = 0 And _dispositivo.Alarmas.Count <> _dispositivo.ModuloAlarma.NumeroAlarmas Then
-				_dispositivo.EnviarTrama(1, 1, 1, 0, 66, 0, {0, 0, 0, 0, 0}, True)
+				_dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Alarma.cALARM_RELES_NUMERO, 0, {0, 0, 0, 0, 0}, True)
 				_dispositivo.ModuloAlarma.CrearAlarmasRelesPorApiDisponible(Nothing, Nothing)
 			End If
 			System.Threading.Thread.Sleep(50)

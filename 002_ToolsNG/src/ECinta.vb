@@ -113,13 +113,13 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
             ' Keeps re-requesting the width while none has been stored or picAnchoCinta still
             ' holds a request time.
             If String.IsNullOrWhiteSpace(_selectedComboItem) Or picAnchoCinta.FechaPeticion <> DateTime.MinValue Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 840, 0, New Byte(4) {}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Cinta.cBELT_Width, 0, New Byte(4) {}, True)
             End If
 
             ' Keeps re-requesting the timeout while the box is empty or picTimeout still holds a
             ' request time.
             If String.IsNullOrWhiteSpace(txtBeltTime.Text) Or picTimeout.FechaPeticion <> DateTime.MinValue Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 841, 0, New Byte(4) {}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Cinta.cBELT_Time, 0, New Byte(4) {}, True)
             End If
 
             Thread.Sleep(TIEMPO_ESPERA_ACTUALIZAR_VALORES)
@@ -207,9 +207,9 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
     End Sub
 
     Private Sub SolicitarParametrosDispositivo()
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 841, 0, New Byte(4) {}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Cinta.cBELT_Time, 0, New Byte(4) {}, True)
 
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 840, 0, New Byte(4) {}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Cinta.cBELT_Width, 0, New Byte(4) {}, True)
         ActualizacionSolicitada = False
     End Sub
 
@@ -231,7 +231,7 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
             Dim data() As Byte = BitConverter.GetBytes(nuevoTiempo)
             ReDim Preserve data(4)
             data(4) = 0
-            _dispositivo.EnviarTrama(1, 0, 1, 0, 841, 0, data, True)
+            _dispositivo.EnviarTrama(1, 0, 1, 0, Cinta.cBELT_Time, 0, data, True)
             picTimeout.Estado = PictureBoxToolsNG.EstadoPeticion.Cargando
             txtBeltTime.Enabled = False
         End If
@@ -244,7 +244,7 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
     Private Sub cbAnchoCinta_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbAnchoCinta.SelectedIndexChanged
         Dim Index As Integer = cbAnchoCinta.SelectedIndex
         ' The width index travels as the first byte of a 5-byte payload.
-        _dispositivo.EnviarTrama(1, 0, 1, 0, 840, 0, New Byte(4) {CByte(Index), 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 0, 1, 0, Cinta.cBELT_Width, 0, New Byte(4) {CByte(Index), 0, 0, 0, 0}, True)
         picAnchoCinta.Estado = PictureBoxToolsNG.EstadoPeticion.Cargando
         cbAnchoCinta.Enabled = False
     End Sub

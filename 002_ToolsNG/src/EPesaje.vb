@@ -153,9 +153,9 @@ Public Class EPesaje
             _dispositivo.EnviarTrama(1, 1, 1, &H0, 135, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
         End If
         If _dispositivo.PoseeLoad And String.IsNullOrEmpty(txtLoad.Text) Then
-            _dispositivo.EnviarTrama(1, 1, 1, 0, 122, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_PESO1, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
         End If
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 127, &HFF, New Byte(4) {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_CELL, &HFF, New Byte(4) {0, 0, 0, 0, 0}, True)
         ' The flag is cleared so the next pass does not repeat the requests.
         ActualizacionSolicitada = False
     End Sub
@@ -170,10 +170,10 @@ Public Class EPesaje
                 _dispositivo.EnviarTrama(1, 1, 1, &H0, 138, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
             End If
             If _cbUnidadMedidaSelectedIndex = -1 Or (Not picUnidades.FechaPeticion = Nothing) Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 135, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cUNIDADES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
             End If
             If _dispositivo.PoseeLoad And MetodosAuxiliares.IsControlNullAndNotFocused(txtLoad, _controlConFoco) Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 122, &HFF, New Byte(4) {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_PESO1, &HFF, New Byte(4) {0, 0, 0, 0, 0}, True)
             End If
             ' While the available units are unknown (-1), the module is asked on every pass to set
             ' them by API.
@@ -183,14 +183,14 @@ Public Class EPesaje
             ' _pedirCell is set by SolicitarCell and AsignarValoresIniciales, and cleared by
             ' OnCellChanged.
             If _pedirCell Or (Not picCell.FechaPeticion = Nothing) Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 127, &HFF, New Byte(4) {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_CELL, &HFF, New Byte(4) {0, 0, 0, 0, 0}, True)
             End If
             ' The alarm and relay counts are requested on every pass while the device has them and
             ' its lists are still empty.
             pedirNumAlarmas = _dispositivo.PoseeAlarmas AndAlso _dispositivo.Alarmas.Count = 0
             pedirNumReles = _dispositivo.PoseeReles AndAlso _dispositivo.Reles.Count = 0
             If pedirNumAlarmas Or pedirNumReles Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 66, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Alarma.cALARM_RELES_NUMERO, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
             End If
             Thread.Sleep(TIEMPO_ESPERA_ACTUALIZAR_VALORES)
             ' This is checked after the sleep, so a request raised from the UI is served within

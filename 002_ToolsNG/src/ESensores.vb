@@ -169,10 +169,10 @@ Public Class ESensores
     End Sub
 
     Private Sub SolicitarParametrosDispositivo()
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 148, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 132, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1, 0, 1, 0, 141, 0, New Byte(4) {1, _valorCmdPesoSolicitado, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 139, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_NUM_MAX_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_N_SENSORES, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Pesaje.cPESAJE_ENVIAR_SENSORES, 0, New Byte(4) {1, _valorCmdPesoSolicitado, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_SIN_COMP, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
         ActualizacionSolicitada = False
     End Sub
 
@@ -542,7 +542,7 @@ Public Class ESensores
             datosMostradosDateDiff = DateDiff(DateInterval.Second, lLastDatosMostradosTime, Date.Now)
 
             If _valorCmdPesoSolicitado <> Int32.MinValue And datosMostradosDateDiff > TIEMPO_ESPERA_ENVIAR_SOLICITUD_PESOS Then
-                _dispositivo.EnviarTrama(1, 0, 1, 0, 141, 0, New Byte(4) {1, _valorCmdPesoSolicitado, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Pesaje.cPESAJE_ENVIAR_SENSORES, 0, New Byte(4) {1, _valorCmdPesoSolicitado, 0, 0, 0}, True)
                 lLastDatosMostradosTime = Date.Now
             End If
 
@@ -557,7 +557,7 @@ Public Class ESensores
             If _datoMostrado = DatosSensores.EDatoMostrado.PesoBruto And _dispositivo.ModuloInfo.cINFO_API_MENU <> 10308 Then
                 pesoBrutoDateDiff = DateDiff(DateInterval.Second, lLastPesoBrutoTime, Date.Now)
                 If pesoBrutoDateDiff >= 1 Then
-                    _dispositivo.EnviarTrama(1, 1, 1, 0, 139, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
+                    _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_SIN_COMP, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
                     lLastPesoBrutoTime = Date.Now
                 End If
             End If
@@ -1045,7 +1045,7 @@ Public Class ESensores
             Dim numVisualizado As Int32 = txtNumSensores.Text
             If numVisualizado <> _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES Then
                 If numVisualizado >= 1 And numVisualizado <= _dispositivo.ModuloPesaje.cPESAJE_NUM_MAX_SENSORES Then
-                    _dispositivo.EnviarTrama(1, 0, 1, 0, 132, 0, New Byte(4) {numVisualizado, 0, 0, 0, 0}, True)
+                    _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Pesaje.cPESAJE_N_SENSORES, 0, New Byte(4) {numVisualizado, 0, 0, 0, 0}, True)
                     pboxSensores.Estado = PictureBoxToolsNG.EstadoPeticion.Cargando
                 Else
                     pboxSensores.Estado = PictureBoxToolsNG.EstadoPeticion.Incorrecta
@@ -1064,7 +1064,7 @@ Public Class ESensores
             My.Settings.DatoMostrado = _datoMostrado.ToString
             _valorCmdPesoSolicitado = If(_datoMostrado = DatosSensores.EDatoMostrado.PesoBruto, Pesaje.cPESAJE_PESO_BRUTO_SENSORES, Pesaje.cPESAJE_PESO_NETO_SENSORES)
 
-            _dispositivo.EnviarTrama(1, 0, 1, 0, 141, 0, New Byte(4) {1, _valorCmdPesoSolicitado, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Pesaje.cPESAJE_ENVIAR_SENSORES, 0, New Byte(4) {1, _valorCmdPesoSolicitado, 0, 0, 0}, True)
             pboxVisualizacion.Estado = PictureBoxToolsNG.EstadoPeticion.Cargando
 
             If _datoMostrado = DatosSensores.EDatoMostrado.PesoBruto Then

@@ -151,7 +151,7 @@ Public Class ETipoSensorMCE
             ' default Date.
             If String.IsNullOrWhiteSpace(_cbTipoSensorSelectedItem) Or pboxTipoSensor.FechaPeticion <> Nothing Then
                 'En estos casos siempre pediremos el tipo de caé
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 142, 0, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_TIPO_SENS, 0, {0, 0, 0, 0, 0}, True)
             End If
 
             ' The diameter is only asked for once the sensor type is known, because the diameter
@@ -164,7 +164,7 @@ Public Class ETipoSensorMCE
             ' The suspension request (command 138) is repeated on every pass until
             ' SuspensionChanged clears the flag.
             If _cambioSuspensionSolicitado Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 138, 0, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Pesaje.cSUSPENSION, 0, {0, 0, 0, 0, 0}, True)
             End If
 
             ' -1 means the available sensor types are not set yet.
@@ -187,13 +187,13 @@ Public Class ETipoSensorMCE
     ''' <remarks></remarks>
     Private Sub SolicitarParametrosDispositivo()
         'Solicitamos el tipo de sensor
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 142, 0, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_TIPO_SENS, 0, {0, 0, 0, 0, 0}, True)
 
         'Solicitamos el tipo de diámetro.
         _dispositivo.ModuloPesaje.SolicitarLecturaDiametros()
 
         'Solicitamos la suspensión.
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 138, 0, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Pesaje.cSUSPENSION, 0, {0, 0, 0, 0, 0}, True)
 
         ' Cleared only after all three requests have been sent.
         ActualizacionSolicitada = False
@@ -430,7 +430,7 @@ Public Class ETipoSensorMCE
             _cbDiamCableSelectedItem = String.Empty
 
             'Pedimos el estado de suspensión
-            _dispositivo.EnviarTrama(1, 1, 1, 0, 143, 0, {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_DIAM, 0, {0, 0, 0, 0, 0}, True)
         End SyncLock
     End Sub
 

@@ -60,7 +60,7 @@ Public Class ctrlAlarmaModif
             nuevoValor = If(_estadoReleAnterior <> 0, 0, 1)
         End If
 
-        _dispositivo.EnviarTrama(1, 0, 1, 0, 82, _indiceAlarmaVinculada, {nuevoValor, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.IO.cIO_ESTADO_RELE, _indiceAlarmaVinculada, {nuevoValor, 0, 0, 0, 0}, True)
 
         picCambioRele.Estado = ToolsNG.PictureBoxToolsNG.EstadoPeticion.Cargando
 
@@ -164,7 +164,7 @@ Public Class ctrlAlarmaModif
         If _estadoAlarmaAnterior <> _dispositivo.Alarmas.Item(_indiceAlarmaVinculada).cALARM_STATUS Or _estadoAlarmaAnterior = Integer.MinValue Then
             picAlarma.Image = If(_dispositivo.Alarmas.Item(_indiceAlarmaVinculada).cALARM_STATUS = 1, My.Resources.led_rojo, My.Resources.led_rojo_oscuro)
             If _dispositivo.PoseeReles Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 82, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.IO.cIO_ESTADO_RELE, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
             End If
             _estadoAlarmaAnterior = _dispositivo.Alarmas.Item(_indiceAlarmaVinculada).cALARM_STATUS
         End If
@@ -219,9 +219,9 @@ Public Class ctrlAlarmaModif
     ''' SolicitarValores is a one-shot flag. It is cleared after one batch of reads.
     ''' </summary>
     Private Sub SolicitarValoresDispositivo()
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 63, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 82, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 61, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_NIVEL, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.IO.cIO_ESTADO_RELE, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_STATUS, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
 
         SolicitarValores = False
     End Sub
@@ -274,7 +274,7 @@ Public Class ctrlAlarmaModif
             If tmpAlarma.cALARM_NIVEL <> Single.MinValue Then
                 txtNivel.Text = Math.Round(tmpAlarma.cALARM_NIVEL)
             Else
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 63, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_NIVEL, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
             End If
 
             If _dispositivo.PoseeReles AndAlso _indiceAlarmaVinculada < _dispositivo.Reles.Count Then
@@ -312,17 +312,17 @@ Public Class ctrlAlarmaModif
         ' for values that are still missing or have a pending request.
         While Not IsNothing(_bckComprobarValores) AndAlso Not (_bckComprobarValores.CancellationPending)
             If String.IsNullOrWhiteSpace(txtNivel.Text) Or Not (picNivel.FechaPeticion = Nothing) Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 63, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_NIVEL, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
             End If
             If _dispositivo.PoseeReles AndAlso ((String.IsNullOrWhiteSpace(btnCambiar.Text) Or Not (picCambioRele.FechaPeticion = Nothing)) Or (_estadoReleAnterior = Integer.MinValue)) Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 82, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.IO.cIO_ESTADO_RELE, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
             End If
             If _estadoAlarmaAnterior = Integer.MinValue Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 61, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_STATUS, _indiceAlarmaVinculada, {0, 0, 0, 0, 0}, True)
             End If
             ' "--" is the label's initial text, so it means the units have not arrived yet.
             If lblUnidades.Text.Equals("--") Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 135, 0, {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Pesaje.cUNIDADES, 0, {0, 0, 0, 0, 0}, True)
             End If
             ' Retries subscribing to the relay event until the relay list covers this alarm's
             ' index.
@@ -438,7 +438,7 @@ Public Class ctrlAlarmaModif
                 Dim trama(4) As Byte
                 Array.Copy(valorNivel, trama, valorNivel.Length)
 
-                _dispositivo.EnviarTrama(1, 0, 1, 0, 63, _indiceAlarmaVinculada, trama, True)
+                _dispositivo.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_NIVEL, _indiceAlarmaVinculada, trama, True)
 
                 picNivel.Estado = ToolsNG.PictureBoxToolsNG.EstadoPeticion.Cargando
 

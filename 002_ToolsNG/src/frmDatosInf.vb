@@ -53,15 +53,15 @@ Public Class frmDatosInf
         End If
         If _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES = 1 Then
             ' Antes de mostrar el informe desactivamos las tramas que envían los sensores para no añadir más gráfico al Documento
-            _dispositivo.EnviarTrama(1, 1, 1, 0, 103, &H0, {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.ADC.cADC_SIGNAL_SENSOR, &H0, {0, 0, 0, 0, 0}, True)
         Else
             ' Stops frames per sensor id from 0 to max-1. With a maximum of 4 this sends ids 0 to
             ' 3, plus id 4 on the last pass in single cable with counterweight mode.
             For idSensor = 0 To _dispositivo.ModuloPesaje.cPESAJE_NUM_MAX_SENSORES - 1
                 ' Antes de mostrar el informe desactivamos las tramas que envían los sensores para no añadir más gráfico al Documento
-                _dispositivo.EnviarTrama(1, 1, 1, 0, 103, CByte(idSensor), {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.ADC.cADC_SIGNAL_SENSOR, CByte(idSensor), {0, 0, 0, 0, 0}, True)
                 If _dispositivo.ModuloCadena.cCADE_MODE = Dispositivos.ModuloCadena.TipoCompensacionEnum.TC_un_cable_y_contrapeso And idSensor = _dispositivo.ModuloPesaje.cPESAJE_NUM_MAX_SENSORES - 1 Then
-                    _dispositivo.EnviarTrama(1, 1, 1, 0, 103, CByte(idSensor + 1), {0, 0, 0, 0, 0}, True)
+                    _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.ADC.cADC_SIGNAL_SENSOR, CByte(idSensor + 1), {0, 0, 0, 0, 0}, True)
                 End If
             Next
         End If
@@ -156,9 +156,9 @@ Public Class frmDatosInf
     Private Sub btnCrearInforme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         btnCrearInforme.Enabled = False
         If _dispositivo.ModuloPesaje.cPESAJE_N_SENSORES > 1 AndAlso _dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA <> 105 Then
-            _dispositivo.EnviarTrama(1, 1, 1, 0, 140, 255, {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_PESO_NETO_SENSORES, 255, {0, 0, 0, 0, 0}, True)
         End If
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 103, 255, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.ADC.cADC_SIGNAL_SENSOR, 255, {0, 0, 0, 0, 0}, True)
         RellenarDatosInstalacion()
     End Sub
 
@@ -310,15 +310,15 @@ Public Class frmDatosInf
             ' Acabamos de solicitar los pesos, demasiado rápido para visualizar el correcto, _
             '                                   demoramos 1 segundo el mostrado del informe para garantizar valores correctos
             If _controlSensores.DatoMostrado = DatosSensores.EDatoMostrado.PesoBruto.ToString Then
-                _dispositivo.EnviarTrama(1, 0, 1, 0, 141, 0, {&H1, &H8C, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Pesaje.cPESAJE_ENVIAR_SENSORES, 0, {&H1, &H8C, 0, 0, 0}, True)
                 Thread.Sleep(1000)
             End If
             ' Blocks the UI thread for 150 ms per possible sensor: with a maximum of 4, that is
             ' 600 ms before generation starts.
             If _dispositivo.ModuloInfo.cINFO_API_MENU_FAMILIA = 105 Then
                 For x = 0 To _dispositivo.ModuloPesaje.cPESAJE_NUM_MAX_SENSORES - 1
-                    _dispositivo.EnviarTrama(1, 1, 1, 0, 140, 0, {0, 0, 0, 0, 0}, True)
-                    _dispositivo.EnviarTrama(1, 1, 1, 0, 103, 0, {0, 0, 0, 0, 0}, True)
+                    _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_PESO_NETO_SENSORES, 0, {0, 0, 0, 0, 0}, True)
+                    _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.ADC.cADC_SIGNAL_SENSOR, 0, {0, 0, 0, 0, 0}, True)
                     Thread.Sleep(150)
                 Next
             End If
@@ -369,7 +369,7 @@ Public Class frmDatosInf
     ''' <remarks></remarks>
     Private Sub RellenarDatosInstalacion()
         ' Sent before copying the fields, on every save and every report generation.
-        _dispositivo.EnviarTrama(1, 1, 1, 0, 121, 255, {0, 0, 0, 0, 0}, True)
+        _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_CERO, 255, {0, 0, 0, 0, 0}, True)
         ' Blank or whitespace-only fields are stored as "-", so no stored installation field is
         ' ever empty.
         DatosInstalacion.Direccion = If(String.IsNullOrWhiteSpace(txtDireccion.Text), "-", txtDireccion.Text)

@@ -196,7 +196,7 @@ Public Class frmIRef
                 End If
             End If
 
-            _dispositivo.EnviarTrama(1, 0, 1, 0, &H90, indice, New Byte() {0, 0, 0, 0, 0}, True)
+            _dispositivo.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_IREF, indice, New Byte() {0, 0, 0, 0, 0}, True)
 
         End If
 

@@ -79,7 +79,7 @@ Public Class frmLoad
             ' becomes the bytes of 1500.0F followed by 0.
             bytesDePeso = BitConverter.GetBytes(valorSolicitado)
             Array.Copy(bytesDePeso, ValorEnBytes, bytesDePeso.Length)
-            _dispositivo.EnviarTrama(1, 0, 1, 0, 122, 255, ValorEnBytes, True)
+            _dispositivo.EnviarTrama(1, 0, 1, 0, Comando.Pesaje.cPESAJE_PESO1, 255, ValorEnBytes, True)
             pboxEstado.Estado = PictureBoxToolsNG.EstadoPeticion.Cargando
             txtValor.Select()
         End If

@@ -160,7 +160,7 @@ Public Class frmPrincipal
         ' worker completes.
         If _resetEnCursoDesdeAplicacion Then
             _dispositivo.EnviarTrama(1, 1, 1,
-                                     0, 241,
+                                     0, Comando.Reset.cRESET_ESTANDAR,
                                      0, {0, 0, 0, 0, 0}, True)
             Thread.Sleep(500)
         End If
@@ -227,34 +227,34 @@ Public Class frmPrincipal
     Private Sub SolicitarValoresIniciales()
 
         _dispositivo.EnviarTrama(1, 1, 1,
-                                 0, 14, 0,
+                                 0, Comando.Info.cINFO_TODOS, 0,
                                  {1, 0, 0, 0, 0}, True)
         Thread.Sleep(TIEMPO_ESPERA_TERMINAR_WORKERS)
 
         _dispositivo.EnviarTrama(1, 1, 1,
-                                 0, 132, 0,
+                                 0, Comando.Pesaje.cPESAJE_N_SENSORES, 0,
                                  {0, 0, 0, 0, 0}, True)
         Thread.Sleep(TIEMPO_ESPERA_TERMINAR_WORKERS)
 
         _dispositivo.EnviarTrama(1, 1, 1,
-                                 0, 148, 0,
+                                 0, Comando.Pesaje.cPESAJE_NUM_MAX_SENSORES, 0,
                                  {0, 0, 0, 0, 0}, True)
         Thread.Sleep(TIEMPO_ESPERA_TERMINAR_WORKERS)
 
         If _dispositivo.PoseeAlarmas AndAlso Not _dispositivo.ValorRecibido(_dispositivo.ModuloAlarma, Comando.Alarma.cALARM_RELES_NUMERO.ToString) Then
             _dispositivo.EnviarTrama(1, 1, 1,
-                                     0, 66, 0,
+                                     0, Comando.Alarma.cALARM_RELES_NUMERO, 0,
                                      {0, 0, 0, 0, 0}, True)
         End If
         Thread.Sleep(TIEMPO_ESPERA_TERMINAR_WORKERS)
 
         _dispositivo.EnviarTrama(1, 1, 1,
-                                 0, 121, 255,
+                                 0, Comando.Pesaje.cPESAJE_CERO, 255,
                                  {0, 0, 0, 0, 0}, True)
         Thread.Sleep(TIEMPO_ESPERA_TERMINAR_WORKERS)
 
         _dispositivo.EnviarTrama(1, 1, 1,
-                                 0, 4, 0,
+                                 0, Comando.Info.cINFO_POWER_VOLT, 0,
                                  {0, 0, 0, 0, 0}, True)
         Thread.Sleep(TIEMPO_ESPERA_TERMINAR_WORKERS)
         ' From here on, ComprobarValores requests again whatever did not arrive.
@@ -271,14 +271,14 @@ Public Class frmPrincipal
 
         If Not _condicionCeroRecibido Then
             _dispositivo.EnviarTrama(1, 1, 1,
-                                     0, 121, 0,
+                                     0, Comando.Pesaje.cPESAJE_CERO, 0,
                                      {0, 0, 0, 0, 0}, True)
         End If
 
         If Not _condicionNumMaxSensores And _dispositivo.PoseeCables Then
             '//-> Número máximo de sensores.
             _dispositivo.EnviarTrama(1, 1, 1,
-                                     0, 148, 0,
+                                     0, Comando.Pesaje.cPESAJE_NUM_MAX_SENSORES, 0,
                                      {0, 0, 0, 0, 0}, True)
         End If
 
@@ -290,7 +290,7 @@ Public Class frmPrincipal
                 '//-> Estado de las células.
                 For i = 0 To _dispositivo.Sensores.Count - 1
                     _dispositivo.EnviarTrama(1, 1, 1,
-                                             0, 103, CType(i, Byte),
+                                             0, Comando.ADC.cADC_SIGNAL_SENSOR, CType(i, Byte),
                                              {0, 0, 0, 0, 0}, True)
                     Thread.Sleep(25)
                 Next
@@ -325,7 +325,7 @@ Public Class frmPrincipal
             For i = 0 To _dispositivo.Sensores.Count - 1
                 If _dispositivo.Sensores(i).cPESAJE_SEÑAL_SENSOR = Single.MinValue Then
                     _dispositivo.EnviarTrama(1, 1, 1,
-                                             0, 103, CType(i, Byte),
+                                             0, Comando.ADC.cADC_SIGNAL_SENSOR, CType(i, Byte),
                                              {0, 0, 0, 0, 0}, True)
                 End If
             Next
@@ -335,7 +335,7 @@ Public Class frmPrincipal
                 ' The hardware sensor is addressed as the index after the last sensor: with 4
                 ' sensors, it is 4.
                 _dispositivo.EnviarTrama(1, 1, 1,
-                                         0, 103, CType(_dispositivo.Sensores.Count, Byte),
+                                         0, Comando.ADC.cADC_SIGNAL_SENSOR, CType(_dispositivo.Sensores.Count, Byte),
                                          {0, 0, 0, 0, 0}, True)
             End If
 
@@ -896,7 +896,7 @@ Public Class frmPrincipal
         AddHandler _dispositivo.ModuloInalambrico.ResetRealizadoChanged, AddressOf GestionarResetDesactivado
         _dispositivo.EnviarTrama(
             1, 0, 1,
-            0, 323, 0,
+            0, Comando.Inalambrico.cWF_RESET, 0,
             New Byte() {0, 0, 0, 0, 0}, True)
     End Sub
 
@@ -1007,7 +1007,7 @@ Public Class frmPrincipal
             ' handlers enables it again, so only one reset worker runs at a time.
             _resetEnCursoDesdeAplicacion = True
             _dispositivo.EnviarTrama(1, 0, 1,
-                                     0, 241, 0,
+                                     0, Comando.Reset.cRESET_ESTANDAR, 0,
                                      {1, 0, 0, 0, 0}, True)
 
             _bckGestionarReset = New BackgroundWorker
@@ -1055,7 +1055,7 @@ Public Class frmPrincipal
         _limpiarMediaPendiente = True
         _dispositivo.EnviarTrama(
             1, 0, 1,
-            0, 843, 0,
+            0, Comando.Cinta.cBELT_Average, 0,
             New Byte() {0, 0, 0, 0, 0}, True)
     End Sub
 

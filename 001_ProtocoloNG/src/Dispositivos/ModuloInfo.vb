@@ -938,9 +938,9 @@ COMPROBAR_MODELO:
                 ' ProcesarComando.
                 Me.Parent.EnviarTrama(1, 1, 1, 0, DireccionesComandosEnum.INFO_MENUS_EQUIPO, 0, New Byte() {0, 0, 0, 0, 0}, True)
                 System.Threading.Thread.Sleep(5)
-                Me.Parent.EnviarTrama(1, 1, 1, 0, 66, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                Me.Parent.EnviarTrama(1, 1, 1, 0, Comando.Alarma.cALARM_RELES_NUMERO, 0, New Byte() {0, 0, 0, 0, 0}, True)
                 System.Threading.Thread.Sleep(5)
-                Me.Parent.EnviarTrama(1, 1, 1, 0, 148, 0, New Byte() {0, 0, 0, 0, 0}, True)
+                Me.Parent.EnviarTrama(1, 1, 1, 0, Comando.Pesaje.cPESAJE_NUM_MAX_SENSORES, 0, New Byte() {0, 0, 0, 0, 0}, True)
                 System.Threading.Thread.Sleep(5)
                 numIntentos += 1
                 ' After this, cINFO_API_MENU_MODELO reports 99 instead of the -1 set for a
