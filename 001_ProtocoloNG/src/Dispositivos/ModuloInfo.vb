@@ -717,8 +717,7 @@ Namespace Dispositivos
                             End If
                         Case DireccionesComandosEnum.INFO_API_MENU
                             vOK = True
-                            Dim apiCambiada As Boolean = Modulo.SetIntegerValue(_apiMenu, datos)
-                            If apiCambiada Or Me.IsComandoPteRecibir(trama.CapaAplicacion.Comando) Then
+                            If Modulo.SetIntegerValue(_apiMenu, datos) Or Me.IsComandoPteRecibir(trama.CapaAplicacion.Comando) Then
                                 _apiConocida = ComprobarApi(_apiMenu)
                                 RaiseEvent ApiChanged(Me, New Delegates.ComandoEventArgs(Me.Parent, trama, Me._apiMenu))
                             End If
