@@ -363,7 +363,7 @@ Public Class EPanelSensores
         _tControlActualizarValores.Reset()
 
 
-        '	'S168, ordenar sensores por la grafica de barras
+        ' Ordenar sensores por la grafica de barras
         Dim maximo As Single = Single.MinValue
 
         Dim cuenta As Integer = 0
