@@ -250,9 +250,9 @@ Public Class ECan
     ''' rejected.
     ''' </summary>
     Private Sub OnComandoConError(sender As Object, e As Delegates.ComandoEventArgs) Implements IToolsNGExpander.OnComandoConError
-        Dim codigoComando As Integer = CInt(e.Trama.CapaAplicacion.Comando)
+        Dim codigoComando As Integer = e.Trama.CapaAplicacion.Comando
 
-        Select Case CType(e.Trama.CapaAplicacion.CodigoOperacion.Orden, Tramas.CodigoOperacion.OrdenCodigoOperacionEnum)
+        Select Case e.Trama.CapaAplicacion.CodigoOperacion.Orden
             Case Tramas.CodigoOperacion.OrdenCodigoOperacionEnum.NACK
                 _dispositivo.EnviarTrama(1, 1, 1, Subsistema.Can, CType(codigoComando, Comando.Can), 0, {0, 0, 0, 0, 0}, True)
             Case Else

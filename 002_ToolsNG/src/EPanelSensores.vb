@@ -404,16 +404,16 @@ Public Class EPanelSensores
                         ' exceeds 10. For example, net 1100 against a mean of 1000 gives a
                         ' difference of 100 and 10%, while a difference of 8 gives 0%.
                         If (datosCalculados.Peso_neto_medio <> 0.0F) And (difDNeto <> 0.0F) And Math.Abs(difDNeto) > 10 Then
-                            porcDDNeto = CSng(100.0F * difDNeto / Math.Abs(datosCalculados.Peso_neto_medio))
+                            porcDDNeto = 100.0F * difDNeto / Math.Abs(datosCalculados.Peso_neto_medio)
                         Else
-                            porcDDNeto = CSng(0.0F)
+                            porcDDNeto = 0.0F
                         End If
                     Else
                         difDNeto = Me._dispositivo.Sensores(i).cPESAJE_PESO_BRUTO_SENSORES - datosCalculados.Peso_bruto_medio
                         If (datosCalculados.Peso_bruto_medio <> 0.0F) And (difDNeto <> 0.0F) And Math.Abs(difDNeto) > 10 Then
-                            porcDDNeto = CSng(100.0F * difDNeto / Math.Abs(datosCalculados.Peso_bruto_medio))
+                            porcDDNeto = 100.0F * difDNeto / Math.Abs(datosCalculados.Peso_bruto_medio)
                         Else
-                            porcDDNeto = CSng(0.0F)
+                            porcDDNeto = 0.0F
                         End If
                     End If
                 End If

@@ -177,7 +177,7 @@ Public Class EPesaje
             End If
             ' While the available units are unknown (-1), the module is asked on every pass to set
             ' them by API.
-            If CType(_dispositivo.ModuloPesaje.cUNIDADES_DISPONIBLES, Dispositivos.ModuloPesaje.Unidades) = -1 Then
+            If _dispositivo.ModuloPesaje.cUNIDADES_DISPONIBLES = -1 Then
                 _dispositivo.ModuloPesaje.EstablecerUnidadesPorApi()
             End If
             ' _pedirCell is set by SolicitarCell and AsignarValoresIniciales, and cleared by
@@ -213,7 +213,7 @@ Public Class EPesaje
     Private Sub RellenarComboUnidades(sender As Object, e As DispositivoEventArgs)
         If IsNothing(_dispositivo) Then
             Exit Sub
-        ElseIf CType(_dispositivo.ModuloPesaje.cUNIDADES_DISPONIBLES, Dispositivos.ModuloPesaje.Unidades) <> -1 Then
+        ElseIf _dispositivo.ModuloPesaje.cUNIDADES_DISPONIBLES <> -1 Then
             ' The combo is filled once, with every enum value whose flag is set in
             ' cUNIDADES_DISPONIBLES.
             If cbUnidades.Items.Count = 0 Then
@@ -268,7 +268,7 @@ Public Class EPesaje
             lblLoadUnd.Text = _dispositivo.ModuloPesaje.cUNIDADES_toString
         End If
 
-        If (CType(_dispositivo.ModuloPesaje.cUNIDADES_DISPONIBLES, Dispositivos.ModuloPesaje.Unidades) <> -1) AndAlso (cbUnidades.Items.Count = 0) Then
+        If (_dispositivo.ModuloPesaje.cUNIDADES_DISPONIBLES <> -1) AndAlso (cbUnidades.Items.Count = 0) Then
             RellenarComboUnidades(Nothing, Nothing)
         End If
 
@@ -342,7 +342,7 @@ Public Class EPesaje
     Private Sub AñadirManejadores()
         ' This is subscribed only while the available units are unknown.
         ' OnUnidadesDisponiblesChanged removes itself after the first call.
-        If CType(_dispositivo.ModuloPesaje.cUNIDADES_DISPONIBLES, Dispositivos.ModuloPesaje.Unidades) = -1 Then
+        If _dispositivo.ModuloPesaje.cUNIDADES_DISPONIBLES = -1 Then
             AddHandler _dispositivo.ModuloPesaje.UnidadesDisponiblesChanged, AddressOf OnUnidadesDisponiblesChanged
         End If
         AddHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado

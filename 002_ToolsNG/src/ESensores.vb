@@ -1218,12 +1218,12 @@ Public Class ESensores
         End If
 
         If pesoTotalNeto <> _pesoTotal Then
-            _pesoTotal = CInt(pesoTotalNeto)
+            _pesoTotal = pesoTotalNeto
             Me.txtPesoTotal.Text = _pesoTotal.ToString
         End If
 
         If pesoTotalMedioNeto <> _pesoMedio Then
-            _pesoMedio = CInt(pesoTotalMedioNeto)
+            _pesoMedio = pesoTotalMedioNeto
             Me.txtPesoMedio.Text = _pesoMedio.ToString
         End If
 

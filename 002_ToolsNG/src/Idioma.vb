@@ -136,7 +136,7 @@ Public Module Idioma
         For i As Integer = 0 To directorios.Count - 1
             ' Comprobamos si hay archivos en el subdirectorio, si no hay, no es un idioma
             If (IO.Directory.GetFiles(directorios.ElementAtOrDefault(i)).Length > 0) Then
-                dir = directorios.ElementAtOrDefault(i).ToString
+                dir = directorios.ElementAtOrDefault(i)
                 ' Keeps only the folder name, for example "...\bin\es-ES" gives "es-ES".
                 index = dir.LastIndexOfAny({"\"c, "/"c})
                 dir = dir.Substring(index + 1)

@@ -199,7 +199,7 @@ Public Class frmPrincipal
     ''' flag is set, and the wizard also needs a mode other than no_load.
     ''' </summary>
     Private Sub OnErroresRecibidos(sender As Object, e As EventArgs)
-        Dim errores As ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum = CType(_dispositivo.ModuloInfo.cINFO_STA_ERRORES, ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum)
+        Dim errores As ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum = _dispositivo.ModuloInfo.cINFO_STA_ERRORES
         Dim habilitar As Boolean = True
         If _enumError = -1 Or _enumError <> errores Then
             _enumError = errores
@@ -210,7 +210,7 @@ Public Class frmPrincipal
             btnIref.Enabled = habilitar
             If _dispositivo.PoseeModuloCadena Then
                 btnAsistenteCadena.Enabled = errores.HasFlag(ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum.NO_ZERO_VALUE_RECEIVED) And
-                (CType(_dispositivo.ModuloCadena.cCADE_MODE, ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum) <> _
+                (_dispositivo.ModuloCadena.cCADE_MODE <> _
                 ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum.None)
             End If
             If _dispositivo.PoseeCables Then
@@ -355,7 +355,7 @@ Public Class frmPrincipal
     ''' </summary>
     Private Sub GestionarCambioCompensacionCadena(sender As Object, e As EventArgs)
         btnAsistenteCadena.Enabled = (Not _dispositivo.ModuloCadena.cCADE_MODE = ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum.None) And _
-            _dispositivo.ModuloInfo.cINFO_STA_ERRORES.HasFlag(CType(ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum.NO_ZERO_VALUE_RECEIVED, ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum))
+            _dispositivo.ModuloInfo.cINFO_STA_ERRORES.HasFlag(ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum.NO_ZERO_VALUE_RECEIVED)
 
     End Sub
 
@@ -461,8 +461,8 @@ Public Class frmPrincipal
         End If
 
         ' -1 means the chain mode has not arrived yet; the button then keeps its designer state.
-        If CType(_dispositivo.ModuloCadena.cCADE_MODE, ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum) <> -1 Then
-            btnAsistenteCadena.Enabled = CType(_dispositivo.ModuloCadena.cCADE_MODE, ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum) <> _
+        If _dispositivo.ModuloCadena.cCADE_MODE <> -1 Then
+            btnAsistenteCadena.Enabled = _dispositivo.ModuloCadena.cCADE_MODE <> _
               ProtocoloNG.Dispositivos.ModuloCadena.TipoCompensacionEnum.None
         End If
 
@@ -478,10 +478,10 @@ Public Class frmPrincipal
 
         ' Runs after the mode rule, so once the error flags are known they decide the wizard
         ' button.
-        If _dispositivo.PoseeModuloCadena And CType(_dispositivo.ModuloInfo.cINFO_STA_ERRORES, ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum) <> -1 Then
+        If _dispositivo.PoseeModuloCadena And _dispositivo.ModuloInfo.cINFO_STA_ERRORES <> -1 Then
             btnAsistenteCadena.Enabled = _dispositivo.ModuloInfo.cINFO_STA_ERRORES.HasFlag(ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum.NO_ZERO_VALUE_RECEIVED)
         End If
-        If _dispositivo.PoseeCables And CType(_dispositivo.ModuloInfo.cINFO_STA_ERRORES, ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum) <> -1 Then
+        If _dispositivo.PoseeCables And _dispositivo.ModuloInfo.cINFO_STA_ERRORES <> -1 Then
             btnAjusteSensores.Enabled = _dispositivo.ModuloInfo.cINFO_STA_ERRORES.HasFlag(ProtocoloNG.Dispositivos.ModuloInfo.STAErroresEnum.NO_ZERO_VALUE_RECEIVED)
         End If
     End Sub

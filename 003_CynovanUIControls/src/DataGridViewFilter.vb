@@ -344,7 +344,7 @@ Public Class DataGridViewFilter
     Private Sub DeleteFilterButtonClick(ByVal sender As Object, ByVal e As EventArgs)
         ' The row is read at click time, so the button still deletes the right filter after
         ' earlier rows have shifted up.
-        Dim rowIndex As Integer = CType(TableLayoutPanel1.GetRow(CType(sender, Control)), Integer)
+        Dim rowIndex As Integer = TableLayoutPanel1.GetRow(CType(sender, Control))
         DeleteFilter(rowIndex)
     End Sub
 #End Region
@@ -361,12 +361,12 @@ Public Class DataGridViewFilter
     End Sub
 
     Private Sub ComboOperatorSelectionChange(ByVal sender As Object, ByVal e As EventArgs)
-        Dim rowIndex As Integer = CType(TableLayoutPanel1.GetRow(CType(sender, Control)), Integer)
+        Dim rowIndex As Integer = TableLayoutPanel1.GetRow(CType(sender, Control))
         Dim combo As ComboBox = CType(sender, ComboBox)
         OperatorChange(rowIndex, CInt(combo.SelectedValue))
     End Sub
     Private Sub ComboColumnNameSelectionChange(ByVal sender As Object, ByVal e As EventArgs)
-        Dim rowIndex As Integer = CType(TableLayoutPanel1.GetRow(CType(sender, Control)), Integer)
+        Dim rowIndex As Integer = TableLayoutPanel1.GetRow(CType(sender, Control))
         Dim combo As ComboBox = CType(sender, ComboBox)
         ColumnChange(rowIndex, combo.Text)
     End Sub
@@ -381,7 +381,7 @@ Public Class DataGridViewFilter
     ''' </summary>
     Private Sub TextboxKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
         If e.KeyCode = Keys.Enter Then
-            Dim rowIndex As Integer = CType(TableLayoutPanel1.GetRow(CType(sender, Control)), Integer)
+            Dim rowIndex As Integer = TableLayoutPanel1.GetRow(CType(sender, Control))
             Dim txt As TextBox = CType(sender, TextBox)
             FilterValueChanged(rowIndex, txt.Text)
         End If

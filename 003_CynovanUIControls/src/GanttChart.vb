@@ -602,7 +602,7 @@ Public Class GanttChart
                 Dim Total As Integer = Fechainterna.Day
                 dayString = Total.ToString.PadLeft(2, "0"c)
             ElseIf presentAux >= 15 AndAlso presentAux <= 19 Then
-                dayString = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(Fechainterna.DayOfWeek).ToString.Substring(0, 1).ToUpper
+                dayString = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(Fechainterna.DayOfWeek).Substring(0, 1).ToUpper
             Else
                 dayString = String.Empty
             End If
