@@ -76,11 +76,11 @@ Public Class DatosSensores
 					Try
 
 
-						Dim esPile As Boolean = Not Single.IsInfinity(disp.Sensores(i).cPESAJE_PESO_NETO_SENSORES)
+						Dim esFinito As Boolean = Not Single.IsInfinity(disp.Sensores(i).cPESAJE_PESO_NETO_SENSORES)
 						' Infinite readings are skipped because the Integer field cannot hold
 						' them; finite readings are rounded on assignment, so 12.6 is stored as
 						' 13.
-						If ((retorno.peso_neto_maximo_abs = Integer.MinValue) OrElse (Math.Abs(retorno.peso_neto_maximo_abs) < Math.Abs(disp.Sensores(i).cPESAJE_PESO_NETO_SENSORES))) AndAlso esPile Then
+						If ((retorno.peso_neto_maximo_abs = Integer.MinValue) OrElse (Math.Abs(retorno.peso_neto_maximo_abs) < Math.Abs(disp.Sensores(i).cPESAJE_PESO_NETO_SENSORES))) AndAlso esFinito Then
 							retorno.peso_neto_maximo_abs = disp.Sensores(i).cPESAJE_PESO_NETO_SENSORES
 						End If
 					Catch ex As Exception

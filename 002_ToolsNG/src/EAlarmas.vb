@@ -243,7 +243,7 @@ Public Class EAlarmas
 		End If
 	End Sub
 
-	Private Sub OnAlarmasInicializadas(e As Object, sender As Delegates.ComandoEventArgs)
+	Private Sub OnAlarmasInicializadas(sender As Object, e As Delegates.ComandoEventArgs)
 		' Unsubscribing here means the editors are built once, even when this method was called
 		' directly without a subscription.
 		RemoveHandler _dispositivo.ModuloAlarma.AlarmasInicializadas, AddressOf OnAlarmasInicializadas

@@ -364,7 +364,7 @@ Public Class EPanelSensores
 
 
         ' Ordenar sensores por la grafica de barras
-        Dim maximo As Single = Single.MinValue
+        Dim pesoSensor As Single = Single.MinValue
 
         Dim cuenta As Integer = 0
 
@@ -389,11 +389,11 @@ Public Class EPanelSensores
 
                 datosCalculados = DatosSensores.Calcular(Me._dispositivo)
 
-                maximo = If(Me._datoMostrado = DatosSensores.EDatoMostrado.PesoBruto, _
+                pesoSensor = If(Me._datoMostrado = DatosSensores.EDatoMostrado.PesoBruto, _
                             Me._dispositivo.Sensores(i).cPESAJE_PESO_BRUTO_SENSORES, _
                             Me._dispositivo.Sensores(i).cPESAJE_PESO_NETO_SENSORES)
 
-                If Me._dispositivo.Sensores(i).cPESAJE_ESTADO_SENSOR = 0 And maximo <> Single.MinValue Then
+                If Me._dispositivo.Sensores(i).cPESAJE_ESTADO_SENSOR = 0 And pesoSensor <> Single.MinValue Then
                     difDNeto = 0.0F
                     porcDDNeto = 0.0F
 

@@ -498,12 +498,12 @@ Public Class ESensores
 
         If pboxVisualizacion.FechaPeticion <> Date.MinValue Then
 
-            Dim lLongSensConPesoBruto As Long = _dispositivo.Sensores.LongCount(Function(p) p.cPESAJE_ESTADO_SENSOR = 0)
+            Dim lLongSensEstadoOk As Long = _dispositivo.Sensores.LongCount(Function(p) p.cPESAJE_ESTADO_SENSOR = 0)
             Dim lLongSensDatoVisualizado As Integer = If(_datoMostrado = DatosSensores.EDatoMostrado.PesoBruto,
                 _dispositivo.Sensores.LongCount(Function(p) p.cPESAJE_PESO_BRUTO_SENSORES <> Single.MinValue),
                 _dispositivo.Sensores.LongCount(Function(p) p.cPESAJE_PESO_NETO_SENSORES <> Single.MinValue))
 
-            If lLongSensConPesoBruto = lLongSensDatoVisualizado Then
+            If lLongSensEstadoOk = lLongSensDatoVisualizado Then
                 pboxVisualizacion.Estado = PictureBoxToolsNG.EstadoPeticion.Correcta
             Else
                 pboxVisualizacion.Estado = PictureBoxToolsNG.EstadoPeticion.Incorrecta
@@ -575,7 +575,7 @@ Public Class ESensores
     End Sub
 
     Private Sub ComprobarPesos()
-        Dim datoMostradoValue As Int32 = If(_datoMostrado = DatosSensores.EDatoMostrado.PesoBruto, Pesaje.cPESAJE_PESO_BRUTO_SENSORES, Pesaje.cPESAJE_PESO_NETO_SENSORES)
+        Dim comandoDatoMostrado As Int32 = If(_datoMostrado = DatosSensores.EDatoMostrado.PesoBruto, Pesaje.cPESAJE_PESO_BRUTO_SENSORES, Pesaje.cPESAJE_PESO_NETO_SENSORES)
 
         For sensIndex As Int32 = 0 To _dispositivo.Sensores.Count - 1
 
@@ -584,7 +584,7 @@ Public Class ESensores
                                            _dispositivo.Sensores(sensIndex).cPESAJE_PESO_NETO_SENSORES)
 
             If pesoSensor = Single.MinValue Then
-                _dispositivo.EnviarTrama(1, 1, 1, 0, datoMostradoValue, sensIndex, New Byte(4) {0, 0, 0, 0, 0}, True)
+                _dispositivo.EnviarTrama(1, 1, 1, 0, comandoDatoMostrado, sensIndex, New Byte(4) {0, 0, 0, 0, 0}, True)
                 ' Retardo para evitar mensaje error que se produce al inicio cuando se cambian de 
                 ' pantalla estando operativos demasiados sensores para poco retardo.
                 System.Threading.Thread.Sleep(15)

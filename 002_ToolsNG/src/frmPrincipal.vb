@@ -627,7 +627,7 @@ Public Class frmPrincipal
     ''' while it runs. The received-frame count is saved so the completion handler can tell whether
     ''' any frame arrived during the wait.
     ''' </summary>
-    Private Sub GestionarFalloComunicacionDispositivo(sender As Object, dispositivo As ProtocoloNG.Delegates.DispositivoEventArgs)
+    Private Sub GestionarFalloComunicacionDispositivo(sender As Object, e As ProtocoloNG.Delegates.DispositivoEventArgs)
         If Not IsNothing(_syncObjConexion) Then
             SyncLock _syncObjConexion
                 RemoveHandler _comunicacion.Conexiones(0).DispositivoDesconectado, AddressOf GestionarFalloComunicacionDispositivo

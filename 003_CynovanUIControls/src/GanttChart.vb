@@ -448,11 +448,11 @@ Public Class GanttChart
         bmpDaysHeaders = New Bitmap(CInt(Math.Ceiling(DateDiff(DateInterval.Day, FromDate, ToDate) + 1)) * DayCellWidth + 1, _headerHeight + 1)
         ' Height is one row per flat-list item plus 1 px so the bottom grid line at
         ' Rectangle.Bottom stays inside. Example: 10 items at 26 gives 261.
-        Dim rowAtURaBitmapHei As Integer = GetFullListOfItems.Count * _rowHeight + 1
+        Dim rowsBitmapHeight As Integer = GetFullListOfItems.Count * _rowHeight + 1
         ' Row bitmaps take their widths from the header bitmaps so that columns line up
         ' vertically.
-        bmpDataRows = New Bitmap(bmpColumnsHeader.Width, rowAtURaBitmapHei)
-        bmpDaysRows = New Bitmap(bmpDaysHeaders.Width, rowAtURaBitmapHei)
+        bmpDataRows = New Bitmap(bmpColumnsHeader.Width, rowsBitmapHeight)
+        bmpDaysRows = New Bitmap(bmpDaysHeaders.Width, rowsBitmapHeight)
         PaintHeaders()
         PaintDataRow()
         PaintBarRows()

@@ -343,7 +343,6 @@ Partial Public Class RibbonPanel
     Protected Overridable Function GetRibbonButtonRect(ByVal item As RibbonButton) As Rectangle
         If item.Type = RibbonButton.RibbonButtonType.Big Then
             ' Creamos el rectangulo y lo ajustamos al padding Owner 
-            Dim left As Integer = Padding.Top
             Dim count_tmp As Integer = 0 ' contador de los botones Big Hidden Para luego calcular mejor el Index
             For i As Integer = 0 To Controls.Count - 1
                 ' Counts every hidden Big button with a lower index.

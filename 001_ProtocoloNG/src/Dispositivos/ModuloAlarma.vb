@@ -269,14 +269,14 @@ Namespace Dispositivos
                                 ' The old count is kept so IniciarAlarmas runs only when this
                                 ' frame changed it. IniciarAlarmas still builds the list once at
                                 ' most.
-                                Dim _numAlarmas_Act As Integer = _numAlarmas
+                                Dim numAlarmasAnterior As Integer = _numAlarmas
                                 ' And and Or do not short-circuit, and And binds tighter, so this
                                 ' reads (unset And SetIntegerValue) Or IsComandoPteRecibir.
                                 ' SetIntegerValue and IsComandoPteRecibir run on every 66 frame,
                                 ' even when the count is already known.
                                 If _numAlarmas = Integer.MinValue And SetIntegerValue(_numAlarmas, datagramModulo(0)) Or _
                                     IsComandoPteRecibir(trama.CapaAplicacion.Comando) Then
-                                    If _numAlarmas_Act <> _numAlarmas Then IniciarAlarmas(_numAlarmas)
+                                    If numAlarmasAnterior <> _numAlarmas Then IniciarAlarmas(_numAlarmas)
                                     RaiseEvent NumeroAlarmasChanged(Me, New Delegates.ComandoEventArgs(Parent, trama, _numAlarmas))
                                 End If
 

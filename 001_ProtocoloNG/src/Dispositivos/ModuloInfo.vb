@@ -1006,13 +1006,13 @@ COMPROBAR_MODELO:
         ''' <param name="trama">Parámetro que tiene la capa de aplicación con la información necesaria</param>
         Protected Sub ObtenerEtiquetaLarga(ByVal trama As Tramas.Trama)
             Try
-                Dim tam As Integer = UBound(Me._arrayEtiquetaLarga)
+                Dim ultimoIndice As Integer = UBound(Me._arrayEtiquetaLarga)
                 Dim indice As Integer = trama.CapaAplicacion.Indice
 
                 ' The array grows to indice + 1, one slot beyond the part just received, and ReDim
                 ' Preserve keeps the parts already stored. Parts that have not arrived stay
                 ' Nothing and join as empty text.
-                If tam < indice + 1 Then
+                If ultimoIndice < indice + 1 Then
                     ReDim Preserve Me._arrayEtiquetaLarga(indice + 1)
                 End If
                 Dim dat() As Byte = trama.CapaAplicacion.ObtenerDatos(True)

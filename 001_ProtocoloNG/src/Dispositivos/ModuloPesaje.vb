@@ -1103,9 +1103,7 @@ Namespace Dispositivos
         Public Function ObtenerDiametroSensorSeleccionado() As String
             ' TCA, SV3000 and any unmatched value return Nothing, so callers have to handle a
             ' missing diameter.
-            Dim _tipoDiametroDispositivo As TipoDeSensorEnum = _tipoSensor
-
-            Select Case _tipoDiametroDispositivo
+            Select Case _tipoSensor
                 Case TipoDeSensorEnum.RTM1
                     Return _tipoDiamRTM1.GetDescription
                 Case TipoDeSensorEnum.RTM2
