@@ -27,13 +27,8 @@ Public Class ControlSensor
     Public Sub New(ByVal disp As Dispositivo, ByVal idioma As CultureInfo, ByVal indice As Integer)
         InitializeComponent()
         _dispositivo = disp
-        If Not IsNothing(idioma) Then
-            AplicarIdioma(idioma)
-        Else
-            _añadir = Traducciones.Glob.annadir
-            _quitar = Traducciones.Glob.quite
-            _nombre = Traducciones.Glob.sensor
-        End If
+        ' With no language given, the texts load in the thread's current one.
+        AplicarIdioma(If(idioma, Thread.CurrentThread.CurrentUICulture))
         Me.SensorId = indice
     End Sub
 
