@@ -28,14 +28,12 @@ Public Class ModuloAdc
     Public ReadOnly Property cADC_FILTRO As String
         Get
            
-            If _adcFiltro >= 0 Then
-                Select Case _adcFiltro
-                    Case 0
-                        Return "Mínimo"
-                    Case 9
-                        Return "Máximo"
-                End Select
-            End If
+            Select Case _adcFiltro
+                Case 0
+                    Return "Mínimo"
+                Case 9
+                    Return "Máximo"
+            End Select
 
             Return String.Empty
         End Get
