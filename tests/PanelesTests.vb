@@ -31,6 +31,18 @@ Public Class PanelesTests
             End Sub)
     End Sub
 
+    ''' <summary>The three alarms of an SV_3R (10501, BL_Soft_A2) are full load, overload and auxiliary.</summary>
+    <Fact>
+    Public Sub LasAlarmasDelModeloTomanSuNombre()
+        ConDispositivo(10501,
+            Sub(disp)
+                disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Alarma.cALARM_RELES_NUMERO, 0, New Byte(4) {})
+                Assert.True(Esperar(Function() disp.Alarmas.Count = 3), "alarms not created")
+                Assert.Equal({Alarma.TipoNombre.Completa, Alarma.TipoNombre.Sobrecarga, Alarma.TipoNombre.Auxiliar},
+                             disp.Alarmas.Select(Function(a) a.cALARM_NOMBRE).ToArray())
+            End Sub)
+    End Sub
+
     ''' <summary>A read the device answers with Err reaches the panel's OnComandoConError through its module.</summary>
     <Theory>
     <InlineData(340)>

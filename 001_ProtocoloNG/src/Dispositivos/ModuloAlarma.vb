@@ -193,14 +193,12 @@ Namespace Dispositivos
                 Case ProtocoloNG.Dispositivos.Dispositivo.FamiliaCodigoEnum.BLMuelles
                     Select Case Parent.ModuloInfo.cINFO_API_MENU_MODELO
                         Case Dispositivo.FamiliaBLModeloEnum.BL_Soft_A2, Dispositivo.FamiliaBLModeloEnum.Sin_Definir
-                            ' Index 2 has no case for these models, so it returns the zero value,
-                            ' while index 3 is Auxiliar.
                             Select Case idAlarma
                                 Case 0
                                     Nombre_A_Asignar = Alarma.TipoNombre.Completa
                                 Case 1
                                     Nombre_A_Asignar = Alarma.TipoNombre.Sobrecarga
-                                Case 3
+                                Case 2
                                     Nombre_A_Asignar = Alarma.TipoNombre.Auxiliar
                             End Select
                         Case Dispositivo.FamiliaBLModeloEnum.BL_Soft_A, Dispositivo.FamiliaBLModeloEnum.BL_Soft_C, _
