@@ -58,6 +58,33 @@ Public Class PrincipalTests
         Assert.Null(Idioma.ObtenerDescripcionAdvSegunConfigReg(ModuloInfo.STAAvisosEnum.SinAdvertencias, cultura))
     End Sub
 
+    Private Shared Function Auxiliar(metodo As String, ParamArray argumentos() As Object) As Object
+        Return GetType(EInfo).Assembly.GetType("ToolsNG.MetodosAuxiliares").GetMethod(metodo).Invoke(Nothing, argumentos)
+    End Function
+
+    ''' <summary>A value of a thousand or more keeps a single point, the decimal one, whichever mark the culture uses.</summary>
+    <Theory>
+    <InlineData("es-ES")>
+    <InlineData("en-US")>
+    Public Sub NumeroConPunto_SinSeparadorDeMiles(cultura As String)
+        Dim previa = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(cultura)
+        Try
+            Assert.Equal("1234.50", Auxiliar("DarFormatoADecimalesConPunto", 1234.5F, 2))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = previa
+        End Try
+    End Sub
+
+    ''' <summary>A sensor 1 % below a mean of 50 is a real deviation of -1: it stays in the list and gives the maximum.</summary>
+    <Fact>
+    Public Sub Desviaciones_MenosUnoCuenta()
+        Dim argumentos() As Object = {50.0F, New List(Of Single) From {49.5F, 50.0F}, 0.0F, New List(Of Single)}
+        Auxiliar("HallarDesviacionesTipicas", argumentos)
+        Assert.Equal({-1.0F, 0.0F}, CType(argumentos(3), List(Of Single)).ToArray())
+        Assert.Equal(1.0F, argumentos(2))
+    End Sub
+
     <Fact>
     Public Sub EInfo_LaDireccionDeRedLlegaAlEquipoYUnaFueraDe0a127No()
         Using entorno As New EntornoPrueba(10300), frm As New Form
@@ -79,6 +106,8 @@ Public Class PrincipalTests
                 Assert.Equal("16", txtDir.Text)
                 enter("20")
                 Assert.True(Esperar(Function() entorno.Equipo.Leer(3, 0)(0) = 20 AndAlso dispositivo.ModuloInfo.cINFO_DIR_COM = 20))
+                dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Info.cINFO_ID_EQUIPO, 0, New Byte(4) {})
+                Assert.True(Esperar(Function() panel.ValoresRecibidos), "address, voltage and id not taken as received")
             Finally
                 panel.Parar()
                 Pausa(300)

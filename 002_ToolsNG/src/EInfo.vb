@@ -194,6 +194,7 @@ Public Class EInfo
         RemoveHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf OnPesoActualChanged_Async
         RemoveHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
         RemoveHandler picDir.ValorNoRecibido, AddressOf OnDireccionCambiada
+        _manejadoresImgAñadidos = False
         RemoveHandler _dispositivo.ModuloInfo.ComandoNoReconocido, AddressOf OnComandoConError
     End Sub
 
@@ -208,7 +209,7 @@ Public Class EInfo
         AddHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf IniciarSolicitudPesoActual
         AddHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
         AddHandler _dispositivo.ModuloInfo.ComandoNoReconocido, New ProtocoloNG.Delegates.ComandoRecibidoEventHandler(AddressOf OnComandoConError)
-        ' Stops the picDir handler from being added a second time when Iniciar runs again.
+        ' Stops the picDir handler from being added a second time while it is attached.
         If Not _manejadoresImgAñadidos Then
             _manejadoresImgAñadidos = True
             AddHandler picDir.ValorNoRecibido, AddressOf OnDireccionCambiada
@@ -413,9 +414,9 @@ Public Class EInfo
         _expanderInicializado = True
         AñadirManejadores()
         _comandosParaComprobar = {
-            {_dispositivo.ModuloInfo.cINFO_DIR_COM, ProtocoloNG.Comando.Info.cINFO_DIR_COM.ToString},
-            {_dispositivo.ModuloInfo.cINFO_DIR_COM, ProtocoloNG.Comando.Info.cINFO_POWER_VOLT.ToString},
-            {_dispositivo.ModuloInfo.cINFO_DIR_COM, CType(5, ProtocoloNG.Comando.Info).ToString}
+            {_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_DIR_COM.ToString},
+            {_dispositivo.ModuloInfo, ProtocoloNG.Comando.Info.cINFO_POWER_VOLT.ToString},
+            {_dispositivo.ModuloInfo, CType(5, ProtocoloNG.Comando.Info).ToString}
         }
         RellenarElementosIU()
         AsignarValoresIniciales()

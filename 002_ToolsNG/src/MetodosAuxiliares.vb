@@ -432,9 +432,9 @@ Module MetodosAuxiliares
         If pesoMedio <> 0 Then
             For i = 0 To datosSensores.Count - 1
                 desviacion = HallarDesviacionTipica(pesoMedio, datosSensores(i))
-                ' Leaves out the -1 returned for a zero mean and any result at the Single limits,
-                ' so the list can hold fewer entries than datosSensores.
-                If desviacion <> -1 And desviacion < Single.MaxValue And desviacion > Single.MinValue Then
+                ' Leaves out any result at the Single limits, so the list can hold fewer entries
+                ' than datosSensores. The mean is not zero here, so -1 is a real deviation.
+                If desviacion < Single.MaxValue And desviacion > Single.MinValue Then
                     listaDesviaciones.Add(desviacion)
                 End If
             Next
@@ -488,7 +488,8 @@ Module MetodosAuxiliares
     ''' <param name="lugaresRedondeo">Número de decimales</param>
     Public Function DarFormatoADecimalesConPunto(valor As Single, ByVal lugaresRedondeo As Integer) As String
         ' FormatNumber follows the current culture, so the decimal mark may be a comma or a point.
-        Dim str As String = FormatNumber(valor, lugaresRedondeo)
+        ' Digits are not grouped, so the only comma or point left is the decimal mark.
+        Dim str As String = FormatNumber(valor, lugaresRedondeo, GroupDigits:=TriState.False)
         Dim parts() As String = Nothing
 
         If str.Contains(",") Then
