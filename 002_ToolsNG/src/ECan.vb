@@ -150,7 +150,8 @@ Public Class ECan
     ''' hasn't arrived or while a write for it is pending (FechaPeticion not MinValue).
     ''' </summary>
     Private Sub ComprobarValores()
-        While (Not IsNothing(_bckComprobarValores)) AndAlso (Not _bckComprobarValores.CancellationPending)
+        Dim worker As BackgroundWorker = _bckComprobarValores
+        While (Not IsNothing(worker)) AndAlso (Not worker.CancellationPending)
             ' Int32.MinValue is not -1, so a rejected field is polled only while a request for it
             ' is pending.
             If _cbLoadDetectionSelectedIndex = -1 Or pboxLoadDetection.FechaPeticion <> Date.MinValue Then
@@ -189,7 +190,7 @@ Public Class ECan
         End While
 
         ' Lets Parar's WaitOne return.
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 
     Private Sub RellenarElementosIU()

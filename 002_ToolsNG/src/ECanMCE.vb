@@ -162,7 +162,8 @@ Partial Public Class ECanMCE
     ''' leaves the loop only when cancellation is pending or the worker is gone.
     ''' </summary>
     Private Sub ComprobarValores()
-        While (Not IsNothing(_bckComprobarValores)) AndAlso (Not _bckComprobarValores.CancellationPending)
+        Dim worker As System.ComponentModel.BackgroundWorker = _bckComprobarValores
+        While (Not IsNothing(worker)) AndAlso (Not worker.CancellationPending)
 
             If MetodosAuxiliares.IsControlNullAndNotFocused(txtRxCanId, "") Then
                 _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Can.cCAN_ID_RX, 0, New Byte() {0, 0, 0, 0, 0}, True)
@@ -196,7 +197,7 @@ Partial Public Class ECanMCE
 
         End While
         ' This signals Parar, which waits on this event before it falls back to CancelAsync.
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 
     Private Sub RellenarElementosIU()

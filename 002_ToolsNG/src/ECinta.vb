@@ -108,7 +108,8 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
     End Sub
 
     Private Sub ComprobarValores()
-        Do While (Not IsNothing(_bckComprobarValores) AndAlso Not _bckComprobarValores.CancellationPending)
+        Dim worker As System.ComponentModel.BackgroundWorker = _bckComprobarValores
+        Do While (Not IsNothing(worker) AndAlso Not worker.CancellationPending)
 
             ' Keeps re-requesting the width while none has been stored or picAnchoCinta still
             ' holds a request time.
@@ -126,7 +127,7 @@ Partial Public Class ECinta : Inherits UserControl : Implements IToolsNGExpander
         Loop
 
         ' Signals Parar that the loop has ended.
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 
     Private Sub onTimerLedOffTick()

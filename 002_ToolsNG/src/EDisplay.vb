@@ -94,7 +94,8 @@ Public Class EDisplay
     End Sub
 
     Private Sub ComprobarValores()
-        While Not IsNothing(_bckComprobarValores) AndAlso Not _bckComprobarValores.CancellationPending
+        Dim worker As System.ComponentModel.BackgroundWorker = _bckComprobarValores
+        While Not IsNothing(worker) AndAlso Not worker.CancellationPending
             With _dispositivo
                 ' Re-sends the read request every 200 ms while the box is empty or a request date
                 ' is set.
@@ -103,7 +104,7 @@ Public Class EDisplay
             Threading.Thread.Sleep(TIEMPO_ESPERA_ACTUALIZAR_VALORES)
         End While
         ' Lets Parar see that the loop has ended.
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 
     Private Sub SolicitarComandos()

@@ -349,8 +349,9 @@ Public Class EDisplayCabina
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub ComprobarValores()
-        While Not IsNothing(_bckComprobarValores) AndAlso _
-                Not _bckComprobarValores.CancellationPending
+        Dim worker As BackgroundWorker = _bckComprobarValores
+        While Not IsNothing(worker) AndAlso _
+                Not worker.CancellationPending
 
 
             ' While the type is unknown, the request is repeated every THREAD_TIME, so roughly 6
@@ -379,7 +380,7 @@ Public Class EDisplayCabina
         End While
 
         ' This is set once when the loop ends, and is what Parar waits on.
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 
 #Region "MANEJADOR DE EVENTOS, PARA MODIFICAR LOS VALORES DEL EXPANDER"

@@ -116,7 +116,8 @@ Public Class EHold
         End If
     End Sub
     Private Sub ComprobarValores()
-        Do While Not IsNothing(_bckComprobarValores) AndAlso Not _bckComprobarValores.CancellationPending
+        Dim worker As BackgroundWorker = _bckComprobarValores
+        Do While Not IsNothing(worker) AndAlso Not worker.CancellationPending
             ' Image and text are reapplied only when the device state differs from the cached one.
             If _dispositivo.ModuloInfo.IsHoldActivo <> _isHoldActivo Then AsignarEstadoHold()
             ' Or evaluates both sides. TIEMPO_RETRASO feeds lblHoldLlegada and TIEMPO_ADELANTO
@@ -135,7 +136,7 @@ Public Class EHold
             End If
         Loop
         ' Tells Parar the loop has finished.
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
     Private Sub AsignarEstadoHold()
         _isHoldActivo = _dispositivo.ModuloInfo.IsHoldActivo

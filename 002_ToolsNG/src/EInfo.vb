@@ -115,7 +115,8 @@ Public Class EInfo
     ''' </summary>
     Private Sub ComprobarValores()
         Dim segundosDesdeUltimaPeticion As Long = Long.MinValue
-        While Not IsNothing(_bckComprobarValores) AndAlso Not _bckComprobarValores.CancellationPending
+        Dim worker As System.ComponentModel.BackgroundWorker = _bckComprobarValores
+        While Not IsNothing(worker) AndAlso Not worker.CancellationPending
             segundosDesdeUltimaPeticion = DateDiff(DateInterval.Second, _fechaUltimaPeticionVolt, Date.Now)
             ' Voltage is re-requested once at least 3 whole seconds have passed since the last
             ' voltage request, not on every pass.
@@ -135,8 +136,8 @@ Public Class EInfo
             Threading.Thread.Sleep(TIEMPO_ESPERA_ACTUALIZAR_VALORES)
             If ActualizacionSolicitada Then SolicitarParametrosDispositivo()
         End While
-        ' Tells Parar that the loop has finished.
-        _tControlComprobarValores.Set()
+        ' Tells Parar that the loop has finished, unless a newer worker has taken its place.
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 
     Private Sub AsignarValoresIniciales()

@@ -176,7 +176,8 @@ Public Class EInfoAd
     Private Sub ComprobarValores()
         ' The loop checks for cancellation only between passes. After Parar calls CancelAsync, the
         ' rest of the current pass and its 150 ms sleep can still run.
-        Do While (Not IsNothing(_bckComprobarValores)) AndAlso (Not _bckComprobarValores.CancellationPending)
+        Dim worker As BackgroundWorker = _bckComprobarValores
+        Do While (Not IsNothing(worker)) AndAlso (Not worker.CancellationPending)
 
             If MetodosAuxiliares.IsControlNullAndNotFocused(txtSw, _controlConFoco) Then
                 _dispositivo.EnviarTrama(1I, 1I, 1I, 0I, Comando.Info.cINFO_FIRMWARE_VER, 0I, {0, 0, 0, 0, 0}, True)

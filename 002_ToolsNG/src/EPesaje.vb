@@ -165,7 +165,8 @@ Public Class EPesaje
         Dim pedirNumReles As Boolean = True
         ' This loop runs on the worker thread until cancelled. Each pass sleeps 200 ms, so the
         ' requests repeat roughly five times a second.
-        Do Until IsNothing(_bckComprobarValores) OrElse _bckComprobarValores.CancellationPending
+        Dim worker As BackgroundWorker = _bckComprobarValores
+        Do Until IsNothing(worker) OrElse worker.CancellationPending
             If _cbSuspensionSelectedIndex = -1 Or (Not picSuspension.FechaPeticion = Nothing) Then
                 _dispositivo.EnviarTrama(1, 1, 1, &H0, 138, 0, New Byte(4) {0, 0, 0, 0, 0}, True)
             End If
@@ -199,7 +200,7 @@ Public Class EPesaje
                 SolicitarParametrosDispositivo()
             End If
         Loop
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 
     Private Sub AsignarTexto(ByVal texto As String, ByVal txtb As TextBox)
