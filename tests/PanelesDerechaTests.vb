@@ -154,6 +154,28 @@ Public Class PanelesDerechaTests
         End Using
     End Sub
 
+    ''' <summary>Stopped and started again, the panels follow the device once more: the rate it is sent, and one editor per alarm.</summary>
+    <Fact>
+    Public Sub TrasPararEIniciarLosPanelesSiguenAlEquipo()
+        Using entorno As New EntornoPrueba(10300)
+            Dim info As New EInfoAd, alarmas As New EAlarmas
+            Try
+                Dim disp = IniciarTrasLosMenus(entorno, info)
+                alarmas.CreateControl()
+                alarmas.Iniciar(disp)
+                Dim frecuencia = Control(Of TextBox)(info, "txtFPeso"), panelAlarmas = Control(Of Panel)(alarmas, "panelAlarmas")
+                Assert.True(Esperar(Function() frecuencia.Text = "5" AndAlso panelAlarmas.Controls.Count = 4), "rate or alarms not shown")
+                info.Parar() : alarmas.Parar()
+                info.Iniciar(disp) : alarmas.Iniciar(disp)
+                disp.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_FRE_PESO_ACT, 0, {7, 0, 0, 0, 0})
+                Assert.True(Esperar(Function() frecuencia.Text = "7"), "rate not followed: " & frecuencia.Text)
+                Assert.Equal(4, panelAlarmas.Controls.Count)
+            Finally
+                Parar(info) : Parar(alarmas)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>The CAN load detection shows the device's value in one line of its box, and the chosen one is written.</summary>
     <Fact>
     Public Sub CanMuestraLaDeteccionEnteraYEscribeLaElegida()

@@ -135,6 +135,10 @@ Public Class EAlarmas
 				ctrlAlarma.Parar()
 			End If
 		Next
+		' Stopped editors are not started again: they go, and the next Iniciar builds a new set.
+		For Each editor As ctrlAlarmaModif In panelAlarmas.Controls.OfType(Of ctrlAlarmaModif)().ToList()
+			editor.Dispose()
+		Next
 
 		If IsNothing(_bckComprobarValores) = False AndAlso _bckComprobarValores.IsBusy = True Then
 			_bckComprobarValores.CancelAsync()

@@ -102,6 +102,7 @@ Public Class EInfoAd
 
         ' Device events are detached first so they stop updating controls of a stopped expander.
         EliminarManejadores()
+        _manejadoresAñadidos = False
 
         If Not IsNothing(_bckComprobarValores) Then
             If _bckComprobarValores.IsBusy Then
