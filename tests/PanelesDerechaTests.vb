@@ -154,6 +154,28 @@ Public Class PanelesDerechaTests
         End Using
     End Sub
 
+    ''' <summary>With both hold times read before the panel starts, its LED text still follows the device's hold state (warning bit 1).</summary>
+    <Fact>
+    Public Sub HoldConLosTiemposYaLeidosSigueElEstado()
+        Using entorno As New EntornoPrueba(10300)
+            Dim panel As New EHold
+            Try
+                panel.CreateControl()
+                Dim disp = Conectar(entorno)
+                disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Cadena.cCADE_T1, 0, New Byte(4) {})
+                disp.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Cadena.cCADE_T2, 0, New Byte(4) {})
+                Assert.True(Esperar(Function() disp.ValorRecibido(disp.ModuloCadena, "cCADE_T1") AndAlso disp.ValorRecibido(disp.ModuloCadena, "cCADE_T2")), "times not read")
+                panel.Iniciar(disp)
+                panel.AplicarIdioma(Threading.Thread.CurrentThread.CurrentCulture)
+                Dim estado = Control(Of Label)(panel, "lblEstadoHold")
+                entorno.Equipo.PonerPalabrasEstado(0, 2)
+                Assert.True(Esperar(Function() estado.Text = ToolsNG.Traducciones.Glob.hold_on), "hold state not shown: " & estado.Text)
+            Finally
+                Parar(panel)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>Stopped and started again, the panels follow the device once more: the rate it is sent, and one editor per alarm.</summary>
     <Fact>
     Public Sub TrasPararEIniciarLosPanelesSiguenAlEquipo()

@@ -236,15 +236,13 @@ Public Class EHold
             RellenarElementosIU()
             AsignarValoresIniciales()
 
-            ' The worker starts only when a time is missing. Otherwise _bckComprobarValores stays
-            ' Nothing.
-            If Not _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T1.ToString) Or Not _dispositivo.ValorRecibido(_dispositivo.ModuloCadena, Comando.Cadena.cCADE_T2.ToString) Then
-                _bckComprobarValores = New BackgroundWorker
-                AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
-                _bckComprobarValores.WorkerSupportsCancellation = True
-                _tControlComprobarValores.Reset()
-                _bckComprobarValores.RunWorkerAsync()
-            End If
+            ' The worker also starts when both times are already known, because it is what shows
+            ' the hold state on the LED.
+            _bckComprobarValores = New BackgroundWorker
+            AddHandler _bckComprobarValores.DoWork, AddressOf ComprobarValores
+            _bckComprobarValores.WorkerSupportsCancellation = True
+            _tControlComprobarValores.Reset()
+            _bckComprobarValores.RunWorkerAsync()
 
             Logger.Añadir(Logger.TipoMensaje.INFO, "ToolsNG-> Expander de hold lateral iniciado", Nothing)
 
