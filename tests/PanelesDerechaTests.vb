@@ -176,6 +176,25 @@ Public Class PanelesDerechaTests
         End Using
     End Sub
 
+    ''' <summary>A mode read answered with Err disables the chain's mode combo until a later read brings the mode back.</summary>
+    <Fact>
+    Public Sub CadenaVuelveALeerElModoTrasUnErr()
+        Using entorno As New EntornoPrueba(10300)
+            Dim panel As New ECadenaHold
+            Try
+                Dim disp = IniciarTrasLosMenus(entorno, panel)
+                Dim modo = Control(Of ComboBox)(panel, "CbTipoCompensacion")
+                Assert.True(Esperar(Function() modo.Items.Count > 0 AndAlso modo.Enabled), "mode not shown")
+                Dim err = ProtocoloNG.Tramas.Trama.Crear(16, 1, 1, 0, 1, ProtocoloNG.Comando.Cadena.cCADE_MODE, 0, String.Empty, New Byte(4) {})
+                GetType(ECadenaHold).GetMethod("OnComandoConError", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel, {disp.ModuloCadena, New ProtocoloNG.Delegates.ComandoEventArgs(disp, err, Nothing)})
+                Assert.False(modo.Enabled)
+                Assert.True(Esperar(Function() modo.Enabled), "mode combo left disabled")
+            Finally
+                Parar(panel)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>Stopped and started again, the panels follow the device once more: the rate it is sent, and one editor per alarm.</summary>
     <Fact>
     Public Sub TrasPararEIniciarLosPanelesSiguenAlEquipo()

@@ -210,11 +210,12 @@ Public Class ECadenaHold
     ''' failed, or has a request date set. That makes the loop the retry path for every field.
     ''' </summary>
     Private Sub ComprobarValores()
-        While Not _bckComprobarValores.CancellationPending
+        Dim worker As BackgroundWorker = _bckComprobarValores
+        While Not worker.CancellationPending
             If (IsControlNullAndNotFocused(txtPesoMaximoCadena, _controlConFoco) Or Not txtPesoMaximoCadena.Enabled Or Not picPesoMaxCadena.FechaPeticion = Nothing) Then
                 _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_VALUE, 0, New Byte() {0, 0, 0, 0, 0}, True)
-                ' The flag makes sure this loop subscribes at most once, even though it runs many
-                ' times.
+                ' AñadirManejadores sets the flag when it subscribes, so this loop subscribes only
+                ' when no handler is attached.
                 If Not _manejadorCadenaAñadido Then
                     _manejadorCadenaAñadido = True
                     AddHandler _dispositivo.ModuloCadena.ValorMaxCadenaChanged, AddressOf OnValorMaxCadenaRecibido
@@ -241,9 +242,10 @@ Public Class ECadenaHold
                 _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_T1, 0, New Byte() {0, 0, 0, 0, 0}, True)
             End If
 
-            ' A blank stored mode, a pending mode request or an empty item list all trigger a new
-            ' StateCS04 read. OnResetRealizado clears the stored mode for this reason.
-            If String.IsNullOrWhiteSpace(_cbTipoCompensacionSelectedItem) Or Not picTipoCompensacion.FechaPeticion = Nothing Or CbTipoCompensacion.Items.Count = 0 Then
+            ' A blank stored mode, a disabled combo (a failed read or a pending write), a pending
+            ' mode request or an empty item list all trigger a new StateCS04 read.
+            ' OnResetRealizado clears the stored mode for this reason.
+            If String.IsNullOrWhiteSpace(_cbTipoCompensacionSelectedItem) Or Not CbTipoCompensacion.Enabled Or Not picTipoCompensacion.FechaPeticion = Nothing Or CbTipoCompensacion.Items.Count = 0 Then
                 _dispositivo.EnviarTrama(1, 1, 1, 0, Comando.Cadena.cCADE_MODE, 0, New Byte() {0, 0, 0, 0, 0}, True)
             End If
 
@@ -257,7 +259,7 @@ Public Class ECadenaHold
         End While
 
         ' Tells Parar the loop has ended. Parar waits on this event before it logs the stop.
-        _tControlComprobarValores.Set()
+        If worker Is _bckComprobarValores Then _tControlComprobarValores.Set()
     End Sub
 
     Private Sub EstablecerFoco(control As Control)
@@ -374,6 +376,7 @@ Public Class ECadenaHold
             AddHandler _dispositivo.ModuloPesaje.UnidadesChanged, AddressOf OnUnidadesChanged
             AddHandler _dispositivo.ModuloCadena.TipoCompensacionChanged, AddressOf OnTipoCompensacionRecibida
             AddHandler _dispositivo.ModuloCadena.ValorMaxCadenaChanged, AddressOf OnValorMaxCadenaRecibido
+            _manejadorCadenaAñadido = True
             AddHandler _dispositivo.ModuloCadena.TiempoAdelantoChanged, AddressOf OnHoldSalidaRecibido
             AddHandler _dispositivo.ModuloCadena.TiempoRetrasoChanged, AddressOf OnHoldLlegadaRecibido
             AddHandler _dispositivo.ModuloCadena.ValorCompHwChanged, AddressOf OnCompensacionHW
