@@ -154,6 +154,24 @@ Public Class PanelesDerechaTests
         End Using
     End Sub
 
+    ''' <summary>On the MCE (10307) with an RTM1 cable the diameter list is RTM1's and shows the device's diameter.</summary>
+    <Fact>
+    Public Sub TipoSensorMCEConCableRTM1MuestraSuDiametro()
+        Using entorno As New EntornoPrueba(10307)
+            Dim panel As New ETipoSensorMCE
+            Try
+                Dim disp = Conectar(entorno)
+                disp.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_TIPO_SENS, 0, {5, 0, 0, 0, 0})
+                Assert.True(Esperar(Function() entorno.Equipo.Leer(142, 0)(0) = 5), "cable not written")
+                panel.Iniciar(disp)
+                Dim diam = Control(Of ComboBox)(panel, "cboxDiamCable")
+                Assert.True(Esperar(Function() "5".Equals(diam.SelectedItem)), "diameter not shown: " & CStr(diam.SelectedItem))
+            Finally
+                Parar(panel)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>With both hold times read before the panel starts, its LED text still follows the device's hold state (warning bit 1).</summary>
     <Fact>
     Public Sub HoldConLosTiemposYaLeidosSigueElEstado()

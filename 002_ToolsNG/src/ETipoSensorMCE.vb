@@ -457,6 +457,12 @@ Public Class ETipoSensorMCE
         ElseIf c = (tipoCable = ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.SWR) Then
             _cbDiamCableSelectedItem = EnumExtensions.GetDescription(Nothing, _dispositivo.ModuloPesaje.cPESAJE_DIAM_SWR)
             t = GetType(ProtocoloNG.Dispositivos.ModuloPesaje.DiametrosSWREnum)
+        ElseIf c = (tipoCable = ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.RTM1) Then
+            _cbDiamCableSelectedItem = EnumExtensions.GetDescription(Nothing, _dispositivo.ModuloPesaje.cPESAJE_DIAM_RTM_1)
+            t = GetType(ProtocoloNG.Dispositivos.ModuloPesaje.DiametrosRTM1Enum)
+        ElseIf c = (tipoCable = ProtocoloNG.Dispositivos.ModuloPesaje.TipoDeSensorEnum.RTM2) Then
+            _cbDiamCableSelectedItem = EnumExtensions.GetDescription(Nothing, _dispositivo.ModuloPesaje.cPESAJE_DIAM_RTM_2)
+            t = GetType(ProtocoloNG.Dispositivos.ModuloPesaje.DiametrosRTM2Enum)
         End If
 
         If Not IsNothing(t) Then
