@@ -39,7 +39,11 @@ Public Class UIControlsTests
     <InlineData(2, 5, "34", "[Edad] <= 34", 2)>
     <InlineData(0, 1, "ar", "[Nombre] LIKE '%ar%'", 1)>
     <InlineData(0, 0, "O'Neil", "[Nombre] = 'O''Neil'", 1)>
-    Public Sub Filtro_FiltraLaRejillaEnlazadaYAlQuitarloVuelvenTodas(columna As Integer, operador As Integer, valor As String, esperado As String, filas As Integer)
+    <InlineData(0, 1, "34", "[Nombre] LIKE '%34%'", 0)>
+    <InlineData(2, 2, "40,5", "[Edad] > 40.5", 2, "es-ES")>
+    Public Sub Filtro_FiltraLaRejillaEnlazadaYAlQuitarloVuelvenTodas(columna As Integer, operador As Integer, valor As String, esperado As String, filas As Integer, Optional cultura As String = "")
+        Dim culturaPrevia = Threading.Thread.CurrentThread.CurrentCulture
+        If cultura <> "" Then Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(cultura)
         Dim grid As New DataGridView With {.DataSource = Clientes()}
         Dim filtro As New DataGridViewFilter
         Using frm As Form = NuevoForm(grid, filtro)
@@ -62,6 +66,7 @@ Public Class UIControlsTests
             Assert.Equal("", vista.RowFilter)
             Assert.Equal(4, vista.Count)
         End Using
+        Threading.Thread.CurrentThread.CurrentCulture = culturaPrevia
     End Sub
 
     <Fact>

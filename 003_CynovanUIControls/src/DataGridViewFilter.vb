@@ -425,10 +425,10 @@ Public Class DataGridViewFilter
                         Case DataGridViewFilterCompareOperator.MenorQueIgual : QueryOp = "<="
                     End Select
                     query = query & " " & QueryOp
-                    ' Numeric values stay unquoted. Other values are quoted with embedded single
-                    ' quotes doubled.
-                    If IsNumeric(_filters(i).Value) Then
-                        query = query & " " & _filters(i).Value
+                    ' Numeric values stay unquoted, written with the point the filter expects. LIKE
+                    ' and other values are quoted with embedded single quotes doubled.
+                    If IsNumeric(_filters(i).Value) AndAlso _filters(i).CompareOperator <> DataGridViewFilterCompareOperator.Como Then
+                        query = query & " " & CDbl(_filters(i).Value).ToString(Globalization.CultureInfo.InvariantCulture)
                     ElseIf _filters(i).CompareOperator = DataGridViewFilterCompareOperator.Como Then
                         query = query & " '%" & Replace(_filters(i).Value, "'", "''") & "%'"
                     Else
