@@ -86,6 +86,24 @@ Public Class DialogosTests
         End Using
     End Sub
 
+    ''' <summary>A dialog closed with its request pending no longer hears the device: a late confirmation reaches no closed dialog.</summary>
+    <Fact>
+    Public Sub IRefCerradoNoOyeLaConfirmacionTardia()
+        Using entorno As New EntornoPrueba(10300)
+            Dim disp = entorno.ConectarConGestor()
+            Dim avisos As Integer = 0
+            Dim frm As New frmIRef(Globalization.CultureInfo.InvariantCulture, disp)
+            AddHandler frm.IrefRealizado, Sub(s, e) Threading.Interlocked.Increment(avisos)
+            frm.Show()
+            frm.GetType().GetField("_peticionEnCurso", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, True)
+            frm.Close()
+            disp.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_IREF, 255, {0, 0, 0, 0, 0}, True)
+            Assert.True(Esperar(Function() disp.ModuloPesaje.IRefRealizado, 3000))
+            Pausa(300)
+            Assert.Equal(0, avisos)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ResetDeFabricaRespondidoPorElDispositivo()
         Using entorno As New EntornoPrueba(10300)

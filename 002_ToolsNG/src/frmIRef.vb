@@ -56,6 +56,8 @@ Public Class frmIRef
     End Sub
 
     Private Sub frmIRef_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' The device outlives the dialog, so its event must not keep the closed dialog.
+        RemoveHandler _dispositivo.ModuloPesaje.IrefRealizadoChanged, AddressOf OnIRefRealizado
         Dim imagenLogo As Image = PictureBox2.Image
         PictureBox2.Image = Nothing
         If imagenLogo IsNot Nothing Then imagenLogo.Dispose()
@@ -137,7 +139,7 @@ Public Class frmIRef
 #End Region
 
 #Region "Bucle principal para el hilo de gestion de trabajo"
-    Private Sub OnIRefRealizado()
+    Private Sub OnIRefRealizado(sender As Object, e As ProtocoloNG.Delegates.ComandoEventArgs)
         ' Notifications that arrive while this dialog has no request pending are ignored, so
         ' neither the UI nor IrefRealizado reacts to them.
         If Not _peticionEnCurso Then Return
