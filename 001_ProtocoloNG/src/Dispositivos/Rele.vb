@@ -95,8 +95,9 @@ Namespace Dispositivos
       Dim dispositivo As Dispositivo = Me.Parent.Parent
       ' If there are fewer than Id + 1 alarms, the stored state is returned unchanged.
       If dispositivo.Alarmas.Count > Id And Not IsNothing(_estado) Then
-        ' An alarm status of 1 returns the stored state. Any other status returns its inverse.
-        If dispositivo.Alarmas.Item(Id).cALARM_STATUS = 1 Then
+        ' As in cIO_ESTADO_RELE_ACTUAL, an alarm status of 1 returns the inverse of the stored
+        ' state. Any other status returns the stored state.
+        If dispositivo.Alarmas.Item(Id).cALARM_STATUS <> 1 Then
           Return _estado
         Else
           If _estado = EstadoReleEnum.Abierto Then
