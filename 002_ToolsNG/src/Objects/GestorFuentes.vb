@@ -43,9 +43,7 @@ Module GestorFuentes
         ' Now we can tell the PrivateFontCollection to use the font in this
         ' memory location.
         _pfc.AddMemoryFont(fontPtr, My.Resources.digital_7_mono.Length)
-
-        'Ya está creada la fuente, liberamos el espacio.
-        Marshal.FreeCoTaskMem(fontPtr)
+        ' The memory is not freed: the collection reads the font from it for as long as it is used.
     End Sub
 
 End Module
