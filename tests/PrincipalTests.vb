@@ -85,6 +85,13 @@ Public Class PrincipalTests
         Assert.Equal(1.0F, argumentos(2))
     End Sub
 
+    ''' <summary>A whole number stays whole; only the last separator is kept.</summary>
+    <Fact>
+    Public Sub NumeroConFormatoDecimal_UnEnteroSigueEntero()
+        Assert.Equal("1234", Auxiliar("ObtenerNumeroConFormatoDecimal", "1234", "."))
+        Assert.Equal("1234.5", Auxiliar("ObtenerNumeroConFormatoDecimal", "1.234.5", "."))
+    End Sub
+
     <Fact>
     Public Sub EInfo_LaDireccionDeRedLlegaAlEquipoYUnaFueraDe0a127No()
         Using entorno As New EntornoPrueba(10300), frm As New Form

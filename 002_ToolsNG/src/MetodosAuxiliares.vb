@@ -468,9 +468,9 @@ Module MetodosAuxiliares
             ' last is dropped, e.g. "1.234.5" with "." gives "1234.5".
             parteEnteraYDecimal = numero.Split(CChar(separador))
             For i = 0 To parteEnteraYDecimal.Length - 1
-                ' A string with no separator has a single part, so it comes back with the
-                ' separator in front, e.g. "1234" gives ".1234". Nothing gives an empty string.
-                If i <> parteEnteraYDecimal.Length - 1 Then
+                ' A string with no separator has a single part and comes back unchanged, e.g.
+                ' "1234" gives "1234". Nothing gives an empty string.
+                If i = 0 OrElse i <> parteEnteraYDecimal.Length - 1 Then
                     numero_formateado = numero_formateado & parteEnteraYDecimal(i)
                 Else
                     numero_formateado = numero_formateado & separador & parteEnteraYDecimal(i)
