@@ -115,6 +115,18 @@ Public Class PrincipalTests
                 Assert.True(Esperar(Function() entorno.Equipo.Leer(3, 0)(0) = 20 AndAlso dispositivo.ModuloInfo.cINFO_DIR_COM = 20))
                 dispositivo.EnviarTrama(1, 1, 1, 0, ProtocoloNG.Comando.Info.cINFO_ID_EQUIPO, 0, New Byte(4) {})
                 Assert.True(Esperar(Function() panel.ValoresRecibidos), "address, voltage and id not taken as received")
+                ' The dash of a failed voltage request gives way to the next voltage reply.
+                Dim txtVoltaje = Campo(Of TextBox)(panel, "txtVoltaje")
+                txtVoltaje.Text = "-"
+                Assert.True(Esperar(Function() txtVoltaje.Text = "24.00"), "the voltage did not replace the dash")
+                ' Restarted and stopped before a weight change, the panel no longer shows the
+                ' device's weight.
+                panel.Parar()
+                panel.Iniciar(dispositivo)
+                panel.Parar()
+                dispositivo.EnviarTrama(1, 0, 1, 0, ProtocoloNG.Comando.Pesaje.cPESAJE_PESO_ACTUAL, 0, {0, 0, &H96, &H43, 0})  ' 300.0
+                Assert.True(Esperar(Function() dispositivo.ModuloPesaje.cPESAJE_PESO_ACTUAL = 300))
+                Assert.Equal("00250", Campo(Of Label)(panel, "lblPeso").Text)
             Finally
                 panel.Parar()
                 Pausa(300)

@@ -193,6 +193,8 @@ Public Class EInfo
         RemoveHandler _dispositivo.ModuloInfo.NumSerieChanged, AddressOf OnNumeroDeSerieDisponible
         RemoveHandler _dispositivo.ModuloInfo.DirComChanged, AddressOf OnDireccionCambiada
         RemoveHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf OnPesoActualChanged_Async
+        RemoveHandler _dispositivo.ModuloPesaje.PesoActualChanged, AddressOf IniciarSolicitudPesoActual
+        RemoveHandler _dispositivo.ModuloCinta.BeltAverageChanged, AddressOf OnBeltAverageChanged
         RemoveHandler _dispositivo.ModuloReset.ResetStatusChanged, AddressOf OnResetRealizado
         RemoveHandler picDir.ValorNoRecibido, AddressOf OnDireccionCambiada
         _manejadoresImgAñadidos = False
@@ -284,9 +286,10 @@ Public Class EInfo
     End Sub
 
     Private Sub OnVoltajeDisponible(sender As Object, e As ProtocoloNG.Delegates.ComandoEventArgs)
-        ' The box is only rewritten when it is empty or its two-decimal value differs, e.g. 12.341
-        ' and 12.344 both round to 12.34 and leave the text unchanged.
-        If String.IsNullOrWhiteSpace(txtVoltaje.Text) OrElse Not (Math.Round(CSng(txtVoltaje.Text), 2) = Math.Round(_dispositivo.ModuloInfo.cINFO_POWER_VOLT, 2)) Then
+        ' The box is only rewritten when it is empty, holds the dash of a failed request, or its
+        ' two-decimal value differs, e.g. 12.341 and 12.344 both round to 12.34 and leave the text
+        ' unchanged.
+        If String.IsNullOrWhiteSpace(txtVoltaje.Text) OrElse txtVoltaje.Text = VALOR_CANCELAR_PETICION_COMANDO OrElse Not (Math.Round(CSng(txtVoltaje.Text), 2) = Math.Round(_dispositivo.ModuloInfo.cINFO_POWER_VOLT, 2)) Then
             txtVoltaje.Text = MetodosAuxiliares.DarFormatoADecimalesConPunto(_dispositivo.ModuloInfo.cINFO_POWER_VOLT, 2)
         End If
     End Sub
