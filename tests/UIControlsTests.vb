@@ -41,10 +41,12 @@ Public Class UIControlsTests
     <InlineData(0, 0, "O'Neil", "[Nombre] = 'O''Neil'", 1)>
     <InlineData(0, 1, "34", "[Nombre] LIKE '%34%'", 0)>
     <InlineData(2, 2, "40,5", "[Edad] > 40.5", 2, "es-ES")>
-    Public Sub Filtro_FiltraLaRejillaEnlazadaYAlQuitarloVuelvenTodas(columna As Integer, operador As Integer, valor As String, esperado As String, filas As Integer, Optional cultura As String = "")
+    <InlineData(2, 2, "40", "[Edad] > 40", 0, "", True)>
+    Public Sub Filtro_FiltraLaRejillaEnlazadaYAlQuitarloVuelvenTodas(columna As Integer, operador As Integer, valor As String, esperado As String, filas As Integer, Optional cultura As String = "", Optional vacia As Boolean = False)
         Dim culturaPrevia = Threading.Thread.CurrentThread.CurrentCulture
         If cultura <> "" Then Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(cultura)
-        Dim grid As New DataGridView With {.DataSource = Clientes()}
+        ' Una tabla vacía sigue vacía: la fila nueva de la rejilla no se copia en ella.
+        Dim grid As New DataGridView With {.DataSource = If(vacia, Clientes().Clone(), Clientes())}
         Dim filtro As New DataGridViewFilter
         Using frm As Form = NuevoForm(grid, filtro)
             filtro.LinkTo(grid)
@@ -64,7 +66,7 @@ Public Class UIControlsTests
             CType(tabla.GetControlFromPosition(0, 1), Button).PerformClick()
             vista = CType(grid.DataSource, DataView)
             Assert.Equal("", vista.RowFilter)
-            Assert.Equal(4, vista.Count)
+            Assert.Equal(If(vacia, 0, 4), vista.Count)
         End Using
         Threading.Thread.CurrentThread.CurrentCulture = culturaPrevia
     End Sub

@@ -442,8 +442,9 @@ Public Class DataGridViewFilter
             If (Not String.IsNullOrEmpty(query)) Or _filtroAplicado Then
                 Try
                     If _DatagridViewSource.Rows.Count = 0 Then
+                        ' Each grid row adds its cell values; the new-row placeholder holds no data.
                         For i As Integer = 0 To _datagrid.Rows.Count - 1
-                            _DatagridViewSource.Rows.Add(_datagrid.Rows(i))
+                            If Not _datagrid.Rows(i).IsNewRow Then _DatagridViewSource.Rows.Add(_datagrid.Rows(i).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value).ToArray())
                         Next
                     End If
                     ' The view is always built over the original table, so each call filters the
