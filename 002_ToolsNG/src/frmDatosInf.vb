@@ -298,9 +298,16 @@ Public Class frmDatosInf
             _ruta = sfd.FileName
             btnCrearInforme.Enabled = False
             ' Removes an earlier file at this path, so that the existence check in
-            ' GestionarInformeGenerado cannot treat a stale file as a new report.
+            ' GestionarInformeGenerado cannot treat a stale file as a new report. A file that
+            ' cannot be removed (e.g. open in a viewer) shows the error and re-enables the button.
             If IO.File.Exists(sfd.FileName) Then
-                IO.File.Delete(sfd.FileName)
+                Try
+                    IO.File.Delete(sfd.FileName)
+                Catch ex As Exception
+                    MessageBox.Show(Traducciones.Glob.ha_ocurrido_un_error_al_generar_el_informe, Traducciones.Glob.err, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    btnCrearInforme.Enabled = True
+                    Exit Sub
+                End Try
             End If
             ' Primero guardamos los datos de la Instalación, ya que pueden haber sido editados
             RellenarDatosInstalacion()
