@@ -95,8 +95,10 @@ Public Class frmInfoEmpresa
         Dim fichero As New OpenFileDialog
         fichero.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
         fichero.RestoreDirectory = True
-        If fichero.ShowDialog() = DialogResult.OK Then txtLogo.Text = fichero.FileName
-        _rutaImagenEmpresa = fichero.FileName
+        If fichero.ShowDialog() = DialogResult.OK Then
+            txtLogo.Text = fichero.FileName
+            _rutaImagenEmpresa = fichero.FileName
+        End If
     End Sub
 
 #End Region
