@@ -321,6 +321,7 @@ Public Class ECan
             RemoveHandler _dispositivo.ModuloCan.NodeIdChanged, AddressOf OnNodeIdChanged
             RemoveHandler _dispositivo.ModuloCan.ContactChanged, AddressOf OnDoorContactChanged
             RemoveHandler _dispositivo.ModuloCan.CanCarReferenceChanged, AddressOf OnCanCarReferenceChanged
+            RemoveHandler _dispositivo.ModuloCan.ComandoNoReconocido, AddressOf OnComandoConError
 
             If Not _manejadoresImagenesAñadidos Then
                 _manejadoresImagenesAñadidos = True
